@@ -1,0 +1,22 @@
+Namespace Config
+    Friend Class ResourceLoader
+        ''' <summary>
+        ''' Typed Object, so each field holds whatever fga returns.
+        ''' </summary>
+        Public TitleText As Object = ""
+        Public PromptText As Object = ""
+        Public HeaderText As Object = ""
+        Public FooterText As Object = ""
+        Public StatusText As Object = ""
+
+        Public Sub New()
+            ' Values are read once here, so later storage changes need a new instance; all five
+            ' reads share the same second argument.
+            TitleText = AppStorage.LocalStorage.fga(fe.ResourceStrings.zuo(30172), fe.ResourceStrings.zuo(30592))
+            PromptText = AppStorage.LocalStorage.fga(fe.ResourceStrings.zuo(30626), fe.ResourceStrings.zuo(30592))
+            HeaderText = AppStorage.LocalStorage.fga(fe.ResourceStrings.zuo(30758), fe.ResourceStrings.zuo(30592))
+            FooterText = AppStorage.LocalStorage.fga(fe.ResourceStrings.zuo(30890), fe.ResourceStrings.zuo(30592))
+            StatusText = AppStorage.LocalStorage.fga(fe.ResourceStrings.zuo(31054), fe.ResourceStrings.zuo(30592))
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,23 @@
+Namespace SortComparers
+Partial Friend Class ItemValueComparer
+    Implements IComparer
+
+    Private m_comparer As IComparer
+
+    Public Sub New(ByVal aComparer As IComparer)
+        Initialize(Me)
+        m_comparer = aComparer
+    End Sub
+
+    ''' <summary>
+    ''' The supplied comparer receives each entry's Value, which is the source row or object rather
+    ''' than the collected column values.
+    ''' </summary>
+    Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
+        Dim a As SortEntries.SortEntry = DirectCast(x, SortEntries.SortEntry)
+        Dim b As SortEntries.SortEntry = DirectCast(y, SortEntries.SortEntry)
+        Return m_comparer.Compare(a.Value, b.Value)
+    End Function
+
+End Class
+End Namespace

@@ -1,0 +1,36 @@
+Namespace SortEntries
+Partial Friend Class SortEntry
+    Inherits CollectionBase
+
+    Private m_sorter As Object
+    Private m_value As Object
+
+    Public Sub New(ByVal aSorter As DataSourceSorting.DataSourceSorter,
+                   ByVal aSourceObject As Object)
+        Initialize(Me)
+        m_sorter = aSorter
+        m_value = aSourceObject
+    End Sub
+    Default Public ReadOnly Property Item(ByVal aIndex As Integer) As Object
+        Get
+            Return List(aIndex)
+        End Get
+    End Property
+    ''' <summary>
+    ''' Value returns the source row or object passed in, not any of the added entries.
+    ''' </summary>
+    Public ReadOnly Property Value() As Object
+        Get
+            Return m_value
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Entries are added in MemberNames order, so Item(i) holds the value for MemberNames(i).
+    ''' </summary>
+    Public Function AddEntry(ByVal aValue As Object) As Integer
+        Return List.Add(aValue)
+    End Function
+
+End Class
+End Namespace
