@@ -47,7 +47,7 @@ Partial Class ProgressForm
         Me.ProgressIndicator1.BackColor = System.Drawing.Color.Transparent
         Me.ProgressIndicator1.CircleSize = 0.6!
         Me.ProgressIndicator1.Location = New System.Drawing.Point(11, 11)
-        Me.ProgressIndicator1.Name = fe.ResourceStrings.zuo(19104)
+        Me.ProgressIndicator1.Name = Resources2.ResourceStrings.zuo(19104)
         Me.ProgressIndicator1.NumberOfCircles = 11
         Me.ProgressIndicator1.NumberOfVisibleCircles = 10
         Me.ProgressIndicator1.Percentage = 0.0!
@@ -60,10 +60,10 @@ Partial Class ProgressForm
         Me.Label2.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Label2.ForeColor = System.Drawing.Color.FromArgb(CType(CType(40, Byte), Integer), CType(CType(40, Byte), Integer), CType(CType(40, Byte), Integer))
         Me.Label2.Location = New System.Drawing.Point(0, 0)
-        Me.Label2.Name = fe.ResourceStrings.zuo(11790)
+        Me.Label2.Name = Resources2.ResourceStrings.zuo(11790)
         Me.Label2.Size = New System.Drawing.Size(185, 83)
         Me.Label2.TabIndex = 13
-        Me.Label2.Text = fe.ResourceStrings.zuo(19144)
+        Me.Label2.Text = Resources2.ResourceStrings.zuo(19144)
         Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'MyPanel1
@@ -72,7 +72,7 @@ Partial Class ProgressForm
         Me.MyPanel1.Controls.Add(Me.ProgressIndicator1)
         Me.MyPanel1.Dock = System.Windows.Forms.DockStyle.Left
         Me.MyPanel1.Location = New System.Drawing.Point(0, 0)
-        Me.MyPanel1.Name = fe.ResourceStrings.zuo(4042)
+        Me.MyPanel1.Name = Resources2.ResourceStrings.zuo(4042)
         Me.MyPanel1.Size = New System.Drawing.Size(86, 83)
         Me.MyPanel1.TabIndex = 14
         '
@@ -82,7 +82,7 @@ Partial Class ProgressForm
         Me.MyPanel2.Controls.Add(Me.Label2)
         Me.MyPanel2.Dock = System.Windows.Forms.DockStyle.Fill
         Me.MyPanel2.Location = New System.Drawing.Point(86, 0)
-        Me.MyPanel2.Name = fe.ResourceStrings.zuo(19166)
+        Me.MyPanel2.Name = Resources2.ResourceStrings.zuo(19166)
         Me.MyPanel2.Size = New System.Drawing.Size(185, 83)
         Me.MyPanel2.TabIndex = 15
         '
@@ -93,7 +93,7 @@ Partial Class ProgressForm
         Me.Controls.Add(Me.MyPanel2)
         Me.Controls.Add(Me.MyPanel1)
         Me.DoubleBuffered = True
-        Me.Name = fe.ResourceStrings.zuo(19186)
+        Me.Name = Resources2.ResourceStrings.zuo(19186)
         Me.Size = New System.Drawing.Size(271, 83)
         Me.MyPanel1.ResumeLayout(False)
         Me.MyPanel2.ResumeLayout(False)

@@ -1,7 +1,7 @@
 Namespace ProgressViews
 Friend Class ProgressForm
 
-    Private heading As String = fe.ResourceStrings.zuo(19210)
+    Private heading As String = Resources2.ResourceStrings.zuo(19210)
     Private statusText As String
     Private animationState As Long
     Dim SessionData As Object
@@ -84,8 +84,8 @@ Friend Class ProgressForm
             ' Centers within the bound object's size, read late-bound by name. E.g. host 800 wide,
             ' panel 271: Left = CInt(529 / 2) = 264, since CInt rounds .5 to even. Any failure,
             ' including no bound object, leaves the position unchanged.
-            Me.Left = CInt((CallByName(SessionData, fe.ResourceStrings.zuo(4296), CallType.Get) - Me.Width) / 2)
-            Me.Top = CInt((CallByName(SessionData, fe.ResourceStrings.zuo(4280), CallType.Get) - Me.Height) / 2)
+            Me.Left = CInt((CallByName(SessionData, Resources2.ResourceStrings.zuo(4296), CallType.Get) - Me.Width) / 2)
+            Me.Top = CInt((CallByName(SessionData, Resources2.ResourceStrings.zuo(4280), CallType.Get) - Me.Height) / 2)
         Catch ex As Exception
         End Try
     End Sub
