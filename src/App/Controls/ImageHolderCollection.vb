@@ -68,7 +68,7 @@ Namespace App.Controls
         ''' <summary>
         ''' The engine to perform all the actions on the comboxes items.
         ''' </summary>
-        Private _Items As Windows.Forms.ComboBox.ObjectCollection
+        Private _Items As System.Windows.Forms.ComboBox.ObjectCollection
 
 #End Region
 
@@ -77,11 +77,11 @@ Namespace App.Controls
         ''' <summary>
         ''' Must be set before any other member is used; they all work on this collection.
         ''' </summary>
-        Public Property Items As Windows.Forms.ComboBox.ObjectCollection
+        Public Property Items As System.Windows.Forms.ComboBox.ObjectCollection
             Get
                 Return _Items
             End Get
-            Set(ByVal value As Windows.Forms.ComboBox.ObjectCollection)
+            Set(ByVal value As System.Windows.Forms.ComboBox.ObjectCollection)
                 _Items = value
             End Set
         End Property

@@ -23,7 +23,7 @@ Namespace Desktop.Main
         Private my As Object
         Dim window As Boolean
         Private my2 As String
-        Private my3 As DatabaseConnector
+        Private my3 As New DatabaseConnector(cw.ln.LoadMode.MySql)
         Private my4 As Object
         Private shijian As UInteger
         Private intx As UInteger
@@ -430,6 +430,20 @@ Namespace Desktop.Main
         End Function
 
         Private Sub CrystalButton1_Load(sender As Object, e As EventArgs) Handles CrystalButton1.Load
+        End Sub
+
+        ''' <summary>
+        ''' Fills the user list with the staff of the outlet whose code the INI file holds.
+        ''' </summary>
+        Private Sub gkw()
+            Dim names As String() = {}
+            ImagedComboBox1.ItemSource.RemoveAll()
+            If my3.TryOpen() AndAlso StaffDataAccess.ReadRowsToArray(names, LocalStorage.VersionText, my3.GetMySqlConnection()) Then
+                For Each name As String In names
+                    ImagedComboBox1.ItemSource.Add2(New App.Imaging.ImageHolder(name))
+                Next
+            End If
+            my3.IsOpen()
         End Sub
     End Class
 End Namespace
