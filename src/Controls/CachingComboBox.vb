@@ -28,6 +28,8 @@ Friend Class CachingComboBox
         DrawMode = Windows.Forms.DrawMode.OwnerDrawVariable
         AddHandler DrawItem, AddressOf HandleDrawItem
         AddHandler MeasureItem, AddressOf HandleMeasureItem
+        ' Mono builds the child-control collection, and with it ItemSource, before the items list exists.
+        If ItemSource IsNot Nothing Then ItemSource.Items = Items
     End Sub
     Protected Overrides Function CreateControlsInstance() As System.Windows.Forms.Control.ControlCollection
         ItemSource = New ImageHolderCollection(Of ImageHolder)

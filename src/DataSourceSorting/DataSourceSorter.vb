@@ -14,6 +14,10 @@ Partial Friend Class DataSourceSorter
         LoadData()
     End Sub
 
+    ' Per-instance start-up hook of the protector; its content is not in the source.
+    Private Shared Sub Initialize(ByVal instance As Object)
+    End Sub
+
     Public ReadOnly Property DataMember() As String
         Get
             Return sourceName
@@ -48,7 +52,7 @@ Partial Friend Class DataSourceSorter
         Items = New ArrayList()
         ' The table is looked up by the name given as aTable. Cells are then read by column
         ' position, so each entry lines up with MemberNames.
-        Dim databaseObject As DataTable = CType(m_databaseObject, DataSet).Tables.Item(sourceName)
+        Dim databaseObject As DataTable = If(TypeOf m_databaseObject Is DataTable, CType(m_databaseObject, DataTable), CType(m_databaseObject, DataSet).Tables.Item(sourceName))
         For Each oraginColumn As DataColumn In databaseObject.Columns
 
             CType(MemberNames, ArrayList).Add(oraginColumn.ColumnName)

@@ -10,6 +10,20 @@ Namespace FormControls
         ''' </summary>
         Public Shadows Event Click As ActionCallback
         Friend Delegate Sub ActionCallback() '定义事件类型
+        Public Event GetDataEvent As ActionCallback
+        Public Event ActionRequested As ActionCallback
+
+        Public Function GetInputText() As String
+            Return InputText
+        End Function
+
+        Public Sub SetInputText(ByVal value As String)
+            InputText = value
+        End Sub
+
+        Public Sub SetCaption(ByVal value As String)
+            Caption = value
+        End Sub
 
         Public Property InputText() As String
             Get
@@ -35,6 +49,8 @@ Namespace FormControls
 
         Private Sub PngButton1_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PngButton1.MouseClick
             RaiseEvent Click() '执行
+            RaiseEvent GetDataEvent()
+            RaiseEvent ActionRequested()
         End Sub
 
         Private Sub MyTextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyTextBox1.KeyPress
@@ -42,6 +58,8 @@ Namespace FormControls
                 ' Marking Enter handled stops the text box from processing the key further.
                 e.Handled = True
                 RaiseEvent Click() '执行
+                RaiseEvent GetDataEvent()
+                RaiseEvent ActionRequested()
             End If
         End Sub
     End Class

@@ -14,7 +14,7 @@ Friend Class GridCellBase
 		_height = 34
 	End Sub 'New
 
-	Public Overridable Property Text As String
+	Public Overrides Property Text As String
 
 		Get
 
@@ -38,7 +38,7 @@ Friend Class GridCellBase
 
 
 	' // stores the actual value for the cell
-	Public Overridable Property Value As Object
+	Public Overrides Property Value As Object
 		Get
 			Return _cellValue
 		End Get
@@ -48,7 +48,7 @@ Friend Class GridCellBase
 	End Property
 
 
-	Public Overridable Property Flag As Boolean
+	Public Overrides Property Flag As Boolean
 		Get
 			Return _flagged
 		End Get
@@ -57,7 +57,7 @@ Friend Class GridCellBase
 		End Set
 	End Property
 
-    Public Overridable Property Column As DataGridViewColumn
+    Public Overrides Property Column As DataGridViewColumn
         Get
             Return DirectCast(_column, DataGridViewColumn)
         End Get
@@ -66,7 +66,7 @@ Friend Class GridCellBase
         End Set
     End Property
 
-    Public Overridable Property Index As Integer
+    Public Overrides Property Index As Integer
         Get
             Return _index
         End Get
@@ -76,7 +76,7 @@ Friend Class GridCellBase
     End Property
 
 
-    Public Overridable Property Height As Integer
+    Public Overrides Property Height As Integer
         Get
             Return _height
         End Get
@@ -86,7 +86,7 @@ Friend Class GridCellBase
     End Property
 
     ' // clones the contents of a cell
-    Public Overridable Function Clone() As Object
+    Public Overrides Function Clone() As Object
 		Dim e As New GridCellBase()
 		e.Column = DirectCast(Me._column, DataGridViewColumn)
 		e._cellValue = Me._cellValue
@@ -98,7 +98,7 @@ Friend Class GridCellBase
         Return e
     End Function 'Clone
 
-    Public Overridable Function CompareTo(e As Object) As Integer
+    Public Overrides Function CompareTo(e As Object) As Integer
 
 		' e is compared as the other value's text, not as a cell. Numbers therefore order as text,
 		' so "10" sorts before "9".

@@ -70,6 +70,10 @@ Namespace GridControls
             Me.RowTemplate = New CellState
             Me.colColl = New GridCellBase
         End Sub
+
+        ' Per-instance start-up hook of the protector; its content is not in the source.
+        Private Shared Sub ConfigureGrid(ByVal instance As Object)
+        End Sub
 #End Region
 
 #Region " Designer Stuff "
@@ -190,7 +194,7 @@ Namespace GridControls
             colList = CType(Me.DataSorter.Items, ArrayList)
             If colList.Count <= 0 Then Return
 
-            If col Is Nothing Then
+            If col Is Nothing OrElse col.ReadColumn() Is Nothing Then
                 For Each ceo As SortEntry In colList
                     row = CType(Me.TemplateRow.Clone(), CellState)
                     For Each val As Object In ceo
@@ -312,7 +316,7 @@ Namespace GridControls
                 row.Visible = False
                 row.Visible = True
             Else
-                MyBase.OnCellClick(e)
+                MyBase.OnCellDoubleClick(e)
             End If
         End Sub
 

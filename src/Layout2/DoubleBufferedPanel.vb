@@ -8,6 +8,10 @@ Partial Friend Class DoubleBufferedPanel : Inherits System.Windows.Forms.Panel
         SetStyle(ControlStyles.UserPaint, True)
         UpdateStyles()
     End Sub
+
+    ' Per-instance start-up hook of the protector; its content is not in the source.
+    Private Shared Sub InitializeInstance(ByVal instance As Object)
+    End Sub
     Protected Overrides Sub OnControlAdded(ByVal e As System.Windows.Forms.ControlEventArgs)
         ' A child's MouseLeave may mean the cursor left the panel across that child, so it is
         ' checked here too.

@@ -9,6 +9,10 @@ Partial Friend Class ItemValueComparer
         m_comparer = aComparer
     End Sub
 
+    ' Per-instance start-up hook of the protector; its content is not in the source.
+    Private Shared Sub Initialize(ByVal instance As Object)
+    End Sub
+
     ''' <summary>
     ''' The supplied comparer receives each entry's Value, which is the source row or object rather
     ''' than the collected column values.

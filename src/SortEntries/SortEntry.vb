@@ -11,6 +11,14 @@ Partial Friend Class SortEntry
         m_sorter = aSorter
         m_value = aSourceObject
     End Sub
+
+    ' Per-instance start-up hook of the protector; its content is not in the source.
+    Private Shared Sub Initialize(ByVal instance As Object)
+    End Sub
+
+    Public Function ItemAt(ByVal aIndex As Integer) As Object
+        Return Item(aIndex)
+    End Function
     Default Public ReadOnly Property Item(ByVal aIndex As Integer) As Object
         Get
             Return List(aIndex)

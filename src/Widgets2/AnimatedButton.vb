@@ -82,6 +82,10 @@ Friend Class AnimatedButton
         InitializeComponent()
     End Sub
 
+    ' Per-instance start-up hook of the protector; its content is not in the source.
+    Private Shared Sub ivk(ByVal instance As Object)
+    End Sub
+
     ''' <summary>
     ''' Each corner arc spans radius*2 pixels, e.g. radius 3 uses 6x6 corners; the curve holds its
     ''' shape only if bounds are at least that wide and tall.

@@ -133,7 +133,7 @@ Friend Class PromptTextBox
         ' While unfocused with no recorded input, Text holds the grey hint, so an empty string is
         ' returned instead. hasInput is refreshed only on losing focus, so while focused the
         ' current Text is returned as it stands.
-        If Not Me.hasInput And Not Me.Pfocused Then
+        If Not Me.hasInput And Not Me.Pfocused And Me.Text = Me.txtbxText Then
             Return ""
         End If
         Return Me.Text

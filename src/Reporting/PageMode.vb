@@ -1,0 +1,5 @@
+Namespace Reporting
+    Friend Enum PageMode
+        Same_Table = 1
+    End Enum
+End Namespace
