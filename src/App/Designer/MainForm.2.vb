@@ -51,7 +51,7 @@ Partial Friend Class MainForm
     ''' Refills the three pick lists after the background load. Each list saves its typed text first
     ''' and puts it back afterwards, because clearing the items can change or blank the text.
     ''' </summary>
-    Private Sub HandleWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub HandleWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles _backgroundWorker1.RunWorkerCompleted
         Dim txt As String = ""
         txt = Me.ComboBox1.Text
         Me.ComboBox1.Items.Clear()
@@ -114,7 +114,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub HandleRefreshClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HandleRefreshClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         If Me.ComboBox2.Text = "" Then
             Me.TextBox5.Text = ""
         Else

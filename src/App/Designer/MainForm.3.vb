@@ -7,7 +7,7 @@ Namespace App.Designer
 Partial Class MainForm
     Inherits Form
 
-    Private Sub OnFormLoad(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnFormLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _checkBox3.CheckedChanged
         ' CheckBox3 sets two things together: TextBox2 becomes read-only and the timer is enabled.
         ' Unchecking it reverses both.
         If IsCheckBoxChecked(GetCheckBox3(Me)) Then
@@ -19,7 +19,7 @@ Partial Class MainForm
         End If
     End Sub
 
-    Private Sub OnSaveClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnSaveClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _refreshTimer.Tick
         SetTextBoxText(GetTextBox2(Me), FormatValue(ParseDouble(LocalStorage.DefaultSetting), ResourceStrings.GetString(29866)))
     End Sub
 
@@ -51,7 +51,7 @@ Partial Class MainForm
         AddColumn(GetColumns(GetDataGridView1(Me)), ConvertIntToString(16), ResourceStrings.GetString(5550))
     End Sub
 
-    Private Sub OnLinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub OnLinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         SetLabelText(GetLabel2(Me), ResourceStrings.GetString(3744))
         ' The label reset and the tick counter reset happen together, so the count starts again
         ' from zero.
@@ -62,7 +62,7 @@ Partial Class MainForm
     ''' 只允许输入数字
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub OnKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub OnKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles _textBox2.KeyPress
         Dim allowed As Boolean
         Dim matched As Boolean
         ' A key passes this first test if it is a digit, backspace (ChrW(8)) or the character from
@@ -257,7 +257,7 @@ Partial Class MainForm
         End If
     End Function
 
-    Private Sub OnKeyPressValidate(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub OnKeyPressValidate(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles _textBox3.KeyPress
         Dim dialog As DraggableForm
         Dim inputLength As Long
         Dim proceed As Boolean

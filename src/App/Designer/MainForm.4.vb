@@ -220,7 +220,7 @@ Namespace App.Designer
         ''' Deletes the selected grid row after confirmation. The database delete is limited to this
         ''' outlet's store code, so another outlet's bill cannot be removed from here.
         ''' </summary>
-        Private Sub OnFormLoad2(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub OnFormLoad2(ByVal sender As Object, ByVal e As System.EventArgs) Handles _deleteMenuItem.Click
             Dim billNo As String
             Dim confirmDialog As ConfirmationDialog
             Dim connector As DatabaseConnector
@@ -314,7 +314,7 @@ Namespace App.Designer
             ReadRecordById = slip
         End Function
 
-        Private Sub OnLinkLabelClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+        Private Sub OnLinkLabelClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
             Me.InvokeStep(Me)
         End Sub
 

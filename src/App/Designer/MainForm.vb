@@ -18,11 +18,11 @@ Partial Friend Class MainForm
     Friend WithEvents _panel1 As System.Windows.Forms.Panel
     Friend WithEvents _bottomPanel As System.Windows.Forms.Panel
     Friend WithEvents _detailsGroup As System.Windows.Forms.GroupBox
-    Friend WithEvents _comboBox4 As System.Windows.Forms.ComboBox
+    Friend WithEvents TextBox4 As System.Windows.Forms.ComboBox
     Friend WithEvents _comboBox42 As System.Windows.Forms.ComboBox
     Friend WithEvents _label10 As System.Windows.Forms.Label
-    Friend WithEvents _textBox5 As System.Windows.Forms.TextBox
-    Friend WithEvents _comboBox2 As System.Windows.Forms.ComboBox
+    Friend WithEvents TextBox5 As System.Windows.Forms.TextBox
+    Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
     Friend WithEvents _label7 As System.Windows.Forms.Label
     Friend WithEvents _label8 As System.Windows.Forms.Label
     Friend WithEvents _label6 As System.Windows.Forms.Label
@@ -30,27 +30,7 @@ Partial Friend Class MainForm
     Friend WithEvents _checkBox3 As System.Windows.Forms.CheckBox
     Friend WithEvents _textBox2 As System.Windows.Forms.TextBox
     Friend WithEvents _label5 As System.Windows.Forms.Label
-    Friend WithEvents _textBox1 As System.Windows.Forms.TextBox
-    Friend WithEvents _comboBox1 As System.Windows.Forms.ComboBox
-    Friend WithEvents _label4 As System.Windows.Forms.Label
-    Friend WithEvents _label3 As System.Windows.Forms.Label
-    Friend WithEvents _label1 As System.Windows.Forms.Label
-    Friend WithEvents _splitter1 As System.Windows.Forms.Splitter
-    Friend WithEvents _panel2 As System.Windows.Forms.Panel
-    Friend WithEvents _groupBox1 As System.Windows.Forms.GroupBox
-    Friend WithEvents _linkLabel2 As System.Windows.Forms.LinkLabel
-    Friend WithEvents _linkLabel1 As System.Windows.Forms.LinkLabel
-    Friend WithEvents _label2 As System.Windows.Forms.Label
-    Friend WithEvents _splitter2 As System.Windows.Forms.Splitter
-    Friend WithEvents _textBox8 As Widgets3.PromptTextBox
-    Friend WithEvents _label12 As System.Windows.Forms.Label
-    Friend WithEvents _textBox7 As Widgets3.PromptTextBox
-    Friend WithEvents _label11 As System.Windows.Forms.Label
-    Friend WithEvents _textBox6 As Widgets3.PromptTextBox
-    Friend WithEvents _label9 As System.Windows.Forms.Label
-    Friend WithEvents _mtSplitter As SplitterControls.ThreeDSplitter
-    Friend WithEvents _panel4 As System.Windows.Forms.Panel
-    Friend WithEvents _dataGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
 
     Private _nameList As Object
     Private _isPending As Boolean
@@ -74,6 +54,9 @@ Partial Friend Class MainForm
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        BindFormClosing(Me, New FormClosingEventHandler(AddressOf HandleFormClosing))
+        BindLoad(Me, New EventHandler(AddressOf HandleFormLoad))
+        BindKeyDown(Me, New KeyEventHandler(AddressOf HandleKeyDown))
     End Sub
 
     ''' <summary>
