@@ -72,7 +72,7 @@ Friend Class ConnectionSetupForm
         End Try
         ' The new values must be applied before the worker starts, or TryOpen would test the old
         ' connection.
-        CType(LocalStorage.PrimaryBuffer, DatabaseConnector).SqlLink.ConfigureConnection(Trim(TextBox1.Text), Trim(TextBox2.Text), Trim(TextBox3.Text), Trim(TextBox4.Text), Trim(TextBox5.Text))
+        CType(LocalStorage.PrimaryBuffer, DatabaseConnector).SqlLink.ConfigureConnection(Trim(TextBox1.Text), Trim(TextBox2.Text), Trim(TextBox5.Text), Trim(TextBox3.Text), Trim(TextBox4.Text))
         BackgroundWorker1.WorkerReportsProgress = True
         BackgroundWorker1.WorkerSupportsCancellation = True
         ' A click while a test is still running starts no second test.
@@ -86,7 +86,7 @@ Friend Class ConnectionSetupForm
             Return
         End If
         ' Saves without testing the connection.
-        CType(LocalStorage.PrimaryBuffer, DatabaseConnector).SqlLink.ConfigureConnection(Trim(TextBox1.Text), Trim(TextBox2.Text), Trim(TextBox3.Text), Trim(TextBox4.Text), Trim(TextBox5.Text))
+        CType(LocalStorage.PrimaryBuffer, DatabaseConnector).SqlLink.ConfigureConnection(Trim(TextBox1.Text), Trim(TextBox2.Text), Trim(TextBox5.Text), Trim(TextBox3.Text), Trim(TextBox4.Text))
         SaveSettings()
         Dim savedDialog As New DraggableForm(ResourceStrings.GetString(17684), ResourceStrings.GetString(3560))
         savedDialog.ShowDialog()

@@ -40,12 +40,12 @@ Namespace ImageButtonApp
 			Me.PngButton1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
 			Me.PngButton1.BackColor = System.Drawing.Color.Transparent
 			Me.PngButton1.BackgroundImage = Resources.ResourceLoader.ResourceBitmap08()
-			Me.PngButton1.ActiveImage(Resources.ResourceLoader.ResourceBitmap10())
-			Me.PngButton1.Caption("")
-			Me.PngButton1.HoverImage(Resources.ResourceLoader.ResourceBitmap09())
-			Me.PngButton1.Alpha(255)
-			Me.PngButton1.TintColor(System.Drawing.Color.White)
-			Me.PngButton1.NormalImage(Resources.ResourceLoader.ResourceBitmap08())
+			Me.PngButton1.ActiveImage = Resources.ResourceLoader.ResourceBitmap10()
+			Me.PngButton1.Caption = ""
+			Me.PngButton1.HoverImage = Resources.ResourceLoader.ResourceBitmap09()
+			Me.PngButton1.Alpha = 255
+			Me.PngButton1.TintColor = System.Drawing.Color.White
+			Me.PngButton1.NormalImage = Resources.ResourceLoader.ResourceBitmap08()
 			Me.PngButton1.Location = New System.Drawing.Point(295, 0)
 			Me.PngButton1.Name = Resources2.ResourceStrings.GetString(13736)
 			Me.PngButton1.Size = New System.Drawing.Size(43, 24)

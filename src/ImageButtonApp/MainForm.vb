@@ -17,8 +17,11 @@ Namespace ImageButtonApp
 		Private Sub DragWindow()
 			' The panel holds mouse capture after the button press, so it is released before the
 			' window is asked to take over the drag.
-			ReleaseCapture()
-			SendMessage(Me.Handle, 161, 2, 0)
+			Try
+				ReleaseCapture()
+				SendMessage(Me.Handle, 161, 2, 0)
+			Catch ex As Exception
+			End Try
 		End Sub
 
 		Private Sub MainForm_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles MyBase.Paint

@@ -3,6 +3,16 @@ Imports System.Drawing.Drawing2D
 Namespace App.Dialogs
     Partial Class DraggableForm
 
+        Public Sub New()
+            InitializeComponent()
+        End Sub
+
+        Public Sub New(ByVal text As String, ByVal caption As String)
+            Me.New()
+            Me.Label1.Text = text
+            Me.Text = caption
+        End Sub
+
         <System.Runtime.InteropServices.DllImport("user32.dll", EntryPoint:="ReleaseCapture")> _
         Public Shared Function ReleaseCapture() As Boolean
         End Function
@@ -24,10 +34,13 @@ Namespace App.Dialogs
         Private Sub StartWindowDrag()
             ' The panel holds mouse capture after MouseDown, and it must be released first or the
             ' window manager never receives the drag.
-            ReleaseCapture()
-            ' Sends WM_NCLBUTTONDOWN with HTCAPTION, so Windows treats the press as a click on a
-            ' caption bar and runs its own move loop until the button is released.
-            SendMessage(Me.Handle, &HA1, 2, 0)
+            Try
+                ReleaseCapture()
+                ' Sends WM_NCLBUTTONDOWN with HTCAPTION, so Windows treats the press as a click on a
+                ' caption bar and runs its own move loop until the button is released.
+                SendMessage(Me.Handle, &HA1, 2, 0)
+            Catch ex As Exception
+            End Try
         End Sub
 
         Private Sub CommandLink1_Click(sender As Object, e As EventArgs) Handles CommandLink1.Click

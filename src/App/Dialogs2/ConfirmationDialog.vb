@@ -4,6 +4,16 @@ Partial Friend Class ConfirmationDialog
     Public Declare Function ReleaseCapture Lib "user32.dll" () As Boolean
     Public Declare Function SendMessage Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
 
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    Public Sub New(ByVal text As String, ByVal caption As String)
+        Me.New()
+        Me.Label1.Text = text
+        Me.Text = caption
+    End Sub
+
     Private Sub ConfirmationDialog_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Any close that isn't confirm (the decline button, Alt+F4, or a result the caller set)
         ' reaches the caller as No, so callers only test for OK.
@@ -20,11 +30,14 @@ Partial Friend Class ConfirmationDialog
     End Sub
 
     Private Sub DragWindow()
-        ReleaseCapture()
-        ' Release the mouse capture the panel took on mouse down, then send WM_NCLBUTTONDOWN with
-        ' HTCAPTION (2) so Windows runs its own move loop. This lets the borderless window be
-        ' dragged by the strip.
-        SendMessage(Me.Handle, &HA1, 2, 0)
+        Try
+            ReleaseCapture()
+            ' Release the mouse capture the panel took on mouse down, then send WM_NCLBUTTONDOWN with
+            ' HTCAPTION (2) so Windows runs its own move loop. This lets the borderless window be
+            ' dragged by the strip.
+            SendMessage(Me.Handle, &HA1, 2, 0)
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Sub Label1_DoubleClick(sender As Object, e As EventArgs)

@@ -1,4 +1,5 @@
 Imports App.Dialogs
+Imports MessageDialog = App.Dialogs.DraggableForm
 
 Namespace App.Export
 Friend Class DataExporter
