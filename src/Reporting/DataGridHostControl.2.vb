@@ -99,11 +99,12 @@ Partial Friend Class DataGridHostControl
 #End Region
 
 
-    Private Sub OnLoadDataWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub OnLoadDataWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles MainWorker.DoWork
         Me._errorCount = ConvertLongToInt(GetStoredLongValue(Me))
-        Me.Invoke(New EventHandler(AddressOf OnDataSourceChanged), New Object() {QueryPage(CStr(_rootItem), CStr(_displayColumns), CStr(_keyField), _pageMode, _currentPage2, Me._errorCount, _processedCount, _currentPage, CStr(_orderBy))})
+        ' Mono's Invoke hands the array to the delegate as its parameters, so both are given.
+        Me.Invoke(New EventHandler(AddressOf OnDataSourceChanged), New Object() {QueryPage(CStr(_rootItem), CStr(_displayColumns), CStr(_keyField), _pageMode, _currentPage2, Me._errorCount, _processedCount, _currentPage, CStr(_orderBy)), EventArgs.Empty})
     End Sub
-    Private Sub OnLoadDataCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub OnLoadDataCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles MainWorker.RunWorkerCompleted
         Dim pageText As String = _currentPage2.ToString
         Dim pageCountText As String = _processedCount.ToString
 
@@ -144,7 +145,7 @@ Partial Friend Class DataGridHostControl
             End If
         End If
 
-        Dim callback As ActionCallback = DirectCast(_currentRecord, ActionCallback)
+        Dim callback As ActionCallback = DirectCast(PageChangedEvent, ActionCallback)
         Dim hasCallback As Boolean = callback IsNot Nothing
         If hasCallback Then
             InvokeCallback(callback)
@@ -161,7 +162,7 @@ Partial Friend Class DataGridHostControl
     End Sub
 
 
-    Private Sub OnRowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs)
+    Private Sub OnRowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles DataGrid.RowsAdded
         If _autoNumbering Then
             Dim i As Integer
             Dim j As Integer
@@ -172,7 +173,7 @@ Partial Friend Class DataGridHostControl
         End If
     End Sub
 
-    Private Sub OnRowsRemoved(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs)
+    Private Sub OnRowsRemoved(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs) Handles DataGrid.RowsRemoved
         If _autoNumbering Then
             Dim i As Integer
             Dim j As Integer
@@ -231,6 +232,8 @@ Partial Friend Class DataGridHostControl
         End If
 
         connection = DirectCast(_connection, MySql.Data.MySqlClient.MySqlConnection)
+        ' Each load closes the connection when it completes; the pager's later pages reopen it.
+        If connection.State <> ConnectionState.Open Then connection.Open()
         fromClause = String.Format(Resources2.ResourceStrings.GetString(26060), tableExpression)
 
         countCommand = New MySql.Data.MySqlClient.MySqlCommand(String.Format(Resources2.ResourceStrings.GetString(26096), fromClause, whereClause), connection)
@@ -266,7 +269,7 @@ Partial Friend Class DataGridHostControl
 
     End Function
 
-    Private Sub PaintGradientBackground(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub PaintGradientBackground(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles ContentPanel.Paint
 
         Dim g As Graphics = e.Graphics
         Dim pen As New Pen(_borderColor, 1)

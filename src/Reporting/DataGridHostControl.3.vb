@@ -37,15 +37,15 @@ Namespace Reporting
             Return result.Substring(1)
         End Function
 
-        Private Sub HandleMouseClick(ByVal sender As Object, ByVal e As MouseEventArgs)
+        Private Sub HandleMouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles DataGrid.MouseClick
             RaiseEvent StatusChanged(sender, e)
         End Sub
 
-        Private Sub HandleMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+        Private Sub HandleMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles DataGrid.MouseDown
             RaiseEvent RefreshRequested(sender, e)
         End Sub
 
-        Private Sub HandleMouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
+        Private Sub HandleMouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles DataGrid.MouseUp
             RaiseEvent SelectionChanged(sender, e)
         End Sub
 
@@ -128,7 +128,7 @@ Namespace Reporting
             SetTimerEnabled(GetCompanionObject(Me), True)
         End Sub
 
-        Private Sub OnLayoutChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub OnLayoutChanged(ByVal sender As Object, ByVal e As EventArgs) Handles LoadButton.Click
             Dim notBusy As Boolean
             ' Next page. There is no upper bound here, and the counter moves even when the worker
             ' is busy and no reload starts.
@@ -144,7 +144,7 @@ Namespace Reporting
             End If
         End Sub
 
-        Private Sub OnResizeStep(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub OnResizeStep(ByVal sender As Object, ByVal e As EventArgs) Handles ClearButton.Click
             Dim notBusy As Boolean
             ' Previous page. There is no lower bound here, unlike the jump-back handler.
             _currentPage2 = _currentPage2 - 1
@@ -159,7 +159,7 @@ Namespace Reporting
             End If
         End Sub
 
-        Private Sub OnDataBound(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub OnDataBound(ByVal sender As Object, ByVal e As EventArgs) Handles RefreshButton.Click
             Dim notBusy As Boolean
             _currentPage2 = 1
             SetWorkerReportsProgress(GetInternalState(Me), True)
@@ -173,7 +173,7 @@ Namespace Reporting
             End If
         End Sub
 
-        Private Sub OnSizeChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub OnSizeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CancelButton.Click
             Dim notBusy As Boolean
             ' Last page. _processedCount is used as the final page number here and as the upper
             ' bound when jumping forward.
@@ -189,7 +189,7 @@ Namespace Reporting
             End If
         End Sub
 
-        Private Sub OnPageResize(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub OnPageResize(ByVal sender As Object, ByVal e As EventArgs) Handles ExportButton.Click
             Dim notBusy As Boolean
             ' Jump back three, never below 1: page 7 goes to 4, and page 2 goes to 1.
             _currentPage2 = CInt(IIf(_currentPage2 - 3 >= 1, _currentPage2 - 3, 1))
@@ -204,7 +204,7 @@ Namespace Reporting
             End If
         End Sub
 
-        Private Sub OnScrollStep(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub OnScrollStep(ByVal sender As Object, ByVal e As EventArgs) Handles SaveButton.Click
             Dim notBusy As Boolean
             ' Jump forward three, capped at _processedCount: page 8 of 10 goes to 10. Right after
             ' a reset _processedCount is 0, so this sets the page to 0.
@@ -220,7 +220,7 @@ Namespace Reporting
             End If
         End Sub
 
-        Private Sub OnToolbarClick(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub OnToolbarClick(ByVal sender As Object, ByVal e As EventArgs) Handles StatusTimer.Tick
             ' Hides the progress display and disables the timer, but does not cancel a running
             ' worker.
             SetTimerEnabled(GetCompanionObject(Me), False)
@@ -228,7 +228,7 @@ Namespace Reporting
             SetVisible(GetProgressPanel(Me), False)
         End Sub
 
-        Private Sub CenterControls(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub CenterControls(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Resize
             ' Centres the progress panel over the grid. CInt rounds halves to even, so a 101-pixel
             ' difference gives 50.
             SetControlLeft(GetProgressPanel(Me), CInt((GetControlWidth(GetDataGrid(Me)) - GetControlWidth(GetProgressPanel(Me))) / 2))
@@ -238,7 +238,7 @@ Namespace Reporting
             RefreshControl(GetContentPanel(Me))
         End Sub
 
-        Private Sub PaintBackground(ByVal sender As Object, ByVal e As PaintEventArgs)
+        Private Sub PaintBackground(ByVal sender As Object, ByVal e As PaintEventArgs) Handles ProgressPanel.Paint
             Dim g As Graphics = e.Graphics
             Dim borderPen As New Pen(_accentColor, 1.0F)
             ' Width and height are reduced by 1 because DrawRectangle covers one pixel beyond the
@@ -264,11 +264,12 @@ Namespace Reporting
 
         ''' <summary>
         ''' The query is run on this worker thread while the Invoke arguments are built; only
-        ''' OnDataTableUpdated runs on the UI thread, and Invoke blocks the worker until it returns.
+        ''' OnDataSourceChanged runs on the UI thread, and Invoke blocks the worker until it returns.
         ''' _displayColumns, the stored item and _orderBy are inserted into the SQL text verbatim.
         ''' </summary>
-        Private Sub OnWorkerDoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs)
-            Me.Invoke(New EventHandler(AddressOf OnDataTableUpdated), New Object() {QueryByKey(Me, Resources2.ResourceStrings.GetString(26520) & _displayColumns & Resources2.ResourceStrings.GetString(26538) & GetStoredItem(Me) & Resources2.ResourceStrings.GetString(13440) & _orderBy)})
+        Private Sub OnWorkerDoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs) Handles DataWorker.DoWork
+            ' Mono's Invoke hands the array to the delegate as its parameters, so both are given.
+            Me.Invoke(New EventHandler(AddressOf OnDataSourceChanged), New Object() {QueryByKey(Me, Resources2.ResourceStrings.GetString(26520) & _displayColumns & Resources2.ResourceStrings.GetString(26538) & GetStoredItem(Me) & Resources2.ResourceStrings.GetString(13440) & _orderBy), EventArgs.Empty})
         End Sub
     End Class
 End Namespace

@@ -4,13 +4,11 @@ Namespace Reporting
 Partial Friend Class DataGridHostControl
     Inherits System.Windows.Forms.UserControl
 
-    Private _currentRecord As ActionCallback
-
-    Private Sub OnLoadCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub OnLoadCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles DataWorker.RunWorkerCompleted
 
         Label7.Text = "共" & DataGridView1.RowCount.ToString()
         ' The local copy keeps the checked and invoked value the same.
-        Dim lCallback As ActionCallback = _currentRecord
+        Dim lCallback As ActionCallback = PageChangedEvent
         If lCallback IsNot Nothing Then
             lCallback.Invoke()
         End If

@@ -362,5 +362,44 @@ Partial Class DataGridHostControl
 
     End Sub
 
+    Private _components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso _components IsNot Nothing Then
+                _components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    Friend WithEvents HeaderPanel As System.Windows.Forms.Panel
+    Friend WithEvents TitleLabel As System.Windows.Forms.Label
+    Friend WithEvents ContentPanel As System.Windows.Forms.Panel
+    Friend WithEvents StatusLabel As System.Windows.Forms.Label
+    Friend WithEvents FooterPanel As System.Windows.Forms.Panel
+    Friend WithEvents RefreshButton As System.Windows.Forms.Button
+    Friend WithEvents ButtonImages As System.Windows.Forms.ImageList
+    Friend WithEvents CountLabel As System.Windows.Forms.Label
+    Friend WithEvents ExportButton As System.Windows.Forms.Button
+    Friend WithEvents ColumnLabel As System.Windows.Forms.Label
+    Friend WithEvents ClearButton As System.Windows.Forms.Button
+    Friend WithEvents SearchLabel As System.Windows.Forms.Label
+    Friend WithEvents LoadButton As System.Windows.Forms.Button
+    Friend WithEvents FileLabel As System.Windows.Forms.Label
+    Friend WithEvents SaveButton As System.Windows.Forms.Button
+    Friend WithEvents HintLabel As System.Windows.Forms.Label
+    Friend WithEvents CancelButton As System.Windows.Forms.Button
+    Friend WithEvents ButtonPanel As System.Windows.Forms.Panel
+    Friend WithEvents ProgressPanel As System.Windows.Forms.Panel
+    Friend WithEvents LoadingIndicator As ProgressControls.ProgressIndicator
+    Friend WithEvents DataGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents MainWorker As System.ComponentModel.BackgroundWorker
+    Friend WithEvents ButtonToolTip As System.Windows.Forms.ToolTip
+    Friend WithEvents StatusTimer As System.Windows.Forms.Timer
+    Friend WithEvents DataWorker As System.ComponentModel.BackgroundWorker
+
 End Class
 End Namespace

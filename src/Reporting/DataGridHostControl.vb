@@ -229,7 +229,7 @@ Partial Friend Class DataGridHostControl
     Private _autoNumbering As Boolean = False
 
 #End Region
-    Private Sub PaintBars(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub PaintBars(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles HeaderPanel.Paint
         Dim rect As Rectangle
         Dim g As Graphics
         Dim gb As LinearGradientBrush
