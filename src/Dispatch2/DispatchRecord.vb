@@ -51,6 +51,78 @@ Friend Class DispatchRecord
 
     Property WangDianDaiMa As String
 
+    Property EmployeeCode As String
+        Get
+            Return _GongHao
+        End Get
+        Set(value As String)
+            _GongHao = value
+        End Set
+    End Property
+
+    Property EmployeeName As String
+        Get
+            Return _XingMing
+        End Get
+        Set(value As String)
+            _XingMing = value
+        End Set
+    End Property
+
+    Property DispatchFee As Decimal
+        Get
+            Return _DispatchAmount
+        End Get
+        Set(value As Decimal)
+            _DispatchAmount = value
+        End Set
+    End Property
+
+    Property DispatchScript As String
+        Get
+            Return _DispatchTemplate
+        End Get
+        Set(value As String)
+            _DispatchTemplate = value
+        End Set
+    End Property
+
+    Property ContactPhone As String
+        Get
+            Return _LianXiDianHua
+        End Get
+        Set(value As String)
+            _LianXiDianHua = value
+        End Set
+    End Property
+
+    Property DispatchArea As String
+        Get
+            Return _PaiJianQuYu
+        End Get
+        Set(value As String)
+            _PaiJianQuYu = value
+        End Set
+    End Property
+
+    Property EnabledFlag As String
+        Get
+            Return _QiYong
+        End Get
+        Set(value As String)
+            _QiYong = value
+        End Set
+    End Property
+
+    Property OutletCode As String
+        Get
+            Return _WangDianDaiMa
+        End Get
+        Set(value As String)
+            _WangDianDaiMa = value
+        End Set
+    End Property
+
     ''' <summary>
     ''' Writes a fixed resource text before each property and one after the last, in declaration
     ''' order.

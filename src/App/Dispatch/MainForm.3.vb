@@ -13,10 +13,10 @@ Partial Friend Class MainForm
 
     Friend WithEvents TextBox5 As System.Windows.Forms.ComboBox
 
-    Private Sub HandleSaveRequest(sender As Object, e As EventArgs)
+    Private Sub HandleSaveRequest(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim notBusy As Boolean
-        CType(TextBox8, CachingComboBox).ItemSource.Add(New ImageHolder(ResourceStrings.zuo(55814)))
-        CType(TextBox8, CachingComboBox).ItemSource.Add(New ImageHolder(ResourceStrings.zuo(61156)))
+        CType(TextBox8, CachingComboBox).ItemSource.Add2(New ImageHolder(ResourceStrings.zuo(55814)))
+        CType(TextBox8, CachingComboBox).ItemSource.Add2(New ImageHolder(ResourceStrings.zuo(61156)))
         ' The first added item is the default choice.
         TextBox8.Text = ResourceStrings.zuo(55814)
         BackgroundWorker1.WorkerReportsProgress = True
@@ -27,24 +27,24 @@ Partial Friend Class MainForm
         If notBusy Then
             BackgroundWorker1.RunWorkerAsync()
         End If
-        ExecuteRefresh()
+        DisableEditors()
     End Sub
 
-    Private Sub OnWorkerDoWork(sender As Object, e As DoWorkEventArgs)
+    Private Sub OnWorkerDoWork(sender As Object, e As DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Dim connector As DatabaseConnector
         Dim isValid As Boolean
         connector = New DatabaseConnector(cw.ln.LoadMode.Remote)
-        connector.MySqlLink.ApplyOption(_pendingValue)
-        isValid = connector.IsEntryValid()
+        connector.MySqlLink.ApplySettings(_pendingValue)
+        isValid = connector.TryOpen()
         If isValid Then
             ' DoWork runs off the UI thread, so the loaded entry is handed to the form through
-            ' Invoke.
-            Me.Invoke(New EventHandler(AddressOf OnEntryLoaded), New Object() {connector.GetCurrentEntry()})
+            ' Invoke, with both handler arguments (Mono passes only the ones given).
+            Me.Invoke(New EventHandler(AddressOf OnTableChanged), New Object() {DataAccess6.QueryHelper.BuildColumnTable(connector.GetMySqlConnection()), EventArgs.Empty})
         End If
-        connector.HasChanges()
+        connector.IsOpen()
     End Sub
 
-    Private Sub OnWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs)
+    Private Sub OnWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         Dim rowHeight, headerHeight, lastIndex, i As Integer
         Try
             headerHeight = DataGridView1.ColumnHeadersHeight
@@ -150,29 +150,29 @@ Partial Friend Class MainForm
         TextBox9.Text = item.OutletCode
     End Sub
 
-    Private Sub OnFilterChanged(sender As Object, e As EventArgs)
+    Private Sub OnFilterChanged(sender As Object, e As EventArgs) Handles ToolStripButton1.Click
         _isBusy = True
-        ResetForm()
+        EnableEditors()
         ToolStripButton1.Enabled = False
         ToolStripButton2.Enabled = False
         ToolStripButton3.Enabled = False
         ToolStripButton4.Enabled = True
         ToolStripButton5.Enabled = True
-        LoadRecord(New DispatchRecord())
+        ApplyToControls(New DispatchRecord())
     End Sub
 
-    Private Sub OnSelectionChanged(sender As Object, e As EventArgs)
+    Private Sub OnSelectionChanged(sender As Object, e As EventArgs) Handles ToolStripButton2.Click
         Dim item As DispatchRecord
         Dim hasCode As Boolean
         item = New DispatchRecord()
-        item = CType(BuildRecord(), DispatchRecord)
+        item = CType(ReadFromControls(), DispatchRecord)
         ' Without an employee code nothing is selected, so buttons and fields stay as they are.
         hasCode = item.EmployeeCode <> ""
         If Not hasCode Then
             Return
         End If
         _isBusy = False
-        ResetForm()
+        EnableEditors()
         ToolStripButton1.Enabled = False
         ToolStripButton2.Enabled = False
         ToolStripButton3.Enabled = False
@@ -180,28 +180,27 @@ Partial Friend Class MainForm
         ToolStripButton5.Enabled = True
     End Sub
 
-    Private Sub OnExportClick(sender As Object, e As EventArgs)
+    Private Sub OnExportClick(sender As Object, e As EventArgs) Handles ToolStripButton3.Click
         Dim item As DispatchRecord
         Dim connector As DatabaseConnector
         Dim confirm As ConfirmationDialog
         Dim doneDialog, failDialog As DraggableForm
         Dim isOk, matches As Boolean
         item = New DispatchRecord()
-        item = CType(BuildRecord(), DispatchRecord)
+        item = CType(ReadFromControls(), DispatchRecord)
         isOk = item.EmployeeCode <> ""
         If Not isOk Then
             Return
         End If
         connector = New DatabaseConnector(cw.ln.LoadMode.Remote)
-        connector.MySqlLink.ApplyOption(_pendingValue)
-        isOk = connector.IsEntryValid()
+        connector.MySqlLink.ApplySettings(_pendingValue)
+        isOk = connector.TryOpen()
         If isOk Then
             confirm = New ConfirmationDialog(CStr(ResourceStrings.zuo(61186) & item.EmployeeCode), ResourceStrings.zuo(11628))
             isOk = confirm.ShowDialog() = DialogResult.OK
             If isOk Then
-                ' The delete goes ahead only when the selected code equals the connector's current
-                ' entry. Otherwise the failure dialog is shown.
-                matches = Object.Equals(item.EmployeeCode, connector.GetCurrentEntry())
+                ' The failure dialog is shown when no row with this code was deleted.
+                matches = DataAccess6.QueryHelper.ExecuteCommandText(item.EmployeeCode, connector.GetMySqlConnection())
                 If matches Then
                     BackgroundWorker1.WorkerReportsProgress = True
                     BackgroundWorker1.WorkerSupportsCancellation = True
@@ -213,7 +212,7 @@ Partial Friend Class MainForm
                     End If
                     ' This is cleared so a later reset does not reload the removed record.
                     _currentItem = New DispatchRecord()
-                    LoadRecord(New DispatchRecord())
+                    ApplyToControls(New DispatchRecord())
                     doneDialog = New DraggableForm(ResourceStrings.zuo(11640), ResourceStrings.zuo(3560))
                     doneDialog.ShowDialog()
                 Else
@@ -224,11 +223,11 @@ Partial Friend Class MainForm
         End If
         ' This is reached on every path once the connector exists, including an invalid entry or a
         ' cancelled confirmation.
-        connector.HasChanges()
+        connector.IsOpen()
     End Sub
 
-    Private Sub OnResetClick(sender As Object, e As EventArgs)
-        ExecuteRefresh()
+    Private Sub OnResetClick(sender As Object, e As EventArgs) Handles ToolStripButton4.Click
+        DisableEditors()
         ToolStripButton1.Enabled = True
         ToolStripButton2.Enabled = True
         ToolStripButton3.Enabled = True
@@ -236,7 +235,7 @@ Partial Friend Class MainForm
         ToolStripButton5.Enabled = False
         ' This reloads the record kept in _currentItem and sets the buttons opposite to the
         ' selection state.
-        LoadRecord(_currentItem)
+        ApplyToControls(_currentItem)
     End Sub
 
 End Class

@@ -11,36 +11,35 @@ Namespace App.Dispatch
         ''' at compile time.
         ''' </summary>
         Private _resource As Object
-        Friend WithEvents _mainToolStrip As System.Windows.Forms.ToolStrip
-        Friend WithEvents _firstButton As System.Windows.Forms.ToolStripButton
-        Friend WithEvents _firstSeparator As System.Windows.Forms.ToolStripSeparator
-        Friend WithEvents _secondButton As System.Windows.Forms.ToolStripButton
-        Friend WithEvents _secondSeparator As System.Windows.Forms.ToolStripSeparator
-        Friend WithEvents _thirdButton As System.Windows.Forms.ToolStripButton
-        Friend WithEvents _thirdSeparator As System.Windows.Forms.ToolStripSeparator
-        Friend WithEvents _fourthButton As System.Windows.Forms.ToolStripButton
-        Friend WithEvents _fourthSeparator As System.Windows.Forms.ToolStripSeparator
-        Friend WithEvents _fifthButton As System.Windows.Forms.ToolStripButton
-        Friend WithEvents _dataGrid As System.Windows.Forms.DataGridView
-        Friend WithEvents _leftPanel As System.Windows.Forms.Panel
-        Friend WithEvents _rightPanel As System.Windows.Forms.Panel
-        Friend WithEvents _titleLabel As System.Windows.Forms.Label
-        Friend WithEvents _titleBox As System.Windows.Forms.TextBox
-        Friend WithEvents _codeLabel As System.Windows.Forms.Label
-        Friend WithEvents _codeBox As System.Windows.Forms.TextBox
-        Friend WithEvents _dateLabel As System.Windows.Forms.Label
-        Friend WithEvents _dateBox As System.Windows.Forms.TextBox
-        Friend WithEvents _amountLabel As System.Windows.Forms.Label
-        Friend WithEvents _noteLabel As System.Windows.Forms.Label
-        Friend WithEvents _noteBox As System.Windows.Forms.TextBox
-        Friend WithEvents _statusLabel As System.Windows.Forms.Label
-        Friend WithEvents _statusBox As System.Windows.Forms.TextBox
-        Friend WithEvents _ownerLabel As System.Windows.Forms.Label
-        Friend WithEvents _ownerDetailLabel As System.Windows.Forms.Label
-        Friend WithEvents _loadWorker As System.ComponentModel.BackgroundWorker
-        Friend WithEvents _categoryCombo As System.Windows.Forms.ComboBox
-        Friend WithEvents _searchBox As Global.Controls.CachingComboBox
-        Friend WithEvents _pageSelector As System.Windows.Forms.ComboBox
+        Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+        Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
+        Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+        Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
+        Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+        Friend WithEvents ToolStripButton3 As System.Windows.Forms.ToolStripButton
+        Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+        Friend WithEvents ToolStripButton4 As System.Windows.Forms.ToolStripButton
+        Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+        Friend WithEvents ToolStripButton5 As System.Windows.Forms.ToolStripButton
+        Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
+        Friend WithEvents Panel1 As System.Windows.Forms.Panel
+        Friend WithEvents Panel2 As System.Windows.Forms.Panel
+        Friend WithEvents Label2 As System.Windows.Forms.Label
+        Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
+        Friend WithEvents Label3 As System.Windows.Forms.Label
+        Friend WithEvents TextBox3 As System.Windows.Forms.TextBox
+        Friend WithEvents Label4 As System.Windows.Forms.Label
+        Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
+        Friend WithEvents Label5 As System.Windows.Forms.Label
+        Friend WithEvents Label6 As System.Windows.Forms.Label
+        Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
+        Friend WithEvents Label7 As System.Windows.Forms.Label
+        Friend WithEvents TextBox7 As System.Windows.Forms.TextBox
+        Friend WithEvents Label8 As System.Windows.Forms.Label
+        Friend WithEvents Label9 As System.Windows.Forms.Label
+        Friend WithEvents BackgroundWorker1 As System.ComponentModel.BackgroundWorker
+        Friend WithEvents TextBox8 As Global.Controls.CachingComboBox
+        Friend WithEvents TextBox9 As System.Windows.Forms.ComboBox
         ''' <summary>
         ''' Field initializers run before the constructor body, so this record and _pendingValue
         ''' already exist when InitializeComponent builds the controls.
