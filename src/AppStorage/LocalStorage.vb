@@ -450,6 +450,23 @@ Module LocalStorage
 
     End Sub
 
+    '----------------------------------------------------
+    '功能：加密、解密设置值（App.Crypto.PasswordCipher 的十六进制密文）
+    '参数：value，要处理的值；key，密钥
+    Public Function Encrypt(ByVal value As Object, ByVal key As Object) As String
+        Return New App.Crypto.PasswordCipher(CStr(key)).EncryptToHex(CStr(value), CStr(key))
+    End Function
+
+    Public Function Decrypt(ByVal value As Object, ByVal key As Object) As String
+        ' An empty setting has no cipher text to decrypt.
+        If CStr(value) = "" Then Return ""
+        Return New App.Crypto.PasswordCipher(CStr(key)).DecryptFromHex(CStr(value), CStr(key))
+    End Function
+
+    Public Function fga(ByVal value As Object, ByVal key As Object) As String
+        Return Decrypt(value, key)
+    End Function
+
 #End Region
 
 End Module

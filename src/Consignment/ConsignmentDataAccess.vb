@@ -108,19 +108,18 @@ Namespace Consignment
                 cmd.Parameters.AddRange(params)
             End If
             With CType(record, WaybillRecord)
-                params(0).Value = .SerialNumber
-                params(1).Value = .BillNumber
-                params(2).Value = .DropOffDate
-                params(3).Value = .ZhongLiang
-                params(4).Value = .DaiShouJinE
-                params(5).Value = .CashOnArrivalAmount
-                params(6).Value = .ShangYiWangDianDaiMa
-                params(7).Value = .ShangYiWangDianMingCheng
-                params(8).Value = .CaoZuoWangDianDaiMa
-                params(9).Value = .CaoZuoWangDianMingCheng
-                params(10).Value = .CaoZuoYuanGongHao
-                params(11).Value = .CaoZuoYuanXingMing
-                params(12).Value = .CaoZuoDianNaoIP
+                params(0).Value = .BillNumber
+                params(1).Value = .DropOffDate
+                params(2).Value = .ZhongLiang
+                params(3).Value = .DaiShouJinE
+                params(4).Value = .CashOnArrivalAmount
+                params(5).Value = .ShangYiWangDianDaiMa
+                params(6).Value = .ShangYiWangDianMingCheng
+                params(7).Value = .CaoZuoWangDianDaiMa
+                params(8).Value = .CaoZuoWangDianMingCheng
+                params(9).Value = .CaoZuoYuanGongHao
+                params(10).Value = .CaoZuoYuanXingMing
+                params(11).Value = .CaoZuoDianNaoIP
             End With
             If cmd.ExecuteNonQuery() > 0 Then
                 Return True
@@ -150,19 +149,18 @@ Namespace Consignment
                 cmd.Parameters.AddRange(params)
             End If
             With CType(record, WaybillRecord)
-                params(0).Value = .SerialNumber
-                params(1).Value = .BillNumber
-                params(2).Value = .DropOffDate
-                params(3).Value = .ZhongLiang
-                params(4).Value = .DaiShouJinE
-                params(5).Value = .CashOnArrivalAmount
-                params(6).Value = .ShangYiWangDianDaiMa
-                params(7).Value = .ShangYiWangDianMingCheng
-                params(8).Value = .CaoZuoWangDianDaiMa
-                params(9).Value = .CaoZuoWangDianMingCheng
-                params(10).Value = .CaoZuoYuanGongHao
-                params(11).Value = .CaoZuoYuanXingMing
-                params(12).Value = .CaoZuoDianNaoIP
+                params(0).Value = .BillNumber
+                params(1).Value = .DropOffDate
+                params(2).Value = .ZhongLiang
+                params(3).Value = .DaiShouJinE
+                params(4).Value = .CashOnArrivalAmount
+                params(5).Value = .ShangYiWangDianDaiMa
+                params(6).Value = .ShangYiWangDianMingCheng
+                params(7).Value = .CaoZuoWangDianDaiMa
+                params(8).Value = .CaoZuoWangDianMingCheng
+                params(9).Value = .CaoZuoYuanGongHao
+                params(10).Value = .CaoZuoYuanXingMing
+                params(11).Value = .CaoZuoDianNaoIP
             End With
             If cmd.ExecuteNonQuery() > 0 Then
                 Return True

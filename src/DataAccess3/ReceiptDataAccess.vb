@@ -128,25 +128,24 @@ Friend Class ReceiptDataAccess
             Adp.Parameters.AddRange(Params)
         End If
 
-        Params(0).Value = Receipt.SerialNumber
-        Params(1).Value = Receipt.OrderNumber
-        Params(2).Value = Receipt.QianShouRiQi
-        Params(3).Value = Receipt.QianShouZhuangTai
-        Params(4).Value = Receipt.QianShouRen
-        Params(5).Value = Receipt.ZhongLiang
-        Params(6).Value = Receipt.DaiShouJinE
-        Params(7).Value = Receipt.DestinationPaymentAmount
-        Params(8).Value = Receipt.DispatchFee
-        Params(9).Value = Receipt.ShangYiWangDianDaiMa
-        Params(10).Value = Receipt.ShangYiWangDianMingCheng
-        Params(11).Value = Receipt.CaoZuoWangDianDaiMa
-        Params(12).Value = Receipt.CaoZuoWangDianMingCheng
-        Params(13).Value = Receipt.YeWuYuanGongHao
-        Params(14).Value = Receipt.YeWuYuanXingMing
-        Params(15).Value = Receipt.YeWuYuanDianHua
-        Params(16).Value = Receipt.CaoZuoYuanGongHao
-        Params(17).Value = Receipt.CaoZuoYuanXingMing
-        Params(18).Value = Receipt.CaoZuoDianNaoIP
+        Params(0).Value = Receipt.OrderNumber
+        Params(1).Value = Receipt.QianShouRiQi
+        Params(2).Value = Receipt.QianShouZhuangTai
+        Params(3).Value = Receipt.QianShouRen
+        Params(4).Value = Receipt.ZhongLiang
+        Params(5).Value = Receipt.DaiShouJinE
+        Params(6).Value = Receipt.DestinationPaymentAmount
+        Params(7).Value = Receipt.DispatchFee
+        Params(8).Value = Receipt.ShangYiWangDianDaiMa
+        Params(9).Value = Receipt.ShangYiWangDianMingCheng
+        Params(10).Value = Receipt.CaoZuoWangDianDaiMa
+        Params(11).Value = Receipt.CaoZuoWangDianMingCheng
+        Params(12).Value = Receipt.YeWuYuanGongHao
+        Params(13).Value = Receipt.YeWuYuanXingMing
+        Params(14).Value = Receipt.YeWuYuanDianHua
+        Params(15).Value = Receipt.CaoZuoYuanGongHao
+        Params(16).Value = Receipt.CaoZuoYuanXingMing
+        Params(17).Value = Receipt.CaoZuoDianNaoIP
 
         If Adp.ExecuteNonQuery > 0 Then
             Return True
@@ -171,25 +170,24 @@ Friend Class ReceiptDataAccess
             Adp.Parameters.AddRange(Params)
         End If
 
-        Params(0).Value = Receipt.SerialNumber
-        Params(1).Value = Receipt.OrderNumber
-        Params(2).Value = Receipt.QianShouRiQi
-        Params(3).Value = Receipt.QianShouZhuangTai
-        Params(4).Value = Receipt.QianShouRen
-        Params(5).Value = Receipt.ZhongLiang
-        Params(6).Value = Receipt.DaiShouJinE
-        Params(7).Value = Receipt.DestinationPaymentAmount
-        Params(8).Value = Receipt.DispatchFee
-        Params(9).Value = Receipt.ShangYiWangDianDaiMa
-        Params(10).Value = Receipt.ShangYiWangDianMingCheng
-        Params(11).Value = Receipt.CaoZuoWangDianDaiMa
-        Params(12).Value = Receipt.CaoZuoWangDianMingCheng
-        Params(13).Value = Receipt.YeWuYuanGongHao
-        Params(14).Value = Receipt.YeWuYuanXingMing
-        Params(15).Value = Receipt.YeWuYuanDianHua
-        Params(16).Value = Receipt.CaoZuoYuanGongHao
-        Params(17).Value = Receipt.CaoZuoYuanXingMing
-        Params(18).Value = Receipt.CaoZuoDianNaoIP
+        Params(0).Value = Receipt.OrderNumber
+        Params(1).Value = Receipt.QianShouRiQi
+        Params(2).Value = Receipt.QianShouZhuangTai
+        Params(3).Value = Receipt.QianShouRen
+        Params(4).Value = Receipt.ZhongLiang
+        Params(5).Value = Receipt.DaiShouJinE
+        Params(6).Value = Receipt.DestinationPaymentAmount
+        Params(7).Value = Receipt.DispatchFee
+        Params(8).Value = Receipt.ShangYiWangDianDaiMa
+        Params(9).Value = Receipt.ShangYiWangDianMingCheng
+        Params(10).Value = Receipt.CaoZuoWangDianDaiMa
+        Params(11).Value = Receipt.CaoZuoWangDianMingCheng
+        Params(12).Value = Receipt.YeWuYuanGongHao
+        Params(13).Value = Receipt.YeWuYuanXingMing
+        Params(14).Value = Receipt.YeWuYuanDianHua
+        Params(15).Value = Receipt.CaoZuoYuanGongHao
+        Params(16).Value = Receipt.CaoZuoYuanXingMing
+        Params(17).Value = Receipt.CaoZuoDianNaoIP
 
         If Adp.ExecuteNonQuery > 0 Then
             Return True

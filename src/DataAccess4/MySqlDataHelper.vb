@@ -144,19 +144,18 @@ Namespace DataAccess4
                 ' references to these objects, so the later assignments still reach the query.
                 cmd.Parameters.AddRange(parameters)
             End If
-            parameters(0).Value = item.SerialNumber
-            parameters(1).Value = item.BillNumber
-            parameters(2).Value = item.DropOffDate
-            parameters(3).Value = item.ZhongLiang
-            parameters(4).Value = item.DaiShouJinE
-            parameters(5).Value = item.CashOnArrivalAmount
-            parameters(6).Value = item.ShangYiWangDianDaiMa
-            parameters(7).Value = item.ShangYiWangDianMingCheng
-            parameters(8).Value = item.CaoZuoWangDianDaiMa
-            parameters(9).Value = item.CaoZuoWangDianMingCheng
-            parameters(10).Value = item.CaoZuoYuanGongHao
-            parameters(11).Value = item.CaoZuoYuanXingMing
-            parameters(12).Value = item.CaoZuoDianNaoIP
+            parameters(0).Value = item.BillNumber
+            parameters(1).Value = item.DropOffDate
+            parameters(2).Value = item.ZhongLiang
+            parameters(3).Value = item.DaiShouJinE
+            parameters(4).Value = item.CashOnArrivalAmount
+            parameters(5).Value = item.ShangYiWangDianDaiMa
+            parameters(6).Value = item.ShangYiWangDianMingCheng
+            parameters(7).Value = item.CaoZuoWangDianDaiMa
+            parameters(8).Value = item.CaoZuoWangDianMingCheng
+            parameters(9).Value = item.CaoZuoYuanGongHao
+            parameters(10).Value = item.CaoZuoYuanXingMing
+            parameters(11).Value = item.CaoZuoDianNaoIP
             If cmd.ExecuteNonQuery > 0 Then
                 Return True
             Else
@@ -190,19 +189,18 @@ Namespace DataAccess4
             If parameters IsNot Nothing Then
                 cmd.Parameters.AddRange(parameters)
             End If
-            parameters(0).Value = item.SerialNumber
-            parameters(1).Value = item.BillNumber
-            parameters(2).Value = item.DropOffDate
-            parameters(3).Value = item.ZhongLiang
-            parameters(4).Value = item.DaiShouJinE
-            parameters(5).Value = item.CashOnArrivalAmount
-            parameters(6).Value = item.ShangYiWangDianDaiMa
-            parameters(7).Value = item.ShangYiWangDianMingCheng
-            parameters(8).Value = item.CaoZuoWangDianDaiMa
-            parameters(9).Value = item.CaoZuoWangDianMingCheng
-            parameters(10).Value = item.CaoZuoYuanGongHao
-            parameters(11).Value = item.CaoZuoYuanXingMing
-            parameters(12).Value = item.CaoZuoDianNaoIP
+            parameters(0).Value = item.BillNumber
+            parameters(1).Value = item.DropOffDate
+            parameters(2).Value = item.ZhongLiang
+            parameters(3).Value = item.DaiShouJinE
+            parameters(4).Value = item.CashOnArrivalAmount
+            parameters(5).Value = item.ShangYiWangDianDaiMa
+            parameters(6).Value = item.ShangYiWangDianMingCheng
+            parameters(7).Value = item.CaoZuoWangDianDaiMa
+            parameters(8).Value = item.CaoZuoWangDianMingCheng
+            parameters(9).Value = item.CaoZuoYuanGongHao
+            parameters(10).Value = item.CaoZuoYuanXingMing
+            parameters(11).Value = item.CaoZuoDianNaoIP
             If cmd.ExecuteNonQuery > 0 Then
                 Return True
             Else
@@ -232,7 +230,7 @@ Namespace DataAccess4
         ''' values as one element holding Nothing. With rows it returns True, and values holds
         ''' exactly one entry per row, in reader order.
         ''' </summary>
-        Shared Function ReadStringColumn(ByRef values() As String, ByVal startPicker, ByVal endPicker, ByVal filterValue, ByVal connection) As Boolean
+        Shared Function ReadStringColumn(ByRef values() As String, ByVal startPicker As Object, ByVal endPicker As Object, ByVal filterValue As Object, ByVal connection As Object) As Boolean
             Dim mySQLcmd(6) As String
             mySQLcmd(0) = Resources2.ResourceStrings.zuo(48566)
             mySQLcmd(1) = Format(DirectCast(startPicker, DateTimePicker).Value, Resources2.ResourceStrings.zuo(6256))

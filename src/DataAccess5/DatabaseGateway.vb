@@ -100,9 +100,8 @@ Namespace DataAccess5
             If parameters IsNot Nothing Then
                 command.Parameters.AddRange(parameters)
             End If
-            parameters(0).Value = CType(record, CodeRecord).SequenceNumber
-            parameters(1).Value = CType(record, CodeRecord).ShengFen
-            parameters(2).Value = CType(record, CodeRecord).Code
+            parameters(0).Value = CType(record, CodeRecord).ShengFen
+            parameters(1).Value = CType(record, CodeRecord).Code
             If command.ExecuteNonQuery() > 0 Then
                 Return True
             End If
@@ -120,9 +119,8 @@ Namespace DataAccess5
             If parameters IsNot Nothing Then
                 command.Parameters.AddRange(parameters)
             End If
-            parameters(0).Value = CType(record, CodeRecord).SequenceNumber
-            parameters(1).Value = CType(record, CodeRecord).ShengFen
-            parameters(2).Value = CType(record, CodeRecord).Code
+            parameters(0).Value = CType(record, CodeRecord).ShengFen
+            parameters(1).Value = CType(record, CodeRecord).Code
             If command.ExecuteNonQuery() > 0 Then
                 Return True
             End If

@@ -92,15 +92,14 @@ Namespace DataAccess6
                 cmd.Parameters.AddRange(pas)
             End If
             Dim ent As DispatchRecord = CType(arrEnt, DispatchRecord)
-            pas(0).Value = ent.SequenceNumber
-            pas(1).Value = ent.GongHao
-            pas(2).Value = ent.XingMing
-            pas(3).Value = ent.DispatchAmount
-            pas(4).Value = ent.DispatchTemplate
-            pas(5).Value = ent.LianXiDianHua
-            pas(6).Value = ent.PaiJianQuYu
-            pas(7).Value = ent.QiYong
-            pas(8).Value = ent.WangDianDaiMa
+            pas(0).Value = ent.GongHao
+            pas(1).Value = ent.XingMing
+            pas(2).Value = ent.DispatchAmount
+            pas(3).Value = ent.DispatchTemplate
+            pas(4).Value = ent.LianXiDianHua
+            pas(5).Value = ent.PaiJianQuYu
+            pas(6).Value = ent.QiYong
+            pas(7).Value = ent.WangDianDaiMa
             If cmd.ExecuteNonQuery() > 0 Then
                 Return True
             Else
@@ -125,15 +124,14 @@ Namespace DataAccess6
                 cmd.Parameters.AddRange(pas)
             End If
             Dim ent As DispatchRecord = CType(arrEnt, DispatchRecord)
-            pas(0).Value = ent.SequenceNumber
-            pas(1).Value = ent.GongHao
-            pas(2).Value = ent.XingMing
-            pas(3).Value = ent.DispatchAmount
-            pas(4).Value = ent.DispatchTemplate
-            pas(5).Value = ent.LianXiDianHua
-            pas(6).Value = ent.PaiJianQuYu
-            pas(7).Value = ent.QiYong
-            pas(8).Value = ent.WangDianDaiMa
+            pas(0).Value = ent.GongHao
+            pas(1).Value = ent.XingMing
+            pas(2).Value = ent.DispatchAmount
+            pas(3).Value = ent.DispatchTemplate
+            pas(4).Value = ent.LianXiDianHua
+            pas(5).Value = ent.PaiJianQuYu
+            pas(6).Value = ent.QiYong
+            pas(7).Value = ent.WangDianDaiMa
             If cmd.ExecuteNonQuery() > 0 Then
                 Return True
             Else

@@ -6,10 +6,9 @@ Namespace Delivery
 ''' </summary>
 Friend Class ShipmentRecord
     ''' <summary>
-    ''' Holds 17 entries, one per field. The type is Object, so callers must cast it to String()
-    ''' before indexing it strictly.
+    ''' Holds 17 entries, one per field.
     ''' </summary>
-    Public Shared StringTableA As Object = New String() {
+    Public Shared StringTableA As String() = New String() {
         Resources2.ResourceStrings.zuo(5306),
         Resources2.ResourceStrings.zuo(5314),
         Resources2.ResourceStrings.zuo(45212),
@@ -31,7 +30,7 @@ Friend Class ShipmentRecord
     ''' <summary>
     ''' Runs parallel to StringTableA: index i in both tables refers to the same field.
     ''' </summary>
-    Public Shared StringTableB As Object = New String() {
+    Public Shared StringTableB As String() = New String() {
         Resources2.ResourceStrings.zuo(5566),
         Resources2.ResourceStrings.zuo(5580),
         Resources2.ResourceStrings.zuo(45236),
@@ -54,7 +53,7 @@ Friend Class ShipmentRecord
     ''' Entries repeat by position. Index 0 and index 2 each have their own value, positions 3 to 5
     ''' (the three Decimal fields) share one, and the rest share another.
     ''' </summary>
-    Public Shared StringTableC As Object = New String() {
+    Public Shared StringTableC As String() = New String() {
         Resources2.ResourceStrings.zuo(6222),
         Resources2.ResourceStrings.zuo(6230),
         Resources2.ResourceStrings.zuo(6238),

@@ -144,25 +144,24 @@ Namespace DeliveryData
                 com.Parameters.AddRange(par)
             End If
             Dim waybill As Waybill2 = CType(record, Waybill2)
-            par(0).Value = waybill.SerialNumber
-            par(1).Value = waybill.OrderNumber
-            par(2).Value = waybill.QianShouRiQi
-            par(3).Value = waybill.QianShouZhuangTai
-            par(4).Value = waybill.QianShouRen
-            par(5).Value = waybill.ZhongLiang
-            par(6).Value = waybill.DaiShouJinE
-            par(7).Value = waybill.DestinationPaymentAmount
-            par(8).Value = waybill.DispatchFee
-            par(9).Value = waybill.ShangYiWangDianDaiMa
-            par(10).Value = waybill.ShangYiWangDianMingCheng
-            par(11).Value = waybill.CaoZuoWangDianDaiMa
-            par(12).Value = waybill.CaoZuoWangDianMingCheng
-            par(13).Value = waybill.YeWuYuanGongHao
-            par(14).Value = waybill.YeWuYuanXingMing
-            par(15).Value = waybill.YeWuYuanDianHua
-            par(16).Value = waybill.CaoZuoYuanGongHao
-            par(17).Value = waybill.CaoZuoYuanXingMing
-            par(18).Value = waybill.CaoZuoDianNaoIP
+            par(0).Value = waybill.OrderNumber
+            par(1).Value = waybill.QianShouRiQi
+            par(2).Value = waybill.QianShouZhuangTai
+            par(3).Value = waybill.QianShouRen
+            par(4).Value = waybill.ZhongLiang
+            par(5).Value = waybill.DaiShouJinE
+            par(6).Value = waybill.DestinationPaymentAmount
+            par(7).Value = waybill.DispatchFee
+            par(8).Value = waybill.ShangYiWangDianDaiMa
+            par(9).Value = waybill.ShangYiWangDianMingCheng
+            par(10).Value = waybill.CaoZuoWangDianDaiMa
+            par(11).Value = waybill.CaoZuoWangDianMingCheng
+            par(12).Value = waybill.YeWuYuanGongHao
+            par(13).Value = waybill.YeWuYuanXingMing
+            par(14).Value = waybill.YeWuYuanDianHua
+            par(15).Value = waybill.CaoZuoYuanGongHao
+            par(16).Value = waybill.CaoZuoYuanXingMing
+            par(17).Value = waybill.CaoZuoDianNaoIP
             ' True only when at least one row was written; a statement that affects no rows
             ' returns False rather than throwing.
             If com.ExecuteNonQuery() > 0 Then
@@ -202,25 +201,24 @@ Namespace DeliveryData
                 com.Parameters.AddRange(par)
             End If
             Dim waybill As Waybill2 = CType(record, Waybill2)
-            par(0).Value = waybill.SerialNumber
-            par(1).Value = waybill.OrderNumber
-            par(2).Value = waybill.QianShouRiQi
-            par(3).Value = waybill.QianShouZhuangTai
-            par(4).Value = waybill.QianShouRen
-            par(5).Value = waybill.ZhongLiang
-            par(6).Value = waybill.DaiShouJinE
-            par(7).Value = waybill.DestinationPaymentAmount
-            par(8).Value = waybill.DispatchFee
-            par(9).Value = waybill.ShangYiWangDianDaiMa
-            par(10).Value = waybill.ShangYiWangDianMingCheng
-            par(11).Value = waybill.CaoZuoWangDianDaiMa
-            par(12).Value = waybill.CaoZuoWangDianMingCheng
-            par(13).Value = waybill.YeWuYuanGongHao
-            par(14).Value = waybill.YeWuYuanXingMing
-            par(15).Value = waybill.YeWuYuanDianHua
-            par(16).Value = waybill.CaoZuoYuanGongHao
-            par(17).Value = waybill.CaoZuoYuanXingMing
-            par(18).Value = waybill.CaoZuoDianNaoIP
+            par(0).Value = waybill.OrderNumber
+            par(1).Value = waybill.QianShouRiQi
+            par(2).Value = waybill.QianShouZhuangTai
+            par(3).Value = waybill.QianShouRen
+            par(4).Value = waybill.ZhongLiang
+            par(5).Value = waybill.DaiShouJinE
+            par(6).Value = waybill.DestinationPaymentAmount
+            par(7).Value = waybill.DispatchFee
+            par(8).Value = waybill.ShangYiWangDianDaiMa
+            par(9).Value = waybill.ShangYiWangDianMingCheng
+            par(10).Value = waybill.CaoZuoWangDianDaiMa
+            par(11).Value = waybill.CaoZuoWangDianMingCheng
+            par(12).Value = waybill.YeWuYuanGongHao
+            par(13).Value = waybill.YeWuYuanXingMing
+            par(14).Value = waybill.YeWuYuanDianHua
+            par(15).Value = waybill.CaoZuoYuanGongHao
+            par(16).Value = waybill.CaoZuoYuanXingMing
+            par(17).Value = waybill.CaoZuoDianNaoIP
             If com.ExecuteNonQuery() > 0 Then
                 Return True
             End If

@@ -168,28 +168,27 @@ Friend Class OrderDataAccess
             sqlCommand.Parameters.AddRange(myParameter)
         End If
         Dim 包裹 As ParcelScanRecord = DirectCast(mh_qp, ParcelScanRecord)
-        myParameter(0).Value = 包裹.SequenceNo
-        myParameter(1).Value = 包裹.OrderNo
-        myParameter(2).Value = 包裹.OperationDate
-        myParameter(3).Value = 包裹.CaoZuoLeiXing
-        myParameter(4).Value = 包裹.ZhongLiang
-        myParameter(5).Value = 包裹.DaiShouJinE
-        myParameter(6).Value = 包裹.AmountDue
-        myParameter(7).Value = 包裹.QianShouZhuangTai
-        myParameter(8).Value = 包裹.QianShouRen
-        myParameter(9).Value = 包裹.ShangYiWangDianDaiMa
-        myParameter(10).Value = 包裹.ShangYiWangDianMingCheng
-        myParameter(11).Value = 包裹.XiaYiWangDianDaiMa
-        myParameter(12).Value = 包裹.XiaYiWangDianMingCheng
-        myParameter(13).Value = 包裹.CaoZuoWangDianDaiMa
-        myParameter(14).Value = 包裹.CaoZuoWangDianMingCheng
-        myParameter(15).Value = 包裹.YeWuYuanGongHao
-        myParameter(16).Value = 包裹.YeWuYuanXingMing
-        myParameter(17).Value = 包裹.YeWuYuanDianHua
-        myParameter(18).Value = 包裹.CaoZuoYuanGongHao
-        myParameter(19).Value = 包裹.CaoZuoYuanXingMing
-        myParameter(20).Value = 包裹.CaoZuoDianNaoIP
-        myParameter(21).Value = 包裹.WenTiMiaoShu
+        myParameter(0).Value = 包裹.OrderNo
+        myParameter(1).Value = 包裹.OperationDate
+        myParameter(2).Value = 包裹.CaoZuoLeiXing
+        myParameter(3).Value = 包裹.ZhongLiang
+        myParameter(4).Value = 包裹.DaiShouJinE
+        myParameter(5).Value = 包裹.AmountDue
+        myParameter(6).Value = 包裹.QianShouZhuangTai
+        myParameter(7).Value = 包裹.QianShouRen
+        myParameter(8).Value = 包裹.ShangYiWangDianDaiMa
+        myParameter(9).Value = 包裹.ShangYiWangDianMingCheng
+        myParameter(10).Value = 包裹.XiaYiWangDianDaiMa
+        myParameter(11).Value = 包裹.XiaYiWangDianMingCheng
+        myParameter(12).Value = 包裹.CaoZuoWangDianDaiMa
+        myParameter(13).Value = 包裹.CaoZuoWangDianMingCheng
+        myParameter(14).Value = 包裹.YeWuYuanGongHao
+        myParameter(15).Value = 包裹.YeWuYuanXingMing
+        myParameter(16).Value = 包裹.YeWuYuanDianHua
+        myParameter(17).Value = 包裹.CaoZuoYuanGongHao
+        myParameter(18).Value = 包裹.CaoZuoYuanXingMing
+        myParameter(19).Value = 包裹.CaoZuoDianNaoIP
+        myParameter(20).Value = 包裹.WenTiMiaoShu
         ' ExecuteNonQuery returns the number of affected rows. True means at least one row
         ' changed; zero rows gives False instead of an exception.
         Dim i As Integer = sqlCommand.ExecuteNonQuery()
@@ -235,28 +234,27 @@ Friend Class OrderDataAccess
             sqlCommand.Parameters.AddRange(myParameter)
         End If
         Dim 包裹 As ParcelScanRecord = DirectCast(mh_qp, ParcelScanRecord)
-        myParameter(0).Value = 包裹.SequenceNo
-        myParameter(1).Value = 包裹.OrderNo
-        myParameter(2).Value = 包裹.OperationDate
-        myParameter(3).Value = 包裹.CaoZuoLeiXing
-        myParameter(4).Value = 包裹.ZhongLiang
-        myParameter(5).Value = 包裹.DaiShouJinE
-        myParameter(6).Value = 包裹.AmountDue
-        myParameter(7).Value = 包裹.QianShouZhuangTai
-        myParameter(8).Value = 包裹.QianShouRen
-        myParameter(9).Value = 包裹.ShangYiWangDianDaiMa
-        myParameter(10).Value = 包裹.ShangYiWangDianMingCheng
-        myParameter(11).Value = 包裹.XiaYiWangDianDaiMa
-        myParameter(12).Value = 包裹.XiaYiWangDianMingCheng
-        myParameter(13).Value = 包裹.CaoZuoWangDianDaiMa
-        myParameter(14).Value = 包裹.CaoZuoWangDianMingCheng
-        myParameter(15).Value = 包裹.YeWuYuanGongHao
-        myParameter(16).Value = 包裹.YeWuYuanXingMing
-        myParameter(17).Value = 包裹.YeWuYuanDianHua
-        myParameter(18).Value = 包裹.CaoZuoYuanGongHao
-        myParameter(19).Value = 包裹.CaoZuoYuanXingMing
-        myParameter(20).Value = 包裹.CaoZuoDianNaoIP
-        myParameter(21).Value = 包裹.WenTiMiaoShu
+        myParameter(0).Value = 包裹.OrderNo
+        myParameter(1).Value = 包裹.OperationDate
+        myParameter(2).Value = 包裹.CaoZuoLeiXing
+        myParameter(3).Value = 包裹.ZhongLiang
+        myParameter(4).Value = 包裹.DaiShouJinE
+        myParameter(5).Value = 包裹.AmountDue
+        myParameter(6).Value = 包裹.QianShouZhuangTai
+        myParameter(7).Value = 包裹.QianShouRen
+        myParameter(8).Value = 包裹.ShangYiWangDianDaiMa
+        myParameter(9).Value = 包裹.ShangYiWangDianMingCheng
+        myParameter(10).Value = 包裹.XiaYiWangDianDaiMa
+        myParameter(11).Value = 包裹.XiaYiWangDianMingCheng
+        myParameter(12).Value = 包裹.CaoZuoWangDianDaiMa
+        myParameter(13).Value = 包裹.CaoZuoWangDianMingCheng
+        myParameter(14).Value = 包裹.YeWuYuanGongHao
+        myParameter(15).Value = 包裹.YeWuYuanXingMing
+        myParameter(16).Value = 包裹.YeWuYuanDianHua
+        myParameter(17).Value = 包裹.CaoZuoYuanGongHao
+        myParameter(18).Value = 包裹.CaoZuoYuanXingMing
+        myParameter(19).Value = 包裹.CaoZuoDianNaoIP
+        myParameter(20).Value = 包裹.WenTiMiaoShu
         Dim i As Integer = sqlCommand.ExecuteNonQuery()
         If i > 0 Then Return True
         Return False

@@ -1,8 +1,8 @@
 Namespace Dispatch
 Friend Class Waybill2
-    Public Shared TextTableA As Object = New String() {"", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", ""}
-    Public Shared TextTableB As Object = New String() {"", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", ""}
-    Public Shared TextTableC As Object = New String() {"", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", ""}
+    Public Shared TextTableA As String() = New String() {"序号", "单号", "签收日期", "签收状态", "签收人", "重量", "代收金额", "到付金额", "派费", "上一网点代码", "上一网点名称", "操作网点代码", "操作网点名称", "业务员工号", "业务员姓名", "业务员电话", "操作员工号", "操作员姓名", "操作电脑IP"}
+    Public Shared TextTableB As String() = New String() {"SerialNumber", "OrderNumber", "QianShouRiQi", "QianShouZhuangTai", "QianShouRen", "ZhongLiang", "DaiShouJinE", "DestinationPaymentAmount", "DispatchFee", "ShangYiWangDianDaiMa", "ShangYiWangDianMingCheng", "CaoZuoWangDianDaiMa", "CaoZuoWangDianMingCheng", "YeWuYuanGongHao", "YeWuYuanXingMing", "YeWuYuanDianHua", "CaoZuoYuanGongHao", "CaoZuoYuanXingMing", "CaoZuoDianNaoIP"}
+    Public Shared TextTableC As String() = New String() {Resources2.ResourceStrings.GetString(6222), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6238), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6246), Resources2.ResourceStrings.GetString(6246), Resources2.ResourceStrings.GetString(6246), Resources2.ResourceStrings.GetString(6246), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230)}
 
     Private _serialNumber As Long = 0
 

@@ -2,13 +2,12 @@ Imports System.Text
 
 Namespace Dispatch2
 ''' <summary>
-''' Holds one record's nine properties. Each of the three shared tables also has nine entries. The
-''' tables are typed Object, so callers must cast them to String() before indexing.
+''' Holds one record's nine properties. Each of the three shared tables also has nine entries.
 ''' </summary>
 Friend Class DispatchRecord
-    Public Shared StaticTableA As Object
-    Public Shared StaticTableB As Object
-    Public Shared StaticTableC As Object
+    Public Shared StaticTableA As String()
+    Public Shared StaticTableB As String()
+    Public Shared StaticTableC As String()
     ''' <summary>
     ''' Runs once, before the class is first used, so the tables are filled before any instance
     ''' exists.
@@ -50,6 +49,79 @@ Friend Class DispatchRecord
     Property QiYong As String
 
     Property WangDianDaiMa As String
+
+    ' The names App.Dispatch.MainForm uses for the same properties.
+    Property EmployeeCode As String
+        Get
+            Return GongHao
+        End Get
+        Set(ByVal value As String)
+            GongHao = value
+        End Set
+    End Property
+
+    Property EmployeeName As String
+        Get
+            Return XingMing
+        End Get
+        Set(ByVal value As String)
+            XingMing = value
+        End Set
+    End Property
+
+    Property DispatchFee As Decimal
+        Get
+            Return DispatchAmount
+        End Get
+        Set(ByVal value As Decimal)
+            DispatchAmount = value
+        End Set
+    End Property
+
+    Property DispatchScript As String
+        Get
+            Return DispatchTemplate
+        End Get
+        Set(ByVal value As String)
+            DispatchTemplate = value
+        End Set
+    End Property
+
+    Property ContactPhone As String
+        Get
+            Return LianXiDianHua
+        End Get
+        Set(ByVal value As String)
+            LianXiDianHua = value
+        End Set
+    End Property
+
+    Property DispatchArea As String
+        Get
+            Return PaiJianQuYu
+        End Get
+        Set(ByVal value As String)
+            PaiJianQuYu = value
+        End Set
+    End Property
+
+    Property EnabledFlag As String
+        Get
+            Return QiYong
+        End Get
+        Set(ByVal value As String)
+            QiYong = value
+        End Set
+    End Property
+
+    Property OutletCode As String
+        Get
+            Return WangDianDaiMa
+        End Get
+        Set(ByVal value As String)
+            WangDianDaiMa = value
+        End Set
+    End Property
 
     ''' <summary>
     ''' Writes a fixed resource text before each property and one after the last, in declaration

@@ -4,14 +4,12 @@ Friend Class ParcelScanRecord
     ''' Holds 22 entries, the same count as the properties below. Being Shared and Public, any
     ''' change is seen by every record.
     ''' </summary>
-    Public Shared PrimaryTexts As String() = New String() {"", "", "", "", "", "", "", "", "", "", "",
-                                                           "", "", "", "", "", "", "", "", "", "", ""}
+    ' The column names are the labels ToExportLine writes.
+    Public Shared PrimaryTexts As String() = New String() {"XuHao", "DanHao", "CaoZuoRiQi", "CaoZuoLeiXing", "ZhongLiang", "DaiShouJinE", "DaoFuJinE", "QianShouZhuangTai", "QianShouRen", "ShangYiWangDianDaiMa", "ShangYiWangDianMingCheng", "XiaYiWangDianDaiMa", "XiaYiWangDianMingCheng", "CaoZuoWangDianDaiMa", "CaoZuoWangDianMingCheng", "YeWuYuanGongHao", "YeWuYuanXingMing", "YeWuYuanDianHua", "CaoZuoYuanGongHao", "CaoZuoYuanXingMing", "CaoZuoDianNaoIP", "WenTiMiaoShu"}
 
-    Public Shared SecondaryTexts As String() = New String() {"", "", "", "", "", "", "", "", "", "", "",
-                                                             "", "", "", "", "", "", "", "", "", "", ""}
+    Public Shared SecondaryTexts As String() = New String() {"SequenceNo", "OrderNo", "OperationDate", "CaoZuoLeiXing", "ZhongLiang", "DaiShouJinE", "AmountDue", "QianShouZhuangTai", "QianShouRen", "ShangYiWangDianDaiMa", "ShangYiWangDianMingCheng", "XiaYiWangDianDaiMa", "XiaYiWangDianMingCheng", "CaoZuoWangDianDaiMa", "CaoZuoWangDianMingCheng", "YeWuYuanGongHao", "YeWuYuanXingMing", "YeWuYuanDianHua", "CaoZuoYuanGongHao", "CaoZuoYuanXingMing", "CaoZuoDianNaoIP", "WenTiMiaoShu"}
 
-    Public Shared TertiaryTexts As String() = New String() {"", "", "", "", "", "", "", "", "", "", "",
-                                                            "", "", "", "", "", "", "", "", "", "", ""}
+    Public Shared TertiaryTexts As String() = New String() {Resources2.ResourceStrings.GetString(6222), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6238), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6246), Resources2.ResourceStrings.GetString(6246), Resources2.ResourceStrings.GetString(6246), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230)}
 
 #Region "模型代码"
     Private _sequenceNo As Long = 0

@@ -1,6 +1,6 @@
 Namespace Records
 Class CodeRecord
-    Public Shared CodeTemplates, LabelTemplates, HintTemplates
+    Public Shared CodeTemplates, LabelTemplates, HintTemplates As String()
     ''' <summary>
     ''' Runs once, before the shared arrays are first used.
     ''' </summary>

@@ -4,9 +4,9 @@ Namespace SalesRecords
 Partial Friend Class SalesSlip
 
     ''' <summary>
-    ''' Declared As Object, so callers must cast a table to String() before indexing it.
+    ''' Declared As String(), so callers index a table directly.
     ''' </summary>
-    Public Shared StringTableOne, StringTableTwo, StringTableThree As Object
+    Public Shared StringTableOne, StringTableTwo, StringTableThree As String()
 
     Sub New()
         RunPendingTask()

@@ -89,9 +89,8 @@ Namespace ScriptData
             If parms IsNot Nothing Then
                 cmd.Parameters.AddRange(parms)
             End If
-            parms(0).Value = CType(info, TextbookInfo).SequenceNo
-            parms(1).Value = CType(info, TextbookInfo).JiaoBenMingCheng
-            parms(2).Value = CType(info, TextbookInfo).JiaoBenNeiRong
+            parms(0).Value = CType(info, TextbookInfo).JiaoBenMingCheng
+            parms(1).Value = CType(info, TextbookInfo).JiaoBenNeiRong
             If cmd.ExecuteNonQuery > 0 Then
                 Return True
             Else
@@ -107,9 +106,8 @@ Namespace ScriptData
             If parms IsNot Nothing Then
                 cmd.Parameters.AddRange(parms)
             End If
-            parms(0).Value = CType(info, TextbookInfo).SequenceNo
-            parms(1).Value = CType(info, TextbookInfo).JiaoBenMingCheng
-            parms(2).Value = CType(info, TextbookInfo).JiaoBenNeiRong
+            parms(0).Value = CType(info, TextbookInfo).JiaoBenMingCheng
+            parms(1).Value = CType(info, TextbookInfo).JiaoBenNeiRong
             If cmd.ExecuteNonQuery > 0 Then
                 Return True
             Else

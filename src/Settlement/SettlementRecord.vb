@@ -1,13 +1,14 @@
 Namespace Settlement
 Class SettlementRecord
     ''' <summary>
-    ''' Twenty entries, indexes 0 to 19. The Object type means element access is late-bound.
+    ''' Twenty entries, indexes 0 to 19.
     ''' </summary>
-    Public Shared LookupTableA As Object = New String() {"", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", ""}
+    ' The column names are the ones the properties' comments give.
+    Public Shared LookupTableA As String() = New String() {"序号", "物流单单号", "物流单日期", "重量", "待收金额", "到付金额", "提交待收金额", "提交到付金额", "上交状态", "上交日期", "备注", "上一网点代码", "上一网点名称", "操作网点代码", "操作网点名称", "业务员工号", "业务员姓名", "操作员工号", "操作员姓名", "操作电脑IP"}
 
-    Public Shared LookupTableB As Object = New String() {"", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", ""}
+    Public Shared LookupTableB As String() = New String() {"XuHao", "DanHao", "PaiJianRiQi", "ZhongLiang", "DaiShouJinE", "DaoFuJinE", "TiJiaoDaiShouJinE", "TiJiaoDaoFuJinE", "ShangJiaoZhuangTai", "ShangJiaoRiQi", "BeiZhu", "ShangYiWangDianDaiMa", "ShangYiWangDianMingCheng", "CaoZuoWangDianDaiMa", "CaoZuoWangDianMingCheng", "YeWuYuanGongHao", "YeWuYuanXingMing", "CaoZuoYuanGongHao", "CaoZuoYuanXingMing", "CaoZuoDianNaoIP"}
 
-    Public Shared LookupTableC As Object = New String() {"", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", ""}
+    Public Shared LookupTableC As String() = New String() {Resources2.ResourceStrings.GetString(6222), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6238), Resources2.ResourceStrings.GetString(6246), Resources2.ResourceStrings.GetString(6246), Resources2.ResourceStrings.GetString(6246), Resources2.ResourceStrings.GetString(6246), Resources2.ResourceStrings.GetString(6246), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6238), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230)}
 
     Sub New()
         _XuHao = 0

@@ -137,14 +137,13 @@ Namespace ShopData
             If parameters IsNot Nothing Then
                 command.Parameters.AddRange(parameters)
             End If
-            parameters(0).Value = CType(shop, ShopInfo).XuHao
-            parameters(1).Value = CType(shop, ShopInfo).WangDianDaiMa
-            parameters(2).Value = CType(shop, ShopInfo).WangDianMingCheng
-            parameters(3).Value = CType(shop, ShopInfo).ShengFen
-            parameters(4).Value = CType(shop, ShopInfo).DiZhi
-            parameters(5).Value = CType(shop, ShopInfo).FuZeRen
-            parameters(6).Value = CType(shop, ShopInfo).LianXiDianHua
-            parameters(7).Value = CType(shop, ShopInfo).QiYong
+            parameters(0).Value = CType(shop, ShopInfo).WangDianDaiMa
+            parameters(1).Value = CType(shop, ShopInfo).WangDianMingCheng
+            parameters(2).Value = CType(shop, ShopInfo).ShengFen
+            parameters(3).Value = CType(shop, ShopInfo).DiZhi
+            parameters(4).Value = CType(shop, ShopInfo).FuZeRen
+            parameters(5).Value = CType(shop, ShopInfo).LianXiDianHua
+            parameters(6).Value = CType(shop, ShopInfo).QiYong
             ' True only when the statement changed at least one row.
             Return command.ExecuteNonQuery > 0
         End Function
@@ -170,14 +169,13 @@ Namespace ShopData
             If parameters IsNot Nothing Then
                 command.Parameters.AddRange(parameters)
             End If
-            parameters(0).Value = CType(shop, ShopInfo).XuHao
-            parameters(1).Value = CType(shop, ShopInfo).WangDianDaiMa
-            parameters(2).Value = CType(shop, ShopInfo).WangDianMingCheng
-            parameters(3).Value = CType(shop, ShopInfo).ShengFen
-            parameters(4).Value = CType(shop, ShopInfo).DiZhi
-            parameters(5).Value = CType(shop, ShopInfo).FuZeRen
-            parameters(6).Value = CType(shop, ShopInfo).LianXiDianHua
-            parameters(7).Value = CType(shop, ShopInfo).QiYong
+            parameters(0).Value = CType(shop, ShopInfo).WangDianDaiMa
+            parameters(1).Value = CType(shop, ShopInfo).WangDianMingCheng
+            parameters(2).Value = CType(shop, ShopInfo).ShengFen
+            parameters(3).Value = CType(shop, ShopInfo).DiZhi
+            parameters(4).Value = CType(shop, ShopInfo).FuZeRen
+            parameters(5).Value = CType(shop, ShopInfo).LianXiDianHua
+            parameters(6).Value = CType(shop, ShopInfo).QiYong
             ' False means no row was changed, for example when no record matches.
             Return command.ExecuteNonQuery > 0
         End Function

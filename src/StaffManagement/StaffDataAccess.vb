@@ -92,16 +92,15 @@ Namespace StaffManagement
                 cmd.Parameters.AddRange(parameters)
             End If
             Dim staff As UserAccount = DirectCast(account, UserAccount)
-            parameters(0).Value = staff.SerialNumber
-            parameters(1).Value = staff.GongHao
-            parameters(2).Value = staff.XingMing
-            parameters(3).Value = staff.Password
-            parameters(4).Value = staff.GuanLiYuan
-            parameters(5).Value = staff.WangDianDaiMa
-            parameters(6).Value = staff.QuanXian
-            parameters(7).Value = staff.QiYong
-            parameters(8).Value = staff.DianNaoDuan
-            parameters(9).Value = staff.YiDongDuan
+            parameters(0).Value = staff.GongHao
+            parameters(1).Value = staff.XingMing
+            parameters(2).Value = staff.Password
+            parameters(3).Value = staff.GuanLiYuan
+            parameters(4).Value = staff.WangDianDaiMa
+            parameters(5).Value = staff.QuanXian
+            parameters(6).Value = staff.QiYong
+            parameters(7).Value = staff.DianNaoDuan
+            parameters(8).Value = staff.YiDongDuan
             If cmd.ExecuteNonQuery() > 0 Then
                 Return True
             Else
@@ -128,16 +127,15 @@ Namespace StaffManagement
                 cmd.Parameters.AddRange(parameters)
             End If
             Dim staff As UserAccount = DirectCast(account, UserAccount)
-            parameters(0).Value = staff.SerialNumber
-            parameters(1).Value = staff.GongHao
-            parameters(2).Value = staff.XingMing
-            parameters(3).Value = staff.Password
-            parameters(4).Value = staff.GuanLiYuan
-            parameters(5).Value = staff.WangDianDaiMa
-            parameters(6).Value = staff.QuanXian
-            parameters(7).Value = staff.QiYong
-            parameters(8).Value = staff.DianNaoDuan
-            parameters(9).Value = staff.YiDongDuan
+            parameters(0).Value = staff.GongHao
+            parameters(1).Value = staff.XingMing
+            parameters(2).Value = staff.Password
+            parameters(3).Value = staff.GuanLiYuan
+            parameters(4).Value = staff.WangDianDaiMa
+            parameters(5).Value = staff.QuanXian
+            parameters(6).Value = staff.QiYong
+            parameters(7).Value = staff.DianNaoDuan
+            parameters(8).Value = staff.YiDongDuan
             If cmd.ExecuteNonQuery() > 0 Then
                 Return True
             Else

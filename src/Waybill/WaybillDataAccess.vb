@@ -138,23 +138,22 @@ Namespace Waybill
                 MyCmd.Parameters.AddRange(MyParam)
             End If
             With CType(记录, DeliveryRecord)
-                MyParam(0).Value = .SerialNumber
-                MyParam(1).Value = .WaybillNumber
-                MyParam(2).Value = .PaiJianRiQi
-                MyParam(3).Value = .ZhongLiang
-                MyParam(4).Value = .DaiShouJinE
-                MyParam(5).Value = .FreightCollectAmount
-                MyParam(6).Value = .DeliveryFee
-                MyParam(7).Value = .ShangYiWangDianDaiMa
-                MyParam(8).Value = .ShangYiWangDianMingCheng
-                MyParam(9).Value = .CaoZuoWangDianDaiMa
-                MyParam(10).Value = .CaoZuoWangDianMingCheng
-                MyParam(11).Value = .YeWuYuanGongHao
-                MyParam(12).Value = .YeWuYuanXingMing
-                MyParam(13).Value = .YeWuYuanDianHua
-                MyParam(14).Value = .CaoZuoYuanGongHao
-                MyParam(15).Value = .CaoZuoYuanXingMing
-                MyParam(16).Value = .CaoZuoDianNaoIP
+                MyParam(0).Value = .WaybillNumber
+                MyParam(1).Value = .PaiJianRiQi
+                MyParam(2).Value = .ZhongLiang
+                MyParam(3).Value = .DaiShouJinE
+                MyParam(4).Value = .FreightCollectAmount
+                MyParam(5).Value = .DeliveryFee
+                MyParam(6).Value = .ShangYiWangDianDaiMa
+                MyParam(7).Value = .ShangYiWangDianMingCheng
+                MyParam(8).Value = .CaoZuoWangDianDaiMa
+                MyParam(9).Value = .CaoZuoWangDianMingCheng
+                MyParam(10).Value = .YeWuYuanGongHao
+                MyParam(11).Value = .YeWuYuanXingMing
+                MyParam(12).Value = .YeWuYuanDianHua
+                MyParam(13).Value = .CaoZuoYuanGongHao
+                MyParam(14).Value = .CaoZuoYuanXingMing
+                MyParam(15).Value = .CaoZuoDianNaoIP
             End With
             InsertRecord = MyCmd.ExecuteNonQuery > 0
         End Function
@@ -190,23 +189,22 @@ Namespace Waybill
                 Mycmd.Parameters.AddRange(MyParam)
             End If
             With CType(记录, DeliveryRecord)
-                MyParam(0).Value = .SerialNumber
-                MyParam(1).Value = .WaybillNumber
-                MyParam(2).Value = .PaiJianRiQi
-                MyParam(3).Value = .ZhongLiang
-                MyParam(4).Value = .DaiShouJinE
-                MyParam(5).Value = .FreightCollectAmount
-                MyParam(6).Value = .DeliveryFee
-                MyParam(7).Value = .ShangYiWangDianDaiMa
-                MyParam(8).Value = .ShangYiWangDianMingCheng
-                MyParam(9).Value = .CaoZuoWangDianDaiMa
-                MyParam(10).Value = .CaoZuoWangDianMingCheng
-                MyParam(11).Value = .YeWuYuanGongHao
-                MyParam(12).Value = .YeWuYuanXingMing
-                MyParam(13).Value = .YeWuYuanDianHua
-                MyParam(14).Value = .CaoZuoYuanGongHao
-                MyParam(15).Value = .CaoZuoYuanXingMing
-                MyParam(16).Value = .CaoZuoDianNaoIP
+                MyParam(0).Value = .WaybillNumber
+                MyParam(1).Value = .PaiJianRiQi
+                MyParam(2).Value = .ZhongLiang
+                MyParam(3).Value = .DaiShouJinE
+                MyParam(4).Value = .FreightCollectAmount
+                MyParam(5).Value = .DeliveryFee
+                MyParam(6).Value = .ShangYiWangDianDaiMa
+                MyParam(7).Value = .ShangYiWangDianMingCheng
+                MyParam(8).Value = .CaoZuoWangDianDaiMa
+                MyParam(9).Value = .CaoZuoWangDianMingCheng
+                MyParam(10).Value = .YeWuYuanGongHao
+                MyParam(11).Value = .YeWuYuanXingMing
+                MyParam(12).Value = .YeWuYuanDianHua
+                MyParam(13).Value = .CaoZuoYuanGongHao
+                MyParam(14).Value = .CaoZuoYuanXingMing
+                MyParam(15).Value = .CaoZuoDianNaoIP
             End With
             UpdateRecord = Mycmd.ExecuteNonQuery() > 0
 

@@ -111,25 +111,24 @@ Namespace Waybills
                 cmd.Parameters.AddRange(parameters)
             End If
             With DirectCast(slip, SalesSlip)
-                parameters(0).Value = .SequenceNumber
-                parameters(1).Value = .ReceiptNumber
-                parameters(2).Value = .LanShouRiQi
-                parameters(3).Value = .ZhongLiang
-                parameters(4).Value = .MuDeShengFen
-                parameters(5).Value = .FreightAmount
-                parameters(6).Value = .DaiShouJinE
-                parameters(7).Value = .ArrivalPaymentAmount
-                parameters(8).Value = .KuaiJianLeiXing
-                parameters(9).Value = .XiaYiWangDianDaiMa
-                parameters(10).Value = .XiaYiWangDianMingCheng
-                parameters(11).Value = .CaoZuoWangDianDaiMa
-                parameters(12).Value = .CaoZuoWangDianMingCheng
-                parameters(13).Value = .YeWuYuanGongHao
-                parameters(14).Value = .YeWuYuanXingMing
-                parameters(15).Value = .YeWuYuanDianHua
-                parameters(16).Value = .CaoZuoYuanGongHao
-                parameters(17).Value = .CaoZuoYuanXingMing
-                parameters(18).Value = .CaoZuoDianNaoIP
+                parameters(0).Value = .ReceiptNumber
+                parameters(1).Value = .LanShouRiQi
+                parameters(2).Value = .ZhongLiang
+                parameters(3).Value = .MuDeShengFen
+                parameters(4).Value = .FreightAmount
+                parameters(5).Value = .DaiShouJinE
+                parameters(6).Value = .ArrivalPaymentAmount
+                parameters(7).Value = .KuaiJianLeiXing
+                parameters(8).Value = .XiaYiWangDianDaiMa
+                parameters(9).Value = .XiaYiWangDianMingCheng
+                parameters(10).Value = .CaoZuoWangDianDaiMa
+                parameters(11).Value = .CaoZuoWangDianMingCheng
+                parameters(12).Value = .YeWuYuanGongHao
+                parameters(13).Value = .YeWuYuanXingMing
+                parameters(14).Value = .YeWuYuanDianHua
+                parameters(15).Value = .CaoZuoYuanGongHao
+                parameters(16).Value = .CaoZuoYuanXingMing
+                parameters(17).Value = .CaoZuoDianNaoIP
             End With
             If cmd.ExecuteNonQuery() > 0 Then
                 Return True
@@ -165,25 +164,24 @@ Namespace Waybills
                 cmd.Parameters.AddRange(parameters)
             End If
             With DirectCast(slip, SalesSlip)
-                parameters(0).Value = .SequenceNumber
-                parameters(1).Value = .ReceiptNumber
-                parameters(2).Value = .LanShouRiQi
-                parameters(3).Value = .ZhongLiang
-                parameters(4).Value = .MuDeShengFen
-                parameters(5).Value = .FreightAmount
-                parameters(6).Value = .DaiShouJinE
-                parameters(7).Value = .ArrivalPaymentAmount
-                parameters(8).Value = .KuaiJianLeiXing
-                parameters(9).Value = .XiaYiWangDianDaiMa
-                parameters(10).Value = .XiaYiWangDianMingCheng
-                parameters(11).Value = .CaoZuoWangDianDaiMa
-                parameters(12).Value = .CaoZuoWangDianMingCheng
-                parameters(13).Value = .YeWuYuanGongHao
-                parameters(14).Value = .YeWuYuanXingMing
-                parameters(15).Value = .YeWuYuanDianHua
-                parameters(16).Value = .CaoZuoYuanGongHao
-                parameters(17).Value = .CaoZuoYuanXingMing
-                parameters(18).Value = .CaoZuoDianNaoIP
+                parameters(0).Value = .ReceiptNumber
+                parameters(1).Value = .LanShouRiQi
+                parameters(2).Value = .ZhongLiang
+                parameters(3).Value = .MuDeShengFen
+                parameters(4).Value = .FreightAmount
+                parameters(5).Value = .DaiShouJinE
+                parameters(6).Value = .ArrivalPaymentAmount
+                parameters(7).Value = .KuaiJianLeiXing
+                parameters(8).Value = .XiaYiWangDianDaiMa
+                parameters(9).Value = .XiaYiWangDianMingCheng
+                parameters(10).Value = .CaoZuoWangDianDaiMa
+                parameters(11).Value = .CaoZuoWangDianMingCheng
+                parameters(12).Value = .YeWuYuanGongHao
+                parameters(13).Value = .YeWuYuanXingMing
+                parameters(14).Value = .YeWuYuanDianHua
+                parameters(15).Value = .CaoZuoYuanGongHao
+                parameters(16).Value = .CaoZuoYuanXingMing
+                parameters(17).Value = .CaoZuoDianNaoIP
             End With
             If cmd.ExecuteNonQuery() > 0 Then
                 Return True

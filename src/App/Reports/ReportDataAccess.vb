@@ -137,23 +137,22 @@ Namespace App.Reports
                 command.Parameters.AddRange(params)
             End If
             With DirectCast(record, ShipmentRecord)
-                params(0).Value = .SequenceNumber
-                params(1).Value = .OrderNumber
-                params(2).Value = .ShangBaoRiQi
-                params(3).Value = .ZhongLiang
-                params(4).Value = .DaiShouJinE
-                params(5).Value = .ArrivalPayAmount
-                params(6).Value = .WenTiMiaoShu
-                params(7).Value = .ShangYiWangDianDaiMa
-                params(8).Value = .ShangYiWangDianMingCheng
-                params(9).Value = .CaoZuoWangDianDaiMa
-                params(10).Value = .CaoZuoWangDianMingCheng
-                params(11).Value = .YeWuYuanGongHao
-                params(12).Value = .YeWuYuanXingMing
-                params(13).Value = .YeWuYuanDianHua
-                params(14).Value = .CaoZuoYuanGongHao
-                params(15).Value = .CaoZuoYuanXingMing
-                params(16).Value = .CaoZuoDianNaoIP
+                params(0).Value = .OrderNumber
+                params(1).Value = .ShangBaoRiQi
+                params(2).Value = .ZhongLiang
+                params(3).Value = .DaiShouJinE
+                params(4).Value = .ArrivalPayAmount
+                params(5).Value = .WenTiMiaoShu
+                params(6).Value = .ShangYiWangDianDaiMa
+                params(7).Value = .ShangYiWangDianMingCheng
+                params(8).Value = .CaoZuoWangDianDaiMa
+                params(9).Value = .CaoZuoWangDianMingCheng
+                params(10).Value = .YeWuYuanGongHao
+                params(11).Value = .YeWuYuanXingMing
+                params(12).Value = .YeWuYuanDianHua
+                params(13).Value = .CaoZuoYuanGongHao
+                params(14).Value = .CaoZuoYuanXingMing
+                params(15).Value = .CaoZuoDianNaoIP
             End With
             If command.ExecuteNonQuery() > 0 Then
                 Return True
@@ -191,23 +190,22 @@ Namespace App.Reports
                 command.Parameters.AddRange(params)
             End If
             With DirectCast(record, ShipmentRecord)
-                params(0).Value = .SequenceNumber
-                params(1).Value = .OrderNumber
-                params(2).Value = .ShangBaoRiQi
-                params(3).Value = .ZhongLiang
-                params(4).Value = .DaiShouJinE
-                params(5).Value = .ArrivalPayAmount
-                params(6).Value = .WenTiMiaoShu
-                params(7).Value = .ShangYiWangDianDaiMa
-                params(8).Value = .ShangYiWangDianMingCheng
-                params(9).Value = .CaoZuoWangDianDaiMa
-                params(10).Value = .CaoZuoWangDianMingCheng
-                params(11).Value = .YeWuYuanGongHao
-                params(12).Value = .YeWuYuanXingMing
-                params(13).Value = .YeWuYuanDianHua
-                params(14).Value = .CaoZuoYuanGongHao
-                params(15).Value = .CaoZuoYuanXingMing
-                params(16).Value = .CaoZuoDianNaoIP
+                params(0).Value = .OrderNumber
+                params(1).Value = .ShangBaoRiQi
+                params(2).Value = .ZhongLiang
+                params(3).Value = .DaiShouJinE
+                params(4).Value = .ArrivalPayAmount
+                params(5).Value = .WenTiMiaoShu
+                params(6).Value = .ShangYiWangDianDaiMa
+                params(7).Value = .ShangYiWangDianMingCheng
+                params(8).Value = .CaoZuoWangDianDaiMa
+                params(9).Value = .CaoZuoWangDianMingCheng
+                params(10).Value = .YeWuYuanGongHao
+                params(11).Value = .YeWuYuanXingMing
+                params(12).Value = .YeWuYuanDianHua
+                params(13).Value = .CaoZuoYuanGongHao
+                params(14).Value = .CaoZuoYuanXingMing
+                params(15).Value = .CaoZuoDianNaoIP
             End With
             ' Returns False when the statement matches no row, not only on error. Database errors
             ' propagate as exceptions.

@@ -119,23 +119,22 @@ Namespace App.Sales
                 cmd.Parameters.AddRange(parameters)
             End If
             With CType(record, DeliveryRecord)
-                parameters(0).Value = .SerialNumber
-                parameters(1).Value = .WaybillNumber
-                parameters(2).Value = .PaiJianRiQi
-                parameters(3).Value = .ZhongLiang
-                parameters(4).Value = .DaiShouJinE
-                parameters(5).Value = .FreightCollectAmount
-                parameters(6).Value = .DeliveryFee
-                parameters(7).Value = .ShangYiWangDianDaiMa
-                parameters(8).Value = .ShangYiWangDianMingCheng
-                parameters(9).Value = .CaoZuoWangDianDaiMa
-                parameters(10).Value = .CaoZuoWangDianMingCheng
-                parameters(11).Value = .YeWuYuanGongHao
-                parameters(12).Value = .YeWuYuanXingMing
-                parameters(13).Value = .YeWuYuanDianHua
-                parameters(14).Value = .CaoZuoYuanGongHao
-                parameters(15).Value = .CaoZuoYuanXingMing
-                parameters(16).Value = .CaoZuoDianNaoIP
+                parameters(0).Value = .WaybillNumber
+                parameters(1).Value = .PaiJianRiQi
+                parameters(2).Value = .ZhongLiang
+                parameters(3).Value = .DaiShouJinE
+                parameters(4).Value = .FreightCollectAmount
+                parameters(5).Value = .DeliveryFee
+                parameters(6).Value = .ShangYiWangDianDaiMa
+                parameters(7).Value = .ShangYiWangDianMingCheng
+                parameters(8).Value = .CaoZuoWangDianDaiMa
+                parameters(9).Value = .CaoZuoWangDianMingCheng
+                parameters(10).Value = .YeWuYuanGongHao
+                parameters(11).Value = .YeWuYuanXingMing
+                parameters(12).Value = .YeWuYuanDianHua
+                parameters(13).Value = .CaoZuoYuanGongHao
+                parameters(14).Value = .CaoZuoYuanXingMing
+                parameters(15).Value = .CaoZuoDianNaoIP
             End With
             If cmd.ExecuteNonQuery() > 0 Then
                 Return True
@@ -169,23 +168,22 @@ Namespace App.Sales
                 cmd.Parameters.AddRange(parameters)
             End If
             With CType(record, DeliveryRecord)
-                parameters(0).Value = .SerialNumber
-                parameters(1).Value = .WaybillNumber
-                parameters(2).Value = .PaiJianRiQi
-                parameters(3).Value = .ZhongLiang
-                parameters(4).Value = .DaiShouJinE
-                parameters(5).Value = .FreightCollectAmount
-                parameters(6).Value = .DeliveryFee
-                parameters(7).Value = .ShangYiWangDianDaiMa
-                parameters(8).Value = .ShangYiWangDianMingCheng
-                parameters(9).Value = .CaoZuoWangDianDaiMa
-                parameters(10).Value = .CaoZuoWangDianMingCheng
-                parameters(11).Value = .YeWuYuanGongHao
-                parameters(12).Value = .YeWuYuanXingMing
-                parameters(13).Value = .YeWuYuanDianHua
-                parameters(14).Value = .CaoZuoYuanGongHao
-                parameters(15).Value = .CaoZuoYuanXingMing
-                parameters(16).Value = .CaoZuoDianNaoIP
+                parameters(0).Value = .WaybillNumber
+                parameters(1).Value = .PaiJianRiQi
+                parameters(2).Value = .ZhongLiang
+                parameters(3).Value = .DaiShouJinE
+                parameters(4).Value = .FreightCollectAmount
+                parameters(5).Value = .DeliveryFee
+                parameters(6).Value = .ShangYiWangDianDaiMa
+                parameters(7).Value = .ShangYiWangDianMingCheng
+                parameters(8).Value = .CaoZuoWangDianDaiMa
+                parameters(9).Value = .CaoZuoWangDianMingCheng
+                parameters(10).Value = .YeWuYuanGongHao
+                parameters(11).Value = .YeWuYuanXingMing
+                parameters(12).Value = .YeWuYuanDianHua
+                parameters(13).Value = .CaoZuoYuanGongHao
+                parameters(14).Value = .CaoZuoYuanXingMing
+                parameters(15).Value = .CaoZuoDianNaoIP
             End With
             If cmd.ExecuteNonQuery() > 0 Then
                 Return True

@@ -5,17 +5,16 @@ Friend Class ShopInfo
 
     ''' <summary>
     ''' Nine entries, one per property in declaration order from XuHao to DanHaoWeiShu; all three
-    ''' label arrays must keep this length and order. Declared as Object, so callers must cast to
-    ''' String() to index it.
+    ''' label arrays must keep this length and order.
     ''' </summary>
-    Public Shared PrimaryLabels As Object = New String() {ResourceStrings.zuo(5306), ResourceStrings.zuo(17724), ResourceStrings.zuo(54784), ResourceStrings.zuo(53774), ResourceStrings.zuo(55784), ResourceStrings.zuo(55792), ResourceStrings.zuo(55802), ResourceStrings.zuo(55814), ResourceStrings.zuo(54772)}
+    Public Shared PrimaryLabels As String() = New String() {ResourceStrings.zuo(5306), ResourceStrings.zuo(17724), ResourceStrings.zuo(54784), ResourceStrings.zuo(53774), ResourceStrings.zuo(55784), ResourceStrings.zuo(55792), ResourceStrings.zuo(55802), ResourceStrings.zuo(55814), ResourceStrings.zuo(54772)}
 
-    Public Shared SecondaryLabels As Object = New String() {ResourceStrings.zuo(5566), ResourceStrings.zuo(55822), ResourceStrings.zuo(54824), ResourceStrings.zuo(53790), ResourceStrings.zuo(55852), ResourceStrings.zuo(55866), ResourceStrings.zuo(55884), ResourceStrings.zuo(55914), ResourceStrings.zuo(54796)}
+    Public Shared SecondaryLabels As String() = New String() {ResourceStrings.zuo(5566), ResourceStrings.zuo(55822), ResourceStrings.zuo(54824), ResourceStrings.zuo(53790), ResourceStrings.zuo(55852), ResourceStrings.zuo(55866), ResourceStrings.zuo(55884), ResourceStrings.zuo(55914), ResourceStrings.zuo(54796)}
 
     ''' <summary>
     ''' Only the first entry differs; the other eight share one resource.
     ''' </summary>
-    Public Shared TertiaryLabels As Object = New String() {ResourceStrings.zuo(6222), ResourceStrings.zuo(6230), ResourceStrings.zuo(6230), ResourceStrings.zuo(6230), ResourceStrings.zuo(6230), ResourceStrings.zuo(6230), ResourceStrings.zuo(6230), ResourceStrings.zuo(6230), ResourceStrings.zuo(6230)}
+    Public Shared TertiaryLabels As String() = New String() {ResourceStrings.zuo(6222), ResourceStrings.zuo(6230), ResourceStrings.zuo(6230), ResourceStrings.zuo(6230), ResourceStrings.zuo(6230), ResourceStrings.zuo(6230), ResourceStrings.zuo(6230), ResourceStrings.zuo(6230), ResourceStrings.zuo(6230)}
 
     ''' <summary>
     ''' 自增序号

@@ -2,9 +2,9 @@ Imports Resources2
 
 Namespace App.Textbooks
 Friend Class TextbookInfo
-    Public Shared SetupLabels As Object = New String() {ResourceStrings.zuo(5306), ResourceStrings.zuo(52612), ResourceStrings.zuo(52624)}
-    Public Shared TitleLabels As Object = New String() {ResourceStrings.zuo(5566), ResourceStrings.zuo(52636), ResourceStrings.zuo(52672)}
-    Public Shared RowLabels As Object = New String() {ResourceStrings.zuo(6222), ResourceStrings.zuo(6230), ResourceStrings.zuo(6230)}
+    Public Shared SetupLabels As String() = New String() {ResourceStrings.zuo(5306), ResourceStrings.zuo(52612), ResourceStrings.zuo(52624)}
+    Public Shared TitleLabels As String() = New String() {ResourceStrings.zuo(5566), ResourceStrings.zuo(52636), ResourceStrings.zuo(52672)}
+    Public Shared RowLabels As String() = New String() {ResourceStrings.zuo(6222), ResourceStrings.zuo(6230), ResourceStrings.zuo(6230)}
 
     Property SequenceNo As Integer
     Property JiaoBenMingCheng As String = ""

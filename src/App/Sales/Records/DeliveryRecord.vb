@@ -6,11 +6,11 @@ Namespace App.Sales.Records
 Friend Class DeliveryRecord
     ''' <summary>
     ''' The three label tables have 17 entries each and are Shared, so every instance and caller
-    ''' sees the same arrays. They are typed Object, so callers must cast before indexing.
+    ''' sees the same arrays.
     ''' </summary>
-    Public Shared LabelTableOne As Object = New String() {"", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", ""}
-    Public Shared LabelTableTwo As Object = New String() {"", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", ""}
-    Public Shared LabelTableThree As Object = New String() {"", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", ""}
+    Public Shared LabelTableOne As String() = New String() {"序号", "单号", "排件日期", "重量", "代收金额", "到付金额", "派费", "上一网点代码", "上一网点名称", "操作网点代码", "操作网点名称", "业务员工号", "业务员姓名", "业务员电话", "操作员工号", "操作员姓名", "操作电脑IP"}
+    Public Shared LabelTableTwo As String() = New String() {"SerialNumber", "WaybillNumber", "PaiJianRiQi", "ZhongLiang", "DaiShouJinE", "FreightCollectAmount", "DeliveryFee", "ShangYiWangDianDaiMa", "ShangYiWangDianMingCheng", "CaoZuoWangDianDaiMa", "CaoZuoWangDianMingCheng", "YeWuYuanGongHao", "YeWuYuanXingMing", "YeWuYuanDianHua", "CaoZuoYuanGongHao", "CaoZuoYuanXingMing", "CaoZuoDianNaoIP"}
+    Public Shared LabelTableThree As String() = New String() {Resources2.ResourceStrings.GetString(6222), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6238), Resources2.ResourceStrings.GetString(6246), Resources2.ResourceStrings.GetString(6246), Resources2.ResourceStrings.GetString(6246), Resources2.ResourceStrings.GetString(6246), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230)}
 
     Private _SerialNumber As Long = 0
     Private _WaybillNumber As String = ""
