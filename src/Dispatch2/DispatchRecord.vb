@@ -2,13 +2,12 @@ Imports System.Text
 
 Namespace Dispatch2
 ''' <summary>
-''' Holds one record's nine properties. Each of the three shared tables also has nine entries. The
-''' tables are typed Object, so callers must cast them to String() before indexing.
+''' Holds one record's nine properties. Each of the three shared tables also has nine entries.
 ''' </summary>
 Friend Class DispatchRecord
-    Public Shared StaticTableA As Object
-    Public Shared StaticTableB As Object
-    Public Shared StaticTableC As Object
+    Public Shared StaticTableA As String()
+    Public Shared StaticTableB As String()
+    Public Shared StaticTableC As String()
     ''' <summary>
     ''' Runs once, before the class is first used, so the tables are filled before any instance
     ''' exists.
