@@ -6,9 +6,8 @@ Imports Resources2
 Namespace App.Courier
 Partial Class MainForm
     Inherits System.Windows.Forms.Form
-    Friend WithEvents 未签收统计ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 
-    Private Sub HandleFormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub HandleFormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
             ' The check is passed the running clock moved back one day. For example, a clock of
             ' 10:00:05 is passed as 10:00:05 on the previous day.
@@ -18,7 +17,7 @@ Partial Class MainForm
         ExitApplication()
     End Sub
 
-    Private Sub HandleFormLoad(sender As Object, e As System.EventArgs)
+    Private Sub HandleFormLoad(sender As Object, e As System.EventArgs) Handles Me.Load
         ' Slot1Flag makes the chart host get created only once. Later loads rebind the existing
         ' host from Slot1Extra instead of building a second one.
         If Not Slot1Flag Then
@@ -295,18 +294,18 @@ Partial Class MainForm
     ''' background worker may have set from the database. The display stays accurate only while this
     ''' timer fires once per second.
     ''' </summary>
-    Private Sub HandleClockTick(sender As Object, e As EventArgs)
+    Private Sub HandleClockTick(sender As Object, e As EventArgs) Handles _timer1.Tick
         LocalStorage.FirstRunTime = LocalStorage.FirstRunTime.AddSeconds(1)
 
         SetToolStripItemText(GetStatusLabel1(Me), ConcatStrings(ResourceStrings.GetString(3092), LocalStorage.FirstRunTime.ToString()))
     End Sub
 
-    Private Sub HandleOpenSettings(sender As System.Object, e As System.EventArgs)
+    Private Sub HandleOpenSettings(sender As System.Object, e As System.EventArgs) Handles _parameterSettingsMenuItem.Click
         Dim settingsForm As New Dialogs3.ConfigurationForm()
         ShowFormDialog(settingsForm)
     End Sub
 
-    Private Sub HandleOpenDetail(sender As System.Object, e As System.EventArgs)
+    Private Sub HandleOpenDetail(sender As System.Object, e As System.EventArgs) Handles _electronicScaleMenuItem.Click
         ' The view is closed while the terminal dialog is open. ShowFormDialog returns only when
         ' the dialog closes, and then the view is reset.
         InvokeCloseView(Me)
@@ -349,7 +348,7 @@ Partial Class MainForm
     ''' This runs on the worker thread. IsRunning records whether the repository names loaded, and
     ''' the date is only read when they did.
     ''' </summary>
-    Private Sub DoBackgroundWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub DoBackgroundWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles _backgroundWorker1.DoWork
         Dim ready As Boolean
         Try
             IsRunning = LoadRepositoryNames(Connection)

@@ -5,7 +5,7 @@ Namespace App.Courier
 Partial Friend Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub HandleWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub HandleWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles _backgroundWorker1.RunWorkerCompleted
         If IsRunning Then
             SetToolStripItemText(GetStatusLabel2(Me), Resources2.ResourceStrings.zuo(3470))
             ' While running, the check repeats every 10000 ms (10 s).
@@ -22,7 +22,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub OpenPortSafely(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OpenPortSafely(ByVal sender As Object, ByVal e As System.EventArgs) Handles _timer2.Tick
         Try
             SetWorkerReportsProgress(GetFormValue(Me), True)
             SetWorkerSupportsCancellation(GetFormValue(Me), True)
@@ -33,7 +33,7 @@ Partial Friend Class MainForm
         End Try
     End Sub
 
-    Private Sub DoWorkLoadData(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub DoWorkLoadData(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles _backgroundWorker2.DoWork
         ' This runs on the worker thread. IsConnected and QueryResult are read later by
         ' ValidateCompleted on the form's thread.
         IsConnected = TryReadLatestDate(AppStorage.LocalStorage.FirstRunTime, CType(LoadRepositoryRecords(Connection), MySqlConnection))
@@ -44,7 +44,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub ValidateCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub ValidateCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles _backgroundWorker2.RunWorkerCompleted
         If Not IsConnected Then
             SetToolStripItemText(GetStatusLabel2(Me), Resources2.ResourceStrings.zuo(3498))
             SetWorkerReportsProgress(GetDesignerItemE(Me), True)
@@ -125,7 +125,7 @@ Partial Friend Class MainForm
     ''' thread. IsPortOpen acts as a one-shot gate: only the first event after arming queues a read,
     ''' and MarkPortOpen or StartListening must set it again.
     ''' </summary>
-    Public Sub OnDataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs)
+    Public Sub OnDataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles _serialPort1.DataReceived
         If IsPortOpen Then
             InvokeOnControl(Me, New EventHandler(AddressOf ReadPortData))
             IsPortOpen = False
@@ -180,11 +180,11 @@ Partial Friend Class MainForm
         Return result
     End Function
 
-    Private Sub MarkPortOpen(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MarkPortOpen(ByVal sender As Object, ByVal e As System.EventArgs) Handles _timer5.Tick
         IsPortOpen = True
     End Sub
 
-    Private Sub BindContentSource(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BindContentSource(ByVal sender As Object, ByVal e As System.EventArgs) Handles _userManagementMenuItem.Click
         ' The form and its host are created once. Later calls rebind the existing host instead of
         ' making a new form. The flag is set only after the host is created, so a failure here
         ' leaves it False and the next call tries again.
@@ -197,18 +197,18 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub OpenContentDialog(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OpenContentDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles _branchManagementMenuItem.Click
         ' Each call shows a new modal instance, and nothing is kept between calls.
         Dim form As New ShopManagement.ShopInfoForm()
         ShowFormDialog(form)
     End Sub
 
-    Private Sub OpenSettingsDialog(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OpenSettingsDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles _salesmanManagementMenuItem.Click
         Dim form As New App.Dispatch.MainForm()
         ShowFormDialog(form)
     End Sub
 
-    Private Sub BindItemSource(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BindItemSource(ByVal sender As Object, ByVal e As System.EventArgs) Handles _dispatchFeeScriptMenuItem.Click
         If Not ItemBound Then
             ItemSource = New ScriptEditor.ScriptEditorForm()
             ItemBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), ItemSource)
@@ -218,7 +218,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub BindGridSource(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BindGridSource(ByVal sender As Object, ByVal e As System.EventArgs) Handles _getOffScanMenuItem.Click
         If Not GridBound Then
             GridSource = New App.Records.BrowserForm()
             GridBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), GridSource)
@@ -228,7 +228,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub BindListSource(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BindListSource(ByVal sender As Object, ByVal e As System.EventArgs) Handles _deliveryScanMenuItem.Click
         If Not FirstDone Then
             FirstService = New App.ConfigForm()
             FirstServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), FirstService)
@@ -238,7 +238,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub BindTreeSource(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BindTreeSource(ByVal sender As Object, ByVal e As System.EventArgs) Handles _signScanMenuItem.Click
         If Not SecondDone Then
             SecondService = New Delivery.Forms.DeliveryReceiptForm()
             SecondServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), SecondService)
@@ -248,7 +248,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub BindMenuSource(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BindMenuSource(ByVal sender As Object, ByVal e As System.EventArgs) Handles _problemItemMenuItem.Click
         If Not MenuBound Then
             MenuSource = New Reporting2.ReportEntryForm()
             MenuBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), MenuSource)
@@ -258,7 +258,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub BindChartSource(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BindChartSource(ByVal sender As Object, ByVal e As System.EventArgs) Handles _pickupScanMenuItem.Click
         If Not ChartBound Then
             ChartSource = New App.Designer.MainForm()
             ChartBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), ChartSource)
@@ -268,12 +268,12 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub OpenDetailsDialog(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OpenDetailsDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles _provinceCodeMenuItem.Click
         Dim form As New RegionLookup.RegionLookupForm()
         ShowFormDialog(form)
     End Sub
 
-    Private Sub RebindGridSource(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RebindGridSource(ByVal sender As Object, ByVal e As System.EventArgs) Handles _imageButton1.Activated
         ' This shares GridBound and GridBinding with BindGridSource, so both handlers reach the
         ' same tab.
         If Not GridBound Then

@@ -6,7 +6,7 @@ Partial Friend Class MainForm
     ''' Creates the settings tab on first use. Later clicks rebind the existing host instead of
     ''' building another form.
     ''' </summary>
-    Private Sub HandleFirstStep(sender As Object, e As EventArgs)
+    Private Sub HandleFirstStep(sender As Object, e As EventArgs) Handles _imageButton2.Activated
         If Not FirstDone Then
             FirstService = New App.ConfigForm
             FirstServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), FirstService)
@@ -20,7 +20,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub HandleSecondStep(sender As Object, e As EventArgs)
+    Private Sub HandleSecondStep(sender As Object, e As EventArgs) Handles _imageButton3.Activated
         If Not SecondDone Then
             SecondService = New Delivery.Forms.DeliveryReceiptForm
             SecondServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), SecondService)
@@ -30,7 +30,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub HandleThirdStep(sender As Object, e As EventArgs)
+    Private Sub HandleThirdStep(sender As Object, e As EventArgs) Handles _imageButton4.Activated
         If Not ChartBound Then
             ' App.Designer.MainForm is a different type from this class despite the shared name.
             ChartSource = New App.Designer.MainForm
@@ -45,12 +45,12 @@ Partial Friend Class MainForm
     ''' Shown as a dialog and created anew on each click. It is not kept in a field, so there is no
     ''' tab reuse.
     ''' </summary>
-    Private Sub HandleFourthStep(sender As Object, e As EventArgs)
+    Private Sub HandleFourthStep(sender As Object, e As EventArgs) Handles _collectOnDeliveryEntryMenuItem.Click
         Dim form As New SalesEntry.SalesForm
         ShowFormDialog(form)
     End Sub
 
-    Private Sub HandleFifthStep(sender As Object, e As EventArgs)
+    Private Sub HandleFifthStep(sender As Object, e As EventArgs) Handles _collectOnDeliveryHandoverMenuItem.Click
         If Not FourthDone Then
             FourthService = New App.Submission.OrderSubmissionForm
             FourthServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), FourthService)
@@ -60,7 +60,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub HandleSixthStep(sender As Object, e As EventArgs)
+    Private Sub HandleSixthStep(sender As Object, e As EventArgs) Handles _collectOnDeliveryQueryMenuItem.Click
         If Not FifthDone Then
             FifthService = New App.Orders.OrderForm
             FifthServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), FifthService)
@@ -73,7 +73,7 @@ Partial Friend Class MainForm
     ''' <summary>
     ''' Like HandleFourthStep, this builds a new dialog on every click with no tab reuse.
     ''' </summary>
-    Private Sub HandleSeventhStep(sender As Object, e As EventArgs)
+    Private Sub HandleSeventhStep(sender As Object, e As EventArgs) Handles _aboutMenuItem.Click
         Dim dialog As New WelcomeDialogs.WelcomeDialog
         ShowFormDialog(dialog)
     End Sub
@@ -82,7 +82,7 @@ Partial Friend Class MainForm
     ''' The permission is checked on every click, before the tab is created or reused. A user who
     ''' fails the check reaches neither branch.
     ''' </summary>
-    Private Sub HandleEighthStep(sender As Object, e As EventArgs)
+    Private Sub HandleEighthStep(sender As Object, e As EventArgs) Handles _toolStripButton1.Click
         Dim allowed As Boolean = MatchValues(Resources2.ResourceStrings.zuo(3210), GetPermissionLevel(AppStorage.LocalStorage.Options), GetManagerName(AppStorage.LocalStorage.Options))
         If allowed Then
             If Not SixthDone Then
@@ -104,7 +104,7 @@ Partial Friend Class MainForm
     ''' Shares SixthService and SixthDone with HandleEighthStep, so both open the same sync tab and
     ''' whichever runs first creates it. This path has no permission check.
     ''' </summary>
-    Private Sub HandleNinthStep(sender As Object, e As EventArgs)
+    Private Sub HandleNinthStep(sender As Object, e As EventArgs) Handles _innerTerminalMenuItem.Click
         If Not SixthDone Then
             SixthService = New SocketSync.SyncForm
             SixthServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), SixthService)
@@ -118,11 +118,11 @@ Partial Friend Class MainForm
     ''' Same gate as HandleEighthStep but with a different resource key, so the two modules are
     ''' allowed separately.
     ''' </summary>
-    Private Sub HandleTenthStep(sender As Object, e As EventArgs)
+    Private Sub HandleTenthStep(sender As Object, e As EventArgs) Handles _toolStripButton2.Click
         Dim allowed As Boolean = MatchValues(Resources2.ResourceStrings.zuo(3764), GetPermissionLevel(AppStorage.LocalStorage.Options), GetManagerName(AppStorage.LocalStorage.Options))
         If allowed Then
             If Not SeventhDone Then
-                SeventhService = New Dialogs2.DataListDialog
+                SeventhService = New Global.Dialogs2.DataListDialog
                 SeventhServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), SeventhService)
                 SeventhDone = True
             Else
@@ -135,7 +135,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub HandleEleventhStep(sender As Object, e As EventArgs)
+    Private Sub HandleEleventhStep(sender As Object, e As EventArgs) Handles _getOffRecordMenuItem.Click
         If Not EighthDone Then
             EighthService = New OrderRecords.OrderRecordForm
             EighthServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), EighthService)
@@ -150,7 +150,7 @@ Partial Friend Class MainForm
     ''' from different namespaces. Each has its own slot, so they open as separate tabs and never
     ''' reuse one another.
     ''' </summary>
-    Private Sub HandleTwelfthStep(sender As Object, e As EventArgs)
+    Private Sub HandleTwelfthStep(sender As Object, e As EventArgs) Handles _deliveryRecordMenuItem.Click
         If Not NinthDone Then
             NinthService = New OrderManagement.OrderListForm
             NinthServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), NinthService)
@@ -160,7 +160,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub HandleThirteenthStep(sender As Object, e As EventArgs)
+    Private Sub HandleThirteenthStep(sender As Object, e As EventArgs) Handles _signingRecordMenuItem.Click
         If Not Slot15Flag Then
             Slot15Value = New OrderManagement2.OrderListForm
             Slot15Extra = CreateChartHost(GetChartDataSource(GetTabControl(Me)), Slot15Value)
@@ -170,7 +170,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub HandleFourteenthStep(sender As Object, e As EventArgs)
+    Private Sub HandleFourteenthStep(sender As Object, e As EventArgs) Handles _unsignedRecordMenuItem.Click
         If Not EleventhDone Then
             EleventhService = New OrderQuery.OrderListForm
             EleventhServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), EleventhService)
@@ -180,7 +180,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub HandleFifteenthStep(sender As Object, e As EventArgs)
+    Private Sub HandleFifteenthStep(sender As Object, e As EventArgs) Handles _pickupRecordMenuItem.Click
         If Not Slot17Flag Then
             Slot17Value = New Database.RecordForm
             Slot17Extra = CreateChartHost(GetChartDataSource(GetTabControl(Me)), Slot17Value)
@@ -190,7 +190,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub HandleSixteenthStep(sender As Object, e As EventArgs)
+    Private Sub HandleSixteenthStep(sender As Object, e As EventArgs) Handles _getOffStatisticsMenuItem.Click
         If Not Slot18Flag Then
             Slot18Value = New WaybillQuery.WaybillForm
             Slot18Extra = CreateChartHost(GetChartDataSource(GetTabControl(Me)), Slot18Value)
@@ -200,7 +200,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub HandleSeventeenthStep(sender As Object, e As EventArgs)
+    Private Sub HandleSeventeenthStep(sender As Object, e As EventArgs) Handles _deliveryStatisticsMenuItem.Click
         If Not FourteenthDone Then
             FourteenthService = New OrderTracking.OrderQueryForm
             FourteenthServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), FourteenthService)
@@ -210,7 +210,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub HandleEighteenthStep(sender As Object, e As EventArgs)
+    Private Sub HandleEighteenthStep(sender As Object, e As EventArgs) Handles _signingStatisticsMenuItem.Click
         If Not FifteenthDone Then
             FifteenthService = New ParcelRecords.RecordForm
             FifteenthServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), FifteenthService)
@@ -220,7 +220,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub HandleNineteenthStep(sender As Object, e As EventArgs)
+    Private Sub HandleNineteenthStep(sender As Object, e As EventArgs) Handles _pickupStatisticsMenuItem.Click
         If Not SixteenthDone Then
             SixteenthService = New WaybillTracking.WaybillQueryForm
             SixteenthServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), SixteenthService)
@@ -230,9 +230,9 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub HandleTwentiethStep(sender As Object, e As EventArgs)
+    Private Sub HandleTwentiethStep(sender As Object, e As EventArgs) Handles _unsignedStatisticsMenuItem.Click
         If Not SeventeenthDone Then
-            SeventeenthService = New Reports.ReportForm
+            SeventeenthService = New Global.Reports.ReportForm
             SeventeenthServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), SeventeenthService)
             SeventeenthDone = True
         Else

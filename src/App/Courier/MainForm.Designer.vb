@@ -3,7 +3,7 @@ Namespace App.Courier
         Inherits System.Windows.Forms.Form
 
         <System.Diagnostics.DebuggerStepThrough()>
-        Private Sub InitializeComponents()
+        Private Sub InitializeComponent()
             Dim resources As System.ComponentModel.ComponentResourceManager
             _components = New System.ComponentModel.Container()
             resources = New System.ComponentModel.ComponentResourceManager(ResolveType(GetTypeHandle(33554443)))
