@@ -69,6 +69,14 @@ Partial Friend Class RecordForm
         Return condition
     End Function
 
+    Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+        Dim conn As New DatabaseConnector(cw.ln.LoadMode.MySql)
+        conn.MySqlLink.ApplySettings(DbSettings)
+        conn.TryOpen()
+        LoadOk = WaybillDataAccess.CollectWaybillCodes(BranchNames, SelectedStartPicker, SelectedEndPicker, LocalStorage.Options.WangDianDaiMa, conn.MySqlLink.Connection)
+        conn.IsOpen()
+    End Sub
+
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         ' The list is cleared before the LoadOk check, so a failed load leaves it empty rather
         ' than showing old totals.

@@ -65,6 +65,16 @@ Partial Class OrderListForm
         Return value.Replace("\", "\\").Replace("'", "''")
     End Function
 
+    Private Sub 取明细(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+        Dim con As DatabaseConnector
+
+        con = New DatabaseConnector(cw.ln.LoadMode.MySql)
+        CType(con.MySqlLink, MySqlDatabase).ApplySettings(Me.objSettings)
+        con.TryOpen()
+        Me.detailsReady = ShipmentDataAccess.ReadCodeList(Me.objdrs, Me.dtp11, Me.dtp22, LocalStorage.Options.WangDianDaiMa, CType(con.MySqlLink, MySqlDatabase).Connection)
+        con.IsOpen()
+    End Sub
+
     ''' <summary>
     ''' RunWorkerCompleted is raised on the UI thread, so the ListView can be changed here. The list
     ''' is cleared first, so when detailsReady is False it stays empty.

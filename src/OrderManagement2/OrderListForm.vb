@@ -68,6 +68,14 @@ Namespace OrderManagement2
             GetIDDaiMa = s
         End Function
 
+        Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+            Dim conn As New DatabaseConnector(cw.ln.LoadMode.MySql)
+            CType(conn.MySqlLink, MySqlDatabase).ApplySettings(rs1)
+            conn.TryOpen()
+            isok = ReceiptDataAccess.CollectRowKeys(ResultCS, Text5Beg, Text5end, LocalStorage.Options.WangDianDaiMa, CType(conn.MySqlLink, MySqlDatabase).Connection)
+            conn.IsOpen()
+        End Sub
+
         ''' <summary>
         ''' One connection serves the whole loop. Each code gets its summary for the picker range
         ''' and the current shop.

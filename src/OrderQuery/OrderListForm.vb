@@ -69,6 +69,14 @@ Namespace OrderQuery
             Return Global.MySql.Data.MySqlClient.MySqlHelper.EscapeString(value)
         End Function
 
+        Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+            Dim Cpx As New DatabaseConnector(cw.ln.LoadMode.MySql)
+            CType(Cpx.MySqlLink, MySqlDatabase).ApplySettings(Aos)
+            Cpx.TryOpen()
+            hasData = DataAccess2.ShipmentDataAccess.ReadCodeList(aosr, DateTimePicker3, DateTimePicker4, AppStorage.LocalStorage.Options.WangDianDaiMa, CType(Cpx.MySqlLink, MySqlDatabase).Connection)
+            Cpx.IsOpen()
+        End Sub
+
         ''' <summary>
         ''' This runs on the UI thread after DoWork, so ListView1 can be changed here. DoWork must
         ''' have filled aosr whenever hasData is True.

@@ -77,6 +77,14 @@ Namespace OrderRecords
             Return filter
         End Function
 
+        Private Sub WorkerComponent_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+            Dim connector As New DatabaseConnector(cw.ConnectionSettings.LoadMode.Remote)
+            connector.MySqlLink.ApplySettings(dbSettings)
+            connector.TryOpen()
+            recordsReady = DataAccess4.MySqlDataHelper.ReadStringColumn(records, TempDate1, TempDate2, LocalStorage.Options.WangDianDaiMa, connector.MySqlLink.Connection)
+            connector.IsOpen()
+        End Sub
+
         ''' <summary>
         ''' Runs on the UI thread and queries one count per entry. The list is cleared before the
         ''' recordsReady check, so a run without ready records leaves it empty. Counts use the

@@ -65,6 +65,14 @@ Partial Class OrderQueryForm
         Return sSql
     End Function
 
+    Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+        Dim conn As New DatabaseConnector(cw.ln.LoadMode.MySql)
+        CType(conn.MySqlLink, MySqlDatabase).ApplySettings(mySettings)
+        conn.TryOpen()
+        goo = SalesData.FetchStringRow(str1, d1, d2, CType(conn.MySqlLink, MySqlDatabase).Connection)
+        conn.IsOpen()
+    End Sub
+
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         ' The list is emptied even when goo is False, so it then stays blank.
         ListView1.Items.Clear()

@@ -62,6 +62,16 @@ Friend Class RecordForm
         Return uin
     End Function
 
+    Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+        Dim connector As DatabaseConnector
+
+        connector = New DatabaseConnector(cw.ln.LoadMode.MySql)
+        CType(connector.MySqlLink, MySqlDatabase).ApplySettings(SettingsLoader)
+        connector.TryOpen()
+        posjButton = Global.DeliveryData.DataAccess7.ReadRowValues(sqls, StartPicker, EndPicker, CType(connector.MySqlLink, MySqlDatabase).Connection)
+        connector.IsOpen()
+    End Sub
+
     ''' <summary>
     ''' This runs on the UI thread once the worker ends, so ListView1 can be filled here. The
     ''' lookups below also run on this thread.
@@ -83,7 +93,7 @@ Friend Class RecordForm
             For i = 0 To UBound(sqls)
                 sglistView = New ListViewItem(sqls(i))
                 CrossSingleParameter = New ap.QueryResult()
-                CrossSingleParameter = DataAccess7.LookupAccount(sqls(i), StartPicker, EndPicker, CType(connector.MySqlLink, MySqlDatabase).Connection)
+                CrossSingleParameter = Global.DeliveryData.DataAccess7.LookupAccount(sqls(i), StartPicker, EndPicker, CType(connector.MySqlLink, MySqlDatabase).Connection)
                 sglistView.SubItems.Add(CStr(CrossSingleParameter.fyw))
                 sglistView.SubItems.Add(CStr(CrossSingleParameter.fza))
                 ListView1.Items.Add(sglistView)
@@ -201,7 +211,7 @@ Friend Class RecordForm
                     CType(connector.MySqlLink, MySqlDatabase).ApplySettings(SettingsLoader)
                     connector.TryOpen()
                     ' The same trimmed number is shown in the prompt and passed to the command.
-                    If DataAccess7.ExecuteCommand(Trim(number), connector.GetMySqlConnection()) Then
+                    If Global.DeliveryData.DataAccess7.ExecuteCommand(Trim(number), connector.GetMySqlConnection()) Then
                         ' The row is removed only after a successful command. The grid is not
                         ' reloaded, so the other loaded rows stay as they were.
                         BsDataGridView1.DataGridView1.Rows.RemoveAt(rowIndex)

@@ -65,6 +65,14 @@ Partial Class ReportForm
 
 #Region "查询"
 
+    Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+        Dim conn As New DatabaseConnector(LoadMode.已发邮件)
+        conn.MySqlLink.ApplySettings(ddl)
+        conn.TryOpen()
+        f2read = WaybillDataAccess.LoadStringColumns(DataList, startPicker, endPicker, conn.MySqlLink.Connection)
+        conn.IsOpen()
+    End Sub
+
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         ' Cleared first so repeated queries do not stack duplicate lines.
         ListView1.Items.Clear()

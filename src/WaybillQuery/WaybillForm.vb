@@ -74,6 +74,15 @@ Partial Friend Class WaybillForm
         Return ParamFile
     End Function
 
+    Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+        Dim conn As DatabaseConnector
+        conn = New DatabaseConnector(cw.ln.LoadMode.MySql)
+        conn.MySqlLink.ApplySettings(connSettings)
+        conn.TryOpen()
+        GroupMode = ConsignmentDataAccess.ReadRecordKeys(tqueryparam, DTP1_Value, DTP1_Value2, CType(conn.MySqlLink, MySqlDatabase).Connection)
+        conn.IsOpen()
+    End Sub
+
     ''' <summary>
     ''' Runs on the UI thread after the worker ends and queries one count per entry of tqueryparam.
     ''' UBound throws if tqueryparam is Nothing, so GroupMode must only be True once it is filled.

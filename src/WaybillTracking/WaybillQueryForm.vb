@@ -56,6 +56,15 @@ Partial Friend Class WaybillQueryForm
         Return selectSql
     End Function
 
+    Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
+        Dim bshd As App.Sales.Connections.DatabaseConnector
+        bshd = New App.Sales.Connections.DatabaseConnector(cw.ln.LoadMode.MySqlCon)
+        bshd.MySqlLink.ApplySettings(ResourceLoader1)
+        bshd.TryOpen()
+        DataReady = DataAccess7.WaybillRepository.ReadCodeList(ComPorts, DateTimePicker1, DateTimePicker2, bshd.MySqlLink.Connection)
+        bshd.IsOpen()
+    End Sub
+
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         Dim results As ap.QueryResult
         Dim bshd As App.Sales.Connections.DatabaseConnector

@@ -140,6 +140,16 @@ Friend Class OrderForm
         Me.BsDataGridView1.RefreshGrid()
     End Sub
 
+    Private Sub BackgroundWorker1_DoWork(sender As Object, e As DoWorkEventArgs)
+        Dim mes As New Global.App.Sales.Connections.DatabaseConnector(Global.cw.ln.LoadMode.kfpOrderList)
+        mes.MySqlLink.ApplySettings(iConfig)
+        mes.TryOpen()
+        ' The completion reads YSarray.Length before the flag, so the array is never left Nothing.
+        YSarray = New String() {}
+        iLockcolumn = Global.DataAccess6.QueryHelper.ReadStringRows(YSarray, Global.AppStorage.LocalStorage.Options.WangDianDaiMa, mes.GetMySqlConnection())
+        mes.IsOpen()
+    End Sub
+
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         ListView1.Items.Clear()
         ' One empty slot is appended; the loop below skips empty entries, so this slot never
