@@ -62,6 +62,16 @@ Friend Class RecordForm
         Return uin
     End Function
 
+    Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+        Dim connector As DatabaseConnector
+
+        connector = New DatabaseConnector(cw.ln.LoadMode.MySql)
+        CType(connector.MySqlLink, MySqlDatabase).ApplySettings(SettingsLoader)
+        connector.TryOpen()
+        posjButton = Global.DeliveryData.DataAccess7.ReadRowValues(sqls, StartPicker, EndPicker, CType(connector.MySqlLink, MySqlDatabase).Connection)
+        connector.IsOpen()
+    End Sub
+
     ''' <summary>
     ''' This runs on the UI thread once the worker ends, so ListView1 can be filled here. The
     ''' lookups below also run on this thread.
