@@ -108,7 +108,9 @@ Friend Class ReportEntryForm
 
                 ' Duplicates are rejected before the shipment lookup, so a number already reported
                 ' is never mapped or inserted again.
-                If DataAccess3.ReceiptDataAccess.CheckExists(number, connector.GetMySqlConnection()) Then
+                ' Mended: the check asks the problem reports themselves (ReceiptDataAccess holds the
+                ' sign-off receipts, and its SQL is blank).
+                If App.Reports.ReportDataAccess.CheckExists(number, connector.GetMySqlConnection()) Then
                     ao.AccessChecker.fyk()
                     Dim existsDialog As New App.Dialogs.DraggableForm(ResourceStrings.zuo(51890), ResourceStrings.zuo(3560))
                     existsDialog.ShowDialog()
@@ -226,25 +228,64 @@ Friend Class ReportEntryForm
         Dim record As Delivery.ShipmentRecord
         record = New Delivery.ShipmentRecord()
 
+        ' Mended: LoadGridColumns skips the name 5 but not the position, so from the note on each
+        ' field is read one position lower than it was.
         record.OrderNumber = CStr(Me.DataGridView1.Rows(rowIndex).Cells(0).Value)
         record.ShangBaoRiQi = CDate(Me.DataGridView1.Rows(rowIndex).Cells(1).Value)
         record.ZhongLiang = CDec(Me.DataGridView1.Rows(rowIndex).Cells(2).Value)
         record.DaiShouJinE = CDec(Me.DataGridView1.Rows(rowIndex).Cells(3).Value)
         record.ArrivalPayAmount = CDec(Me.DataGridView1.Rows(rowIndex).Cells(4).Value)
-        record.WenTiMiaoShu = CStr(Me.DataGridView1.Rows(rowIndex).Cells(6).Value)
-        record.ShangYiWangDianDaiMa = CStr(Me.DataGridView1.Rows(rowIndex).Cells(7).Value)
-        record.ShangYiWangDianMingCheng = CStr(Me.DataGridView1.Rows(rowIndex).Cells(8).Value)
-        record.CaoZuoWangDianDaiMa = CStr(Me.DataGridView1.Rows(rowIndex).Cells(9).Value)
-        record.CaoZuoWangDianMingCheng = CStr(Me.DataGridView1.Rows(rowIndex).Cells(10).Value)
-        record.YeWuYuanGongHao = CStr(Me.DataGridView1.Rows(rowIndex).Cells(11).Value)
-        record.YeWuYuanXingMing = CStr(Me.DataGridView1.Rows(rowIndex).Cells(12).Value)
-        record.YeWuYuanDianHua = CStr(Me.DataGridView1.Rows(rowIndex).Cells(13).Value)
-        record.CaoZuoYuanGongHao = CStr(Me.DataGridView1.Rows(rowIndex).Cells(14).Value)
-        record.CaoZuoYuanXingMing = CStr(Me.DataGridView1.Rows(rowIndex).Cells(15).Value)
-        record.CaoZuoDianNaoIP = CStr(Me.DataGridView1.Rows(rowIndex).Cells(16).Value)
+        record.WenTiMiaoShu = CStr(Me.DataGridView1.Rows(rowIndex).Cells(5).Value)
+        record.ShangYiWangDianDaiMa = CStr(Me.DataGridView1.Rows(rowIndex).Cells(6).Value)
+        record.ShangYiWangDianMingCheng = CStr(Me.DataGridView1.Rows(rowIndex).Cells(7).Value)
+        record.CaoZuoWangDianDaiMa = CStr(Me.DataGridView1.Rows(rowIndex).Cells(8).Value)
+        record.CaoZuoWangDianMingCheng = CStr(Me.DataGridView1.Rows(rowIndex).Cells(9).Value)
+        record.YeWuYuanGongHao = CStr(Me.DataGridView1.Rows(rowIndex).Cells(10).Value)
+        record.YeWuYuanXingMing = CStr(Me.DataGridView1.Rows(rowIndex).Cells(11).Value)
+        record.YeWuYuanDianHua = CStr(Me.DataGridView1.Rows(rowIndex).Cells(12).Value)
+        record.CaoZuoYuanGongHao = CStr(Me.DataGridView1.Rows(rowIndex).Cells(13).Value)
+        record.CaoZuoYuanXingMing = CStr(Me.DataGridView1.Rows(rowIndex).Cells(14).Value)
+        record.CaoZuoDianNaoIP = CStr(Me.DataGridView1.Rows(rowIndex).Cells(15).Value)
 
         Return record
     End Function
+
+    ' The protector's per-instance start-up hook. Its content is not in the source; here it does
+    ' nothing.
+    Private Shared Sub san(ByVal instance As Object)
+    End Sub
+
+    Private Sub saa(ByVal record As Delivery.ShipmentRecord)
+        Me.DataGridView1.Rows.Add(record.OrderNumber, record.ShangBaoRiQi, record.ZhongLiang, record.DaiShouJinE, record.ArrivalPayAmount, record.WenTiMiaoShu, record.ShangYiWangDianDaiMa, record.ShangYiWangDianMingCheng, record.CaoZuoWangDianDaiMa, record.CaoZuoWangDianMingCheng, record.YeWuYuanGongHao, record.YeWuYuanXingMing, record.YeWuYuanDianHua, record.CaoZuoYuanGongHao, record.CaoZuoYuanXingMing, record.CaoZuoDianNaoIP)
+        entryCount += 1
+        Me.Label2.Text = CStr(entryCount)
+    End Sub
+
+    Private Sub sae(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs)
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
+            Me.DataGridView1.CurrentCell = Me.DataGridView1.Rows(e.RowIndex).Cells(Math.Max(e.ColumnIndex, 0))
+        End If
+    End Sub
+
+    Private Sub sad(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            Dim rowIndex As Integer = Me.DataGridView1.CurrentCell.RowIndex
+            Dim record As Delivery.ShipmentRecord = ReadRowRecord(rowIndex)
+            Dim confirmDialog As New App.Dialogs2.ConfirmationDialog(record.OrderNumber, ResourceStrings.zuo(3560))
+            If confirmDialog.ShowDialog() = DialogResult.OK Then
+                Dim connector As New App.Sales.Connections.DatabaseConnector(CType(2, cw.ln.LoadMode))
+                connector.MySqlLink.ApplySettings(loaderSettings)
+                connector.TryOpen()
+                If App.Reports.ReportDataAccess.InsertRecordLog(record.OrderNumber, LocalStorage.Options.WangDianDaiMa, record.ShangBaoRiQi, connector.GetMySqlConnection()) Then
+                    Me.DataGridView1.Rows.RemoveAt(rowIndex)
+                Else
+                    ao.AccessChecker.fyk()
+                End If
+                connector.IsOpen()
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
 
     ''' <summary>
     ''' The note is saved to the INI file only while the default type is selected. A note typed

@@ -156,8 +156,9 @@ Friend Class OrderSubmissionForm
         connector = New DatabaseConnector(cw.ConnectionOptions.LoadMode.Server)
         connector.MySqlLink.ApplySettings(dbSettings)
         connector.TryOpen()
-        Me.Invoke(New EventHandler(AddressOf BindFirstGrid), New Object() {DeliveryData2.QueryTable(salesmanName, connector.GetMySqlConnection())})
-        Me.Invoke(New EventHandler(AddressOf BindSecondGrid), New Object() {DeliveryData2.QueryByCondition(salesmanName, StartPicker, EndPicker, connector.GetMySqlConnection())})
+        ' Mono's Invoke hands the array to the delegate as its parameters, so both are given.
+        Me.Invoke(New EventHandler(AddressOf BindFirstGrid), New Object() {DeliveryData2.QueryTable(salesmanName, connector.GetMySqlConnection()), EventArgs.Empty})
+        Me.Invoke(New EventHandler(AddressOf BindSecondGrid), New Object() {DeliveryData2.QueryByCondition(salesmanName, StartPicker, EndPicker, connector.GetMySqlConnection()), EventArgs.Empty})
         connector.IsOpen()
     End Sub
 

@@ -296,6 +296,19 @@ Partial Friend Class DeliveryReceiptForm
         Return hisList
     End Function
 
+    Private Sub ChongIn(ByVal hisList As Waybill2)
+        Me.DataGridView1.Rows.Add(hisList.OrderNumber, hisList.QianShouRiQi, hisList.QianShouZhuangTai, hisList.QianShouRen, hisList.ZhongLiang, hisList.DaiShouJinE, hisList.DestinationPaymentAmount, hisList.DispatchFee, hisList.ShangYiWangDianDaiMa, hisList.ShangYiWangDianMingCheng, hisList.CaoZuoWangDianDaiMa, hisList.CaoZuoWangDianMingCheng, hisList.YeWuYuanGongHao, hisList.YeWuYuanXingMing, hisList.YeWuYuanDianHua, hisList.CaoZuoYuanGongHao, hisList.CaoZuoYuanXingMing, hisList.CaoZuoDianNaoIP)
+        scanCount += 1
+        recordTotal += 1
+        Me.Label2.Text = CStr(scanCount)
+    End Sub
+
+    Private Sub DataGridView1_CellMouseDown(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs)
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
+            Me.DataGridView1.CurrentCell = Me.DataGridView1.Rows(e.RowIndex).Cells(Math.Max(e.ColumnIndex, 0))
+        End If
+    End Sub
+
     Private Sub TextBox2_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress
         ' Enter in the signer box moves to the waybill box. Marking the key handled stops the
         ' beep.
