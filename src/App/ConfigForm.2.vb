@@ -11,7 +11,11 @@ Namespace App
 Partial Friend Class ConfigForm
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents Timer3 As System.Windows.Forms.Timer
+    ''' <summary>
+    ''' This timer raises Tick on the UI thread, so its handler can touch controls directly, unlike
+    ''' DoWork on the BackgroundWorkers.
+    ''' </summary>
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents CheckBox4 As System.Windows.Forms.CheckBox
     Friend WithEvents CheckBox5 As System.Windows.Forms.CheckBox
     Friend WithEvents TextBox3 As Widgets3.PromptTextBox

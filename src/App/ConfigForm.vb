@@ -31,16 +31,16 @@ Partial Class ConfigForm
     End Sub
 
     Friend WithEvents _backgroundLoader As System.ComponentModel.BackgroundWorker
-    Friend WithEvents _pathTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents _sortComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
+    Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
     Friend WithEvents _gridContextMenu As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents _includeSubfoldersCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox2 As System.Windows.Forms.CheckBox
     Friend WithEvents _hintToolTip As System.Windows.Forms.ToolTip
     Friend WithEvents _sizeLabel As System.Windows.Forms.Label
     Friend WithEvents _dateLabel As System.Windows.Forms.Label
     Friend WithEvents _optionsGroupBox As System.Windows.Forms.GroupBox
-    Friend WithEvents _matchCaseCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents _extensionTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents CheckBox3 As System.Windows.Forms.CheckBox
+    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
     Friend WithEvents _nameLabel As System.Windows.Forms.Label
     Friend WithEvents _nameTextBox As System.Windows.Forms.TextBox
     Friend WithEvents _typeComboBox As System.Windows.Forms.ComboBox
@@ -49,24 +49,11 @@ Partial Class ConfigForm
     Friend WithEvents _titleLabel As System.Windows.Forms.Label
     Friend WithEvents _resultsGroupBox As System.Windows.Forms.GroupBox
     Friend WithEvents _helpLinkLabel As System.Windows.Forms.LinkLabel
-    Friend WithEvents _statusLabel As System.Windows.Forms.Label
-    Friend WithEvents _resultsGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
     Friend WithEvents _rowContextMenu As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents _deleteMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents _refreshWorker As System.ComponentModel.BackgroundWorker
-    ''' <summary>
-    ''' This timer raises Tick on the UI thread, so its handler can touch controls directly, unlike
-    ''' DoWork on the BackgroundWorkers.
-    ''' </summary>
-    Friend WithEvents _pollTimer As System.Windows.Forms.Timer
-    Friend WithEvents _enableCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents _detailsCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents _searchBox As Widgets3.PromptTextBox
-    Friend WithEvents _headerPanel As Layout2.DoubleBufferedPanel
-    Friend WithEvents _footerPanel As Layout2.DoubleBufferedPanel
-    Friend WithEvents _bottomPanel As Layout2.DoubleBufferedPanel
-    Friend WithEvents _mainSplitter As SplitterControls.ThreeDSplitter
-    Friend WithEvents _statusPanel As Layout2.DoubleBufferedPanel
 
     Private _rowData As Object
     Private _lastQuery As Object
