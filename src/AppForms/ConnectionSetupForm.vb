@@ -26,7 +26,9 @@ Friend Class ConnectionSetupForm
     Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         ' Runs on the worker thread, so the result goes into a field that RunWorkerCompleted reads
         ' back on the UI thread.
-        connected = CType(LocalStorage.PrimaryBuffer, DatabaseConnector).TryOpen()
+        ' The SQL Server link configured from the boxes is the one tested; TryOpen would open the
+        ' link of the buffer's MySQL mode instead.
+        connected = CType(LocalStorage.PrimaryBuffer, DatabaseConnector).SqlLink.TryOpenConnection()
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
@@ -67,7 +69,7 @@ Friend Class ConnectionSetupForm
         ' If TryOpen throws, the field keeps this False and the failure dialog is shown.
         connected = False
         Try
-            CType(LocalStorage.PrimaryBuffer, DatabaseConnector).IsOpen()
+            CType(LocalStorage.PrimaryBuffer, DatabaseConnector).SqlLink.TryCloseConnection()
         Catch ex As Exception
         End Try
         ' The new values must be applied before the worker starts, or TryOpen would test the old

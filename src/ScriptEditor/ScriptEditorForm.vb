@@ -50,6 +50,27 @@ Partial Friend Class ScriptEditorForm
         End If
     End Sub
 
+    Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+        Dim connector As DatabaseConnector = New DatabaseConnector(cw.ConnectionOptions.LoadMode.MySql)
+        connector.MySqlLink.ApplySettings(resourceLoader)
+        loadSucceeded = False
+        If connector.TryOpen() Then
+            loadSucceeded = ScriptDataAccess.LoadScriptNames(scriptNames, connector.GetMySqlConnection())
+        End If
+        connector.IsOpen()
+    End Sub
+
+    Private Sub BackgroundWorker2_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker2.DoWork
+        Dim filter As String = CStr(Me.Invoke(New Func(Of String)(AddressOf BsInquireText1.GetInputText))).Trim()
+        Dim connector As DatabaseConnector = New DatabaseConnector(cw.ConnectionOptions.LoadMode.MySql)
+        connector.MySqlLink.ApplySettings(resourceLoader)
+        loadSucceeded = False
+        If connector.TryOpen() Then
+            loadSucceeded = ScriptDataAccess.LoadFilteredNames(scriptNames, filter, connector.GetMySqlConnection())
+        End If
+        connector.IsOpen()
+    End Sub
+
     ''' <summary>
     ''' The list is cleared before the flag is checked, so a failed load leaves it empty rather than
     ''' showing stale names. When the flag is true, scriptNames must hold an array; an empty array
@@ -78,7 +99,9 @@ Partial Friend Class ScriptEditorForm
         tempBox.Text = Me.RichTextBox1.Text
         Dim highlighter As CSyntax = New CSyntax
         highlighter.HighLightRichEdit(tempBox)
-        Me.RichTextBox1.Rtf = tempBox.Rtf
+        ' Mono's RichTextBox reads the last paragraph mark of its own Rtf as one more line end, so
+        ' that mark is dropped; an empty text has nothing to colour and is left as it is.
+        If tempBox.TextLength > 0 Then Me.RichTextBox1.Rtf = System.Text.RegularExpressions.Regex.Replace(tempBox.Rtf, "\\par\s*}\s*$", "}")
         Me.RichTextBox1.SelectionStart = CInt(selStart)
         Me.RichTextBox1.SelectionLength = CInt(selLength)
     End Sub
@@ -161,13 +184,18 @@ Partial Friend Class ScriptEditorForm
             Dim script As TextbookInfo = New TextbookInfo
             script.JiaoBenMingCheng = currentScriptName
             script.JiaoBenNeiRong = Me.RichTextBox1.Text
-            If ScriptDataAccess.UpdateScriptRecord(script) Then
+            ' UpdateScriptRecord writes through the shared SecondaryBuffer, which nothing opens; the
+            ' update runs on an opened connection, keyed by the name, as on the other save paths.
+            Dim connector As DatabaseConnector = New DatabaseConnector(cw.ConnectionOptions.LoadMode.MySql)
+            connector.MySqlLink.ApplySettings(resourceLoader)
+            If connector.TryOpen() AndAlso ScriptDataAccess.UpdateEntity(script, currentScriptName, connector.GetMySqlConnection()) Then
                 Dim ok As DraggableForm = New DraggableForm(ResourceStrings.GetString(62760), ResourceStrings.GetString(3560))
                 ok.ShowDialog()
             Else
                 Dim failed As DraggableForm = New DraggableForm(ResourceStrings.GetString(63956), ResourceStrings.GetString(3560))
                 failed.ShowDialog()
             End If
+            connector.IsOpen()
         Else
             Dim f As es.ValidatedEntryForm = New es.ValidatedEntryForm
             f.ShowDialog()

@@ -311,7 +311,8 @@ Namespace ShopManagement
             If isOpened Then
                 ' DoWork runs on a worker thread, so binding the grid must go through Invoke onto
                 ' the UI thread.
-                Me.Invoke(New EventHandler(AddressOf Me.BindDataTable), New Object() {ShopQueries.QueryByFilter(connector.GetMySqlConnection())})
+                ' Both arguments are passed: Mono calls the delegate with the array as given.
+                Me.Invoke(New EventHandler(AddressOf Me.BindDataTable), New Object() {ShopQueries.QueryByFilter(connector.GetMySqlConnection()), EventArgs.Empty})
             End If
             connector.IsOpen()
         End Sub

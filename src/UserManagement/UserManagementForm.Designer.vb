@@ -124,13 +124,11 @@ Partial Class UserManagementForm
         Me.ToolStripLabel1.Text = "添加"
         Me.ToolStripLabel1.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         Me.ToolStripLabel1.ToolTipText = "ToolTip1"
-        Me.ToolStripLabel1.Visible = False
         '
         'ToolStripSeparator1
         '
         Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
         Me.ToolStripSeparator1.Size = New System.Drawing.Size(6, 25)
-        Me.ToolStripSeparator1.Visible = False
         '
         'ToolStripLabel2
         '
@@ -152,13 +150,11 @@ Partial Class UserManagementForm
         Me.ToolStripButton2.Text = "ToolStripButton2"
         Me.ToolStripButton2.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         Me.ToolStripButton2.ToolTipText = "ToolTip3"
-        Me.ToolStripButton2.Visible = False
         '
         'ToolStripSeparator3
         '
         Me.ToolStripSeparator3.Name = "ToolStripSeparator3"
         Me.ToolStripSeparator3.Size = New System.Drawing.Size(6, 25)
-        Me.ToolStripSeparator3.Visible = False
         '
         'ToolStripButton1
         '

@@ -96,6 +96,33 @@ Partial Class UserManagementForm
         End If
     End Sub
 
+    Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+        Dim keys As String() = Nothing
+        yuanshiwenben = False
+        Dim conn As New App.Sales.Connections.DatabaseConnector(cw.ln.LoadMode.MySql)
+        conn.MySqlLink.ApplySettings(dbsetting)
+        If conn.TryOpen() Then
+            yuanshiwenben = StaffManagement.StaffDataAccess.ReadColumnList(keys, conn.GetMySqlConnection())
+            array_list = keys
+        End If
+        conn.IsOpen()
+    End Sub
+
+    Private Sub ComboBox2_DropDown(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim codes As String() = Nothing
+        Dim conn As New App.Sales.Connections.DatabaseConnector(cw.ln.LoadMode.MySql)
+        conn.MySqlLink.ApplySettings(dbsetting)
+        If conn.TryOpen() Then
+            If ShopData.ShopQueries.LoadFirstColumn(codes, conn.GetMySqlConnection()) Then
+                Dim current As String = ComboBox2.Text
+                ComboBox2.Items.Clear()
+                ComboBox2.Items.AddRange(codes)
+                ComboBox2.Text = current
+            End If
+        End If
+        conn.IsOpen()
+    End Sub
+
     '自动处理
     Private Sub new_Treeview_changestatle()
         Me.MyTextBox1.ReadOnly = True
@@ -215,6 +242,9 @@ Partial Class UserManagementForm
         ToolStripButton1.Enabled = True
         ToolStripButton3.Enabled = True
         setline(New StoreManagement.UserAccount())
+        ' A new account needs its GongHao and outlet, which edit mode keeps locked.
+        Me.MyTextBox2.ReadOnly = False
+        Me.ComboBox2.Enabled = True
     End Sub
 
     Private Sub ToolStripButton3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
@@ -238,7 +268,9 @@ Partial Class UserManagementForm
                 ElseIf StaffManagement.StaffDataAccess.CheckLogin(tmp_mx.GongHao, tmp_mx.XingMing, conn.GetMySqlConnection()) Then
                     Dim msg As New App.Dialogs.DraggableForm("Message7", "Title1")
                     msg.ShowDialog()
-                ElseIf StaffManagement.StaffDataAccess.InsertStaff(tmp_mx) Then
+                ' InsertStaff writes through the shared SecondaryBuffer, which nothing opens; the same
+                ' insert runs here on the connection this handler opened.
+                ElseIf StaffManagement.StaffDataAccess.SaveStaffRecord(tmp_mx, conn.GetMySqlConnection()) Then
                     Me.BackgroundWorker1.WorkerReportsProgress = True
                     Me.BackgroundWorker1.WorkerSupportsCancellation = True
                     If Not BackgroundWorker1.IsBusy Then
