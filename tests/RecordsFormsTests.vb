@@ -18,7 +18,8 @@ Public Class RecordsFormsTests
             {6256, "yyyy-MM-dd HH:mm:ss"}, {6990, "' and '"}, {8612, "' and 操作网点代码='"}, {3560, "note"}, {3738, "."}, {3744, "0"},
             {3568, String.Concat(Enumerable.Repeat("/..", 40)) & Ini}, {13074, "main"}, {13190, "lengths"}, {52512, "problem"},
             {42592, " from records_shipment where 单号='"}, {42528, "select 1 from records_shipment where 单号='"},
-            {51356, "insert into records_scan ("}}
+            {51356, "insert into records_scan ("}, {44962, "select 1 from records_receipt where 单号='"},
+            {45026, " from records_receipt where 单号='"}, {45074, "insert into records_receipt ("}}
         Dim ids() As Integer = {30172, 30626, 30758, 30890, 31054}
         Dim plain() As String = {"127.0.0.1", "3306", "apptest", "apptest", "apptest"}
         For i As Integer = 0 To 4
@@ -38,6 +39,10 @@ Public Class RecordsFormsTests
         Exec(conn, "set session sql_notes = 0")
         Exec(conn, "drop table if exists records_shipment")
         Exec(conn, "create table records_shipment (序号 int auto_increment primary key, 单号 varchar(30), 排件日期 datetime, 重量 decimal(10,2), 代收金额 decimal(10,2), 到付金额 decimal(10,2), 派费 decimal(10,2), 上一网点代码 varchar(20), 上一网点名称 varchar(20), 操作网点代码 varchar(20), 操作网点名称 varchar(20), 业务员工号 varchar(20), 业务员姓名 varchar(20), 业务员电话 varchar(20), 操作员工号 varchar(20), 操作员姓名 varchar(20), 操作电脑IP varchar(20))")
+        Exec(conn, "drop table if exists records_scan")
+        Exec(conn, "create table records_scan (XuHao int auto_increment primary key, DanHao varchar(30), CaoZuoRiQi datetime, CaoZuoLeiXing varchar(30), ZhongLiang decimal(10,2), DaiShouJinE decimal(10,2), DaoFuJinE decimal(10,2), QianShouZhuangTai varchar(20), QianShouRen varchar(20), ShangYiWangDianDaiMa varchar(20), ShangYiWangDianMingCheng varchar(20), XiaYiWangDianDaiMa varchar(20), XiaYiWangDianMingCheng varchar(20), CaoZuoWangDianDaiMa varchar(20), CaoZuoWangDianMingCheng varchar(20), YeWuYuanGongHao varchar(20), YeWuYuanXingMing varchar(20), YeWuYuanDianHua varchar(20), CaoZuoYuanGongHao varchar(20), CaoZuoYuanXingMing varchar(20), CaoZuoDianNaoIP varchar(20), WenTiMiaoShu varchar(100))")
+        Exec(conn, "drop table if exists records_receipt")
+        Exec(conn, "create table records_receipt (序号 int auto_increment primary key, 单号 varchar(30), 签收日期 datetime, 签收状态 varchar(20), 签收人 varchar(20), 重量 decimal(10,2), 代收金额 decimal(10,2), 到付金额 decimal(10,2), 派费 decimal(10,2), 上一网点代码 varchar(20), 上一网点名称 varchar(20), 操作网点代码 varchar(20), 操作网点名称 varchar(20), 业务员工号 varchar(20), 业务员姓名 varchar(20), 业务员电话 varchar(20), 操作员工号 varchar(20), 操作员姓名 varchar(20), 操作电脑IP varchar(20))")
         For Each number As String In {Found, Other}
             Exec(conn, "insert into records_shipment values (null, @n, '2024-05-06 10:00:00', 1.5, 20, 3, 1, 'S0', 'prev', 'W1', 'outlet', 'Y7', 'Zhang', '555', 'C0', 'clerk', '10.0.0.1')", number)
         Next
@@ -115,11 +120,13 @@ Public Class RecordsFormsTests
         form.CheckBox1.Checked = False
         Assert.Equal({"查询不到单号"}, Run(Sub() Enter(form.TextBox3, "999999999999")))
         Assert.Equal("", form.TextBox2.Text)
-        ' The shipment is found; the receipt check that follows has blank SQL in the source, so
-        ' the scan ends in the database failure message and nothing is written.
-        Assert.Equal({"数据库查询失败！"}, Run(Sub() Enter(form.TextBox3, Found)))
-        Assert.Equal("", form.TextBox3.Text)
-        Assert.Equal(0, form.DataGridView1.Rows.Count)
+        ' The found shipment is signed once, with its scan-log entry; a second scan shows it again.
+        form.TextBox2.Text = "Li"
+        Assert.Empty(Run(Sub() Enter(form.TextBox3, Found)))
+        Assert.Equal({"新单已记录!"}, Run(Sub() Enter(form.TextBox3, Found)))
+        Assert.Equal("1", Scalar(conn, "select count(*) from records_receipt where 签收人='Li'"))
+        Assert.Equal("1", Scalar(conn, "select count(*) from records_scan where DanHao='" & Found & "'"))
+        Assert.Equal(2, form.DataGridView1.Rows.Count)
         form.Dispose()
         conn.Close()
     End Sub
@@ -167,8 +174,6 @@ Public Class RecordsFormsTests
         Dim conn As MySqlConnection = Prepare(ReportTexts(), "12", note)
         Exec(conn, "drop table if exists records_report")
         Exec(conn, "create table records_report (id int auto_increment primary key, no varchar(30), reported datetime, weight decimal(10,2), cod decimal(10,2), topay decimal(10,2), note varchar(100), prev_code varchar(20), prev_name varchar(20), 操作网点代码 varchar(20), op_name varchar(20), sm_no varchar(20), sm_name varchar(20), sm_phone varchar(20), opr_no varchar(20), opr_name varchar(20), opr_ip varchar(20))")
-        Exec(conn, "drop table if exists records_scan")
-        Exec(conn, "create table records_scan (XuHao int auto_increment primary key, DanHao varchar(30), CaoZuoRiQi datetime, CaoZuoLeiXing varchar(30), ZhongLiang decimal(10,2), DaiShouJinE decimal(10,2), DaoFuJinE decimal(10,2), QianShouZhuangTai varchar(20), QianShouRen varchar(20), ShangYiWangDianDaiMa varchar(20), ShangYiWangDianMingCheng varchar(20), XiaYiWangDianDaiMa varchar(20), XiaYiWangDianMingCheng varchar(20), CaoZuoWangDianDaiMa varchar(20), CaoZuoWangDianMingCheng varchar(20), YeWuYuanGongHao varchar(20), YeWuYuanXingMing varchar(20), YeWuYuanDianHua varchar(20), CaoZuoYuanGongHao varchar(20), CaoZuoYuanXingMing varchar(20), CaoZuoDianNaoIP varchar(20), WenTiMiaoShu varchar(100))")
         Return conn
     End Function
 

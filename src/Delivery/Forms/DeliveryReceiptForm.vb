@@ -112,8 +112,9 @@ Partial Friend Class DeliveryReceiptForm
                         ' An already-signed number is shown again from its saved receipt and
                         ' nothing new is written. This path exits early and skips the shared reset
                         ' below, so the signer box is left as it is whatever CheckBox1 says.
-                        If ReceiptDataAccess.CheckExists(st, hisWt.GetMySqlConnection()) Then
-                            hisList = CType(ReceiptDataAccess.ReadReceiptFields(st, hisWt.GetMySqlConnection()), Waybill2)
+                        ' ReceiptDataAccess, the twin these calls first named, has blank SQL; DataAccess7 holds the same jobs.
+                        If Global.DeliveryData.DataAccess7.ExecuteCheck(st, hisWt.GetMySqlConnection()) Then
+                            hisList = CType(Global.DeliveryData.DataAccess7.MapRecord(st, hisWt.GetMySqlConnection()), Waybill2)
                             Me.ChongIn(hisList)
                             AccessChecker.IsOperationOk()
                             Dim kda As New DraggableForm("新单已记录!", "提示")
@@ -140,7 +141,7 @@ Partial Friend Class DeliveryReceiptForm
                         hisList2 = Me.RowtoKdhm_ShiPai(hisList)
                         ' The scan log is written only after the receipt insert reports success.
                         ' The log call's result is not checked.
-                        If ReceiptDataAccess.RunParameterizedQuery(hisList, hisWt.GetMySqlConnection()) Then
+                        If Global.DeliveryData.DataAccess7.BindAndExecute(hisList, hisWt.GetMySqlConnection()) Then
                             OrderDataAccess.BindSearchParameters(hisList2, hisWt.GetMySqlConnection())
                             AccessChecker.IsOperationDone()
                             Me.ChongIn(hisList)
@@ -193,7 +194,7 @@ Partial Friend Class DeliveryReceiptForm
                 hisWt.TryOpen()
                 ' The grid row is removed only when this call returns True, and only after the
                 ' deletion has been logged.
-                If ReceiptDataAccess.ExecuteLookup(Trim(his), LocalStorage.Options.WangDianDaiMa, hisWt.GetMySqlConnection()) Then
+                If Global.DeliveryData.DataAccess7.ExecuteCommand(Trim(his), hisWt.GetMySqlConnection()) Then
                     Dim hisList2 As New ParcelScanRecord
                     Dim hisList As New Waybill2
                     hisList = Me.RowtoKdhmAt(CInt(His_rq))
