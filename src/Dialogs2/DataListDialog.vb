@@ -42,7 +42,8 @@ Class DataListDialog
     Private Sub ShowReportText(ByVal html As String)
         ' The head page path goes along with the HTML string. It is set in Load, so reports are
         ' only shown after the form has loaded.
-        WebBrowserEx1.NavigateToPage(html, headPagePath)
+        ' NavigateToPage takes the folder its server reads the page's files from: the head page's folder.
+        WebBrowserEx1.NavigateToPage(html, Path.GetDirectoryName(headPagePath))
     End Sub
 
     ''' <summary>
@@ -66,7 +67,8 @@ Class DataListDialog
         ' Invoke is synchronous, so resultTable is assigned on the UI thread before DoWork
         ' returns, and therefore before RunWorkerCompleted runs BuildReport. The query gets the
         ' input trimmed and upper-cased. The table travels as the EventHandler's sender argument.
-        Me.Invoke(New EventHandler(AddressOf SetResultTable), New Object() {OrderDataAccess.QueryByFields(Trim(BsInquireText1.GetInputText().ToUpper()), CType(connector.MySqlLink, MySqlDatabase).Connection)})
+        ' Both EventHandler arguments are passed: Mono's Invoke hands the array over as the argument list.
+        Me.Invoke(New EventHandler(AddressOf SetResultTable), New Object() {OrderDataAccess.QueryByFields(Trim(BsInquireText1.GetInputText().ToUpper()), CType(connector.MySqlLink, MySqlDatabase).Connection), EventArgs.Empty})
         connector.IsOpen()
     End Sub
 

@@ -119,7 +119,7 @@ Namespace HoverControls
         Friend Event Selected As EventHandler
 
 
-        Private Sub EnablePaintStyles(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub EnablePaintStyles(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
             Me.SetStyle(ControlStyles.AllPaintingInWmPaint, True)
             Me.SetStyle(ControlStyles.OptimizedDoubleBuffer, True)
             Me.SetStyle(ControlStyles.UserPaint, True)
