@@ -23,6 +23,11 @@ ByVal lParam As Int32) As Int32
     Public Sub New()
         InitializeInstance(Me)
         InitializeComponent()
+        PortPoller.Attach(components, SerialPort1, AddressOf OnSerialDataReceived)
+    End Sub
+
+    ' Per-instance start-up hook of the protector; its content is not in the source.
+    Private Shared Sub InitializeInstance(ByVal instance As Object)
     End Sub
 
     Private Sub TerminalForm_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
@@ -86,6 +91,17 @@ ByVal lParam As Int32) As Int32
         ComboBox1.Text = IniFile.fcq(Application.StartupPath & ResourceStrings.zuo(3568), ResourceStrings.zuo(3594), ResourceStrings.zuo(3670), "")
         ComboBox2.Text = IniFile.fcq(Application.StartupPath & ResourceStrings.zuo(3568), ResourceStrings.zuo(3594), ResourceStrings.zuo(3690), "")
         ComboBox3.Text = IniFile.fcq(Application.StartupPath & ResourceStrings.zuo(3568), ResourceStrings.zuo(3594), ResourceStrings.zuo(3714), "")
+    End Sub
+
+    Private Sub UtilityStep()
+        Try
+            SerialPort1.PortName = portnamebox.Text
+            SerialPort1.BaudRate = CInt(baudratebox.Text)
+            SerialPort1.DataBits = CInt(ComboBox1.Text)
+            SerialPort1.StopBits = CType(CInt(ComboBox2.Text), System.IO.Ports.StopBits)
+            SerialPort1.Parity = CType(CInt(ComboBox3.Text), System.IO.Ports.Parity)
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Sub SaveSettings()

@@ -145,7 +145,8 @@ Partial Class SyncForm
         End Try
         Try
             listenSocket.Listen(5)
-            Me.BeginInvoke(New EventHandler(AddressOf OnLogRequest), New Object() {ResourceStrings.zuo(62906)})
+            ' The EventArgs goes along: Mono passes BeginInvoke's arguments to the handler as they are.
+            Me.BeginInvoke(New EventHandler(AddressOf OnLogRequest), New Object() {ResourceStrings.zuo(62906), EventArgs.Empty})
             serverRunning = True
             listening = True
             While True
@@ -154,7 +155,7 @@ Partial Class SyncForm
                 currentClient = AllocateClient(remoteEndPoint.Address.ToString(), remoteEndPoint.Port, clientSocket)
                 clients(CInt(currentClient)).WorkerThread = New Thread(AddressOf ReceiveLoop)
                 clients(CInt(currentClient)).WorkerThread.Start()
-                Me.BeginInvoke(New EventHandler(AddressOf OnLogRequest), New Object() {ResourceStrings.zuo(62948)})
+                Me.BeginInvoke(New EventHandler(AddressOf OnLogRequest), New Object() {ResourceStrings.zuo(62948), EventArgs.Empty})
             End While
         Catch ex As Exception
         End Try
@@ -203,22 +204,22 @@ Partial Class SyncForm
             Try
                 received = clients(CInt(index)).Connection.Receive(buffer)
             Catch ex As Exception
-                Me.BeginInvoke(New EventHandler(AddressOf OnLogRequest), New Object() {ResourceStrings.zuo(62966)})
+                Me.BeginInvoke(New EventHandler(AddressOf OnLogRequest), New Object() {ResourceStrings.zuo(62966), EventArgs.Empty})
                 clients(CInt(index)).InUse = False
                 clients(CInt(index)).Connection = Nothing
                 clients(CInt(index)).WorkerThread.Abort()
             End Try
             Try
                 text = Encoding.UTF8.GetString(buffer, 0, received)
-                Me.BeginInvoke(New EventHandler(AddressOf OnCommandTick), New Object() {index.ToString() & ResourceStrings.zuo(62984) & text.Trim()})
+                Me.BeginInvoke(New EventHandler(AddressOf OnCommandTick), New Object() {index.ToString() & ResourceStrings.zuo(62984) & text.Trim(), EventArgs.Empty})
                 If text = "" Then
-                    Me.BeginInvoke(New EventHandler(AddressOf OnLogRequest), New Object() {ResourceStrings.zuo(62966)})
+                    Me.BeginInvoke(New EventHandler(AddressOf OnLogRequest), New Object() {ResourceStrings.zuo(62966), EventArgs.Empty})
                     clients(CInt(index)).InUse = False
                     clients(CInt(index)).Connection = Nothing
                     clients(CInt(index)).WorkerThread.Abort()
                 End If
             Catch ex As Exception
-                Me.BeginInvoke(New EventHandler(AddressOf OnLogRequest), New Object() {index.ToString() & ResourceStrings.zuo(62990)})
+                Me.BeginInvoke(New EventHandler(AddressOf OnLogRequest), New Object() {index.ToString() & ResourceStrings.zuo(62990), EventArgs.Empty})
             End Try
         End While
     End Sub
@@ -280,7 +281,7 @@ Partial Class SyncForm
         Dim billNumber As String = ""
         Dim employeeCode As String = ""
         Dim parts() As String = message.Trim().Split("|"c)
-        If parts.Length >= 4 Then
+        If parts.Length >= 5 Then
             operatorCode = parts(2)
             employeeCode = parts(3)
             billNumber = parts(4)
@@ -308,7 +309,7 @@ Partial Class SyncForm
         Dim billNumber As String = ""
         Dim signer As String = ""
         Dim parts() As String = message.Trim().Split("|"c)
-        If parts.Length >= 4 Then
+        If parts.Length >= 5 Then
             operatorCode = parts(2)
             billNumber = parts(3)
             signer = parts(4)
@@ -365,7 +366,6 @@ Partial Class SyncForm
                     SendReply((1002L).ToString() & ResourceStrings.zuo(63198), clientIndex)
                 ElseIf account.WangDianDaiMa <> CType(LocalStorage.Options, UserAccount).WangDianDaiMa Then
                     SendReply((1003L).ToString() & ResourceStrings.zuo(63170), clientIndex)
-                    Exit Sub
                 Else
                     SendReply((1002L).ToString() & ResourceStrings.zuo(63198), clientIndex)
                 End If
@@ -412,7 +412,7 @@ Partial Class SyncForm
         Dim billNumber As String = ""
         Dim previousStation As String = ""
         Dim parts() As String = message.Trim().Split("|"c)
-        If parts.Length >= 4 Then
+        If parts.Length >= 5 Then
             operatorCode = parts(2)
             billNumber = parts(3)
             previousStation = parts(4)
@@ -589,11 +589,13 @@ Partial Class SyncForm
         conn.MySqlLink.ApplySettings(resourceLoader)
         conn.TryOpen()
         If ReceiptDataAccess.CheckExists(billNumber, conn.GetMySqlConnection()) Then
+            conn.IsOpen()
             Return 2
         Else
             Dim delivery As DeliveryRecord = New DeliveryRecord()
             delivery = ShipmentDataAccess.MapRecord(billNumber, CType(LocalStorage.Options, UserAccount).WangDianDaiMa, conn.GetMySqlConnection())
             If delivery.WaybillNumber = "" Then
+                conn.IsOpen()
                 Return 4
             Else
                 Dim waybill As Waybill2 = New Waybill2()
@@ -609,8 +611,10 @@ Partial Class SyncForm
                 scan = BuildSignScan(waybill)
                 If ReceiptDataAccess.RunParameterizedQuery(waybill, conn.GetMySqlConnection()) Then
                     OrderDataAccess.BindSearchParameters(scan, conn.GetMySqlConnection())
+                    conn.IsOpen()
                     Return 1
                 Else
+                    conn.IsOpen()
                     Return 0
                 End If
             End If
@@ -658,6 +662,15 @@ Partial Class SyncForm
         scan.CaoZuoDianNaoIP = LocalStorage.KeyText
         Return scan
     End Function
+
+    Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
+        Dim conn As DatabaseConnector = New DatabaseConnector(CType(2, cw.ln.LoadMode))
+        conn.MySqlLink.ApplySettings(resourceLoader)
+        conn.TryOpen()
+        sendFirstList = ShopQueries.LoadFirstColumn(firstList, conn.GetMySqlConnection())
+        sendThirdList = QueryHelper.LoadStringRows(thirdList, conn.GetMySqlConnection())
+        conn.IsOpen()
+    End Sub
 
     Private Sub Timer3_Tick(sender As Object, e As EventArgs) Handles Timer3.Tick
         BackgroundWorker1.WorkerReportsProgress = True
