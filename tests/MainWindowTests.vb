@@ -1,5 +1,5 @@
 Public Class MainWindowTests
-    <Fact(Skip:="App.Courier.MainForm stays on the Compile Remove list until the forms it opens compile")>
+    <Fact>
     Public Sub MainWindowLaysOutItsControlsAndSelectsAnOpenTabAgain()
         Dim mainType As Type = GetType(i.BsTabControl).Assembly.GetType("App.Courier.MainForm", True)
         Using form As Form = DirectCast(Activator.CreateInstance(mainType), Form)
