@@ -168,7 +168,7 @@ Public Class DataTests
         UseDatabaseTable()
         Dim connector As DatabaseConnector = Open(cw.ln.LoadMode.MySqlCon)
         Dim conn As MySqlConnection = connector.GetMySqlConnection()
-        Recreate(conn, "data_staff", "序号 int auto_increment primary key, 工号 varchar(20), 姓名 varchar(20), 密码 varchar(20), 管理员 varchar(20), 所属王店 varchar(20), 权限 varchar(20), 启用 varchar(20), 电脑端有效日期 datetime, 移动端有效日期 datetime")
+        Recreate(conn, "data_staff", "序号 int auto_increment primary key, 工号 varchar(20), 姓名 varchar(20), 密码 varchar(20), 管理员 varchar(20), 所属王店 varchar(20), 权限 varchar(20), 启用 varchar(20), 电脑端有效日期 datetime, 移动端有效日期 datetime, DianNaoDuanID varchar(20) default '', YiDongDuanID varchar(20) default ''")
         ' Nothing in the program opens the shared connection the fixed insert uses; the test does.
         Dim buffer As DatabaseConnector = AppStorage.LocalStorage.SecondaryBuffer
         buffer.Configure()

@@ -64,5 +64,15 @@ Class CodeRecord
         parts(6) = Resources2.ResourceStrings.zuo(6684)
         Return String.Concat(parts)
     End Function
+
+    ' Id 5566 names the first property of every record class that lists it (ShopInfo's XuHao), so each answers to that name.
+    Public Property XuHao As Integer
+        Get
+            Return SequenceNumber
+        End Get
+        Set(value As Integer)
+            SequenceNumber = value
+        End Set
+    End Property
 End Class
 End Namespace

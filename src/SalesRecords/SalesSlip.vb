@@ -126,5 +126,15 @@ Partial Friend Class SalesSlip
     Friend Shared Sub RunPendingTask()
         Platform.AppBootstrap.zwy()
     End Sub
+
+    ' Id 5566 names the first property of every record class that lists it (ShopInfo's XuHao), so each answers to that name.
+    Public Property XuHao As Integer
+        Get
+            Return SequenceNumber
+        End Get
+        Set(value As Integer)
+            SequenceNumber = value
+        End Set
+    End Property
 End Class
 End Namespace

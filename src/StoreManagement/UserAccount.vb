@@ -1,9 +1,9 @@
 Namespace StoreManagement
 Friend Class UserAccount
-    ' The columns of DianNaoDuanID and YiDongDuanID are named in no visible SQL, so the tables hold the other ten.
-    Public Shared LabelTable As String() = New String() {"序号", "工号", "姓名", "密码", "管理员", "所属王店", "权限", "启用", "电脑端有效日期", "移动端有效日期"}
-    Public Shared LabelTableB As String() = New String() {"SerialNumber", "GongHao", "XingMing", "Password", "GuanLiYuan", "WangDianDaiMa", "QuanXian", "QiYong", "DianNaoDuan", "YiDongDuan"}
-    Public Shared LabelTableC As String() = New String() {Resources2.ResourceStrings.GetString(6222), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6238), Resources2.ResourceStrings.GetString(6238)}
+    ' No visible SQL names the columns of DianNaoDuanID and YiDongDuanID; they bear the names of their properties.
+    Public Shared LabelTable As String() = New String() {"序号", "工号", "姓名", "密码", "管理员", "所属王店", "权限", "启用", "电脑端有效日期", "移动端有效日期", "DianNaoDuanID", "YiDongDuanID"}
+    Public Shared LabelTableB As String() = New String() {"SerialNumber", "GongHao", "XingMing", "Password", "GuanLiYuan", "WangDianDaiMa", "QuanXian", "QiYong", "DianNaoDuan", "YiDongDuan", "DianNaoDuanID", "YiDongDuanID"}
+    Public Shared LabelTableC As String() = New String() {Resources2.ResourceStrings.GetString(6222), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6238), Resources2.ResourceStrings.GetString(6238), Resources2.ResourceStrings.GetString(6230), Resources2.ResourceStrings.GetString(6230)}
     Public Memo As Object
     Public Property SerialNumber As Int32
     Public Property GongHao As String = ""

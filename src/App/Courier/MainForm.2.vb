@@ -42,6 +42,8 @@ Partial Class MainForm
         ' Connection is held as Object and cast here. It must already hold a DatabaseConnector, or
         ' this line throws before the worker is started.
         PresentTaskItem(CType(Connection, App.Sales.Connections.DatabaseConnector).MySqlLink, LocalStorage.Tracker)
+        ' The shared connection the data classes take (LocalStorage.SecondaryBuffer) is set up and opened with this one.
+        PresentTaskItem(LocalStorage.SecondaryBuffer.MySqlLink, LocalStorage.Tracker)
 
         SetTimerEnabled(GetDesignerItemA(Me), True)
 
@@ -352,6 +354,7 @@ Partial Class MainForm
         Dim ready As Boolean
         Try
             IsRunning = LoadRepositoryNames(Connection)
+            LoadRepositoryNames(LocalStorage.SecondaryBuffer)
             ready = IsRunning
             If ready Then
                 ' FirstRunTime is passed ByRef, so a successful read replaces the clock base that

@@ -25,5 +25,15 @@ Friend Class TextbookInfo
         list(6) = ResourceStrings.zuo(6684)
         Return String.Concat(list)
     End Function
+
+    ' Id 5566 names the first property of every record class that lists it (ShopInfo's XuHao), so each answers to that name.
+    Public Property XuHao As Integer
+        Get
+            Return SequenceNo
+        End Get
+        Set(value As Integer)
+            SequenceNo = value
+        End Set
+    End Property
 End Class
 End Namespace

@@ -171,5 +171,15 @@ Friend Class WaybillRecord
         str(26) = Resources2.ResourceStrings.zuo(6684)
         Return String.Concat(str)
     End Function
+
+    ' Id 5566 names the first property of every record class that lists it (ShopInfo's XuHao), so each answers to that name.
+    Public Property XuHao As Integer
+        Get
+            Return SerialNumber
+        End Get
+        Set(value As Integer)
+            SerialNumber = value
+        End Set
+    End Property
 End Class
 End Namespace
