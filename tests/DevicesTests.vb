@@ -216,7 +216,7 @@ Public Class TerminalServerTests
         Recreate("dev_waybill", Logistics.Waybill.WaybillRecord.StringTableA, Logistics.Waybill.WaybillRecord.StringTableC)
         Recreate("dev_delivery", App.Sales.Records.DeliveryRecord.LabelTableOne, App.Sales.Records.DeliveryRecord.LabelTableThree)
         Recreate("dev_scan", Logistics.ParcelScanRecord.PrimaryTexts, Logistics.ParcelScanRecord.TertiaryTexts)
-        Run("insert into dev_staff values (1,'T01','赵一','pw','','W1','','1','2030-01-01','2030-01-01')",
+        Run("insert into dev_staff values (1,'T01','赵一','pw','','W1','','1','2030-01-01','2030-01-01','','')",
             "insert into dev_shop (网点代码,网点名称) values ('S1','北站'),('S2','南站')",
             "insert into dev_dispatch values (1,'C1','张三',1,'','111','','1','W1'),(2,'Y7','王五',1,'','555','','1','W1')")
 

@@ -62,8 +62,8 @@ Public Class ManagementTests
     Private Shared Sub PrepareStaffAndShops()
         UseTable(Texts())
         Exec("drop table if exists m_staff", "drop table if exists m_shop",
-             "create table m_staff (序号 int auto_increment primary key, 工号 varchar(20), 姓名 varchar(20), 密码 varchar(20), 管理员 varchar(20), 所属王店 varchar(20), 权限 varchar(200), 启用 varchar(20), 电脑端有效日期 datetime, 移动端有效日期 datetime)",
-             "insert into m_staff values (null, 'A01', '张三', 'pw', 'Option4', 'W1', '10,1013,12,', 'Option1', '2024-01-01', '2024-01-01')",
+             "create table m_staff (序号 int auto_increment primary key, 工号 varchar(20), 姓名 varchar(20), 密码 varchar(20), 管理员 varchar(20), 所属王店 varchar(20), 权限 varchar(200), 启用 varchar(20), 电脑端有效日期 datetime, 移动端有效日期 datetime, DianNaoDuanID varchar(20) default '', YiDongDuanID varchar(20) default '')",
+             "insert into m_staff values (null, 'A01', '张三', 'pw', 'Option4', 'W1', '10,1013,12,', 'Option1', '2024-01-01', '2024-01-01', '', '')",
              "create table m_shop (序号 int auto_increment primary key, 代码 varchar(20), 名称 varchar(20), 省份 varchar(20), 地址 varchar(50), 负责人 varchar(20), 电话 varchar(20), 启用 varchar(20), 位数 varchar(20))",
              "insert into m_shop values (null, 'W1', '一店', '浙江', '一路', '赵', '1', '启用', '12'), (null, 'W2', '二店', '江苏', '二路', '钱', '2', '启用', '12')")
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
