@@ -163,7 +163,7 @@ Public Class TerminalServerTests
             {58572, "select 工号 from dev_dispatch order by 序号"}, {58740, " from dev_dispatch where 工号='"}, {58786, " from dev_dispatch where 工号='"},
             {48890, "select 1 from dev_waybill where 单号='"}, {48954, " from dev_waybill where 单号='"}, {49002, "insert into dev_waybill ("}, {49040, "update dev_waybill set "},
             {42528, "select 1 from dev_delivery where 单号='"}, {42592, " from dev_delivery where 单号='"}, {42640, "insert into dev_delivery ("}, {42678, "update dev_delivery set "},
-            {51356, "insert into dev_scan ("}}
+            {44962, "select 1 from dev_receipt where 单号='"}, {45074, "insert into dev_receipt ("}, {51356, "insert into dev_scan ("}}
     End Function
 
     ' A table for each record class the server writes or reads, with the columns the class's own tables name.
@@ -216,6 +216,7 @@ Public Class TerminalServerTests
         Recreate("dev_waybill", Logistics.Waybill.WaybillRecord.StringTableA, Logistics.Waybill.WaybillRecord.StringTableC)
         Recreate("dev_delivery", App.Sales.Records.DeliveryRecord.LabelTableOne, App.Sales.Records.DeliveryRecord.LabelTableThree)
         Recreate("dev_scan", Logistics.ParcelScanRecord.PrimaryTexts, Logistics.ParcelScanRecord.TertiaryTexts)
+        Recreate("dev_receipt", Dispatch.Waybill2.TextTableA, Dispatch.Waybill2.TextTableC)
         Run("insert into dev_staff values (1,'T01','赵一','pw','','W1','','1','2030-01-01','2030-01-01','','')",
             "insert into dev_shop (网点代码,网点名称) values ('S1','北站'),('S2','南站')",
             "insert into dev_dispatch values (1,'C1','张三',1,'','111','','1','W1'),(2,'Y7','王五',1,'','555','','1','W1')")
@@ -278,12 +279,16 @@ Public Class TerminalServerTests
     End Sub
 
     <Fact>
-    Public Sub DispatchWritesTheDeliveryWithTheCourierAndItsScan()
+    Public Sub DispatchThenSignOffWriteTheirRowsAndScans()
         Assert.Equal("1020|1021|BILL02", Ask("1019|C1|Y7|BILL02"))
+        Assert.Equal("1024|1025|BILL02", Ask("1023|C1|BILL02|赵六"))
+        Assert.Equal("1024|1027|BILL02", Ask("1023|C1|BILL02|赵六"))
+        Assert.Equal("1024|1029|BILL09", Ask("1023|C1|BILL09|赵六"))
 
         Assert.Equal({"BILL02|2024-05-06|Y7|王五|555|W1|C1|李四"},
                      Rows("select 单号, date_format(排件日期,'%Y-%m-%d'), 业务员工号, 业务员姓名, 业务员电话, 操作网点代码, 操作员工号, 操作员姓名 from dev_delivery"))
-        Assert.Equal({"BILL02|派件|Y7"}, Rows("select DanHao, CaoZuoLeiXing, YeWuYuanGongHao from dev_scan"))
+        Assert.Equal({"BILL02|赵六|W1"}, Rows("select 单号, 签收人, 操作网点代码 from dev_receipt"))
+        Assert.Equal({"BILL02|派件|Y7", "BILL02|签收|Y7"}, Rows("select DanHao, CaoZuoLeiXing, YeWuYuanGongHao from dev_scan order by XuHao"))
     End Sub
 
     <Fact>

@@ -588,7 +588,8 @@ Partial Class SyncForm
         Dim conn As DatabaseConnector = New DatabaseConnector(CType(2, cw.ln.LoadMode))
         conn.MySqlLink.ApplySettings(resourceLoader)
         conn.TryOpen()
-        If ReceiptDataAccess.CheckExists(billNumber, conn.GetMySqlConnection()) Then
+        ' ReceiptDataAccess, the twin these calls first named, has blank SQL; DataAccess7 holds the same jobs.
+        If Global.DeliveryData.DataAccess7.ExecuteCheck(billNumber, conn.GetMySqlConnection()) Then
             conn.IsOpen()
             Return 2
         Else
@@ -609,7 +610,7 @@ Partial Class SyncForm
                 waybill.QianShouRen = signer
                 Dim scan As ParcelScanRecord = New ParcelScanRecord()
                 scan = BuildSignScan(waybill)
-                If ReceiptDataAccess.RunParameterizedQuery(waybill, conn.GetMySqlConnection()) Then
+                If Global.DeliveryData.DataAccess7.BindAndExecute(waybill, conn.GetMySqlConnection()) Then
                     OrderDataAccess.BindSearchParameters(scan, conn.GetMySqlConnection())
                     conn.IsOpen()
                     Return 1

@@ -195,6 +195,7 @@ Partial Friend Class MainForm
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        SerialTerminal.PortPoller.Attach(CType(_components, System.ComponentModel.IContainer), _serialPort1, AddressOf OnDataReceived)
     End Sub
 
     ''' <summary>
