@@ -233,11 +233,11 @@ Partial Friend Class ConfigForm
         '
         Me._helpLinkLabel.AutoSize = True
         Me._helpLinkLabel.BackColor = System.Drawing.Color.Transparent
-        Me._helpLinkLabel.Font = New System.Drawing.Font(Resources2.ResourceStrings.GetString(10446), 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me._helpLinkLabel.Location = New System.Drawing.Point(8, 17)
+        Me._helpLinkLabel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me._helpLinkLabel.Location = New System.Drawing.Point(149, 225)
         Me._helpLinkLabel.TabIndex = 2
         Me._helpLinkLabel.TabStop = True
-        Me._helpLinkLabel.Text = Resources2.ResourceStrings.GetString(29820)
+        Me._helpLinkLabel.Text = Resources2.ResourceStrings.GetString(29836)
         '
         'Label2
         '
@@ -317,6 +317,7 @@ Partial Friend Class ConfigForm
         AddHandler Me._helpLinkLabel.LinkClicked, AddressOf Me.OnLinkClicked
         AddHandler Me.CheckBox2.CheckedChanged, AddressOf Me.UpdateControlStates
         AddHandler Me.CheckBox3.CheckedChanged, AddressOf Me.RefreshButtonStates
+        AddHandler Me._deleteMenuItem.Click, AddressOf Me.OnDeleteMenuItemClick
         Me._rowContextMenu.ResumeLayout(False)
         Me.MyPanel1.ResumeLayout(False)
         Me.MyPanel3.ResumeLayout(False)

@@ -38,6 +38,32 @@ Partial Friend Class ConfigForm
         InvokeLmCheck(conn)
     End Sub
 
+    ''' <summary>
+    ''' The grid menu's Delete, whose handler is not in the source: written as the twin pickup form and
+    ''' the delivery records tab delete a bill of this outlet (the scan-log entry is left out: its
+    ''' operation type for a delivery is named nowhere).
+    ''' </summary>
+    Private Sub OnDeleteMenuItemClick(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            Dim rowIndex As Integer = DataGridView1.CurrentCell.RowIndex
+            Dim orderNo As String = CStr(DataGridView1.Rows(rowIndex).Cells(0).Value)
+            If orderNo <> "" AndAlso New App.Dialogs2.ConfirmationDialog(Resources2.ResourceStrings.GetString(11610) & Trim(orderNo), Resources2.ResourceStrings.GetString(11628)).ShowDialog() = DialogResult.OK Then
+                Dim conn As New DatabaseConnector(cw.ln.LoadMode.MySql)
+                SubmitItemArgs(conn.MySqlLink, _dataSource)
+                EvaluateLmFlag(conn)
+                If ShipmentDataAccess.HasCondition(Trim(orderNo), GetStoreCode(LocalStorage.Options), InvokeLmValue(conn)) Then
+                    DataGridView1.Rows.RemoveAt(rowIndex)
+                    Call New App.Dialogs.DraggableForm(Resources2.ResourceStrings.GetString(11640), Resources2.ResourceStrings.GetString(3560)).ShowDialog()
+                Else
+                    Call New App.Dialogs.DraggableForm(Resources2.ResourceStrings.GetString(11654), Resources2.ResourceStrings.GetString(3560)).ShowDialog()
+                End If
+                InvokeLmCheck(conn)
+            End If
+        Catch ex As Exception
+            Call New App.Dialogs.DraggableForm(Resources2.ResourceStrings.GetString(11654), Resources2.ResourceStrings.GetString(3560)).ShowDialog()
+        End Try
+    End Sub
+
     Friend Shared Function GetComboBox1(ByVal form As ConfigForm) As ComboBox
         Return form._typeComboBox
     End Function

@@ -152,11 +152,11 @@ Namespace App.Records
             '
             Me.LinkLabel1.AutoSize = True
             Me.LinkLabel1.BackColor = System.Drawing.Color.Transparent
-            Me.LinkLabel1.Font = New System.Drawing.Font(Resources2.ResourceStrings.GetString(10446), 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-            Me.LinkLabel1.Location = New System.Drawing.Point(8, 17)
+            Me.LinkLabel1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+            Me.LinkLabel1.Location = New System.Drawing.Point(149, 225)
             Me.LinkLabel1.TabIndex = 2
             Me.LinkLabel1.TabStop = True
-            Me.LinkLabel1.Text = Resources2.ResourceStrings.GetString(29820)
+            Me.LinkLabel1.Text = Resources2.ResourceStrings.GetString(29836)
             '
             'Label2
             '
@@ -208,6 +208,7 @@ Namespace App.Records
             Me.Controls.Add(Me.Panel1)
             Me.Text = Resources2.ResourceStrings.GetString(856)
             AddHandler Me.Load, AddressOf Me.OnToggleChanged
+            AddHandler Me.FormClosing, AddressOf Me.HandleFormClosing
             AddHandler Me.BackgroundWorker1.DoWork, AddressOf Me.OnWorkerDoWork
             AddHandler Me.BackgroundWorker1.RunWorkerCompleted, AddressOf Me.OnWorkerCompleted
             AddHandler Me.Timer1.Tick, AddressOf Me.RefreshCaption

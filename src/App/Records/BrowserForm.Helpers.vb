@@ -23,6 +23,12 @@ Namespace App.Records
             HasNextRow(connector)
         End Sub
 
+        ' The main window keeps this tab's slot (GridBound) as it does for the other tabs; closing the
+        ' tab frees it, as the other tabs' FormClosing does.
+        Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
+            My.Forms.MainForm.GridBound = False
+        End Sub
+
         Friend Shared Sub AddEntryToList(ByVal link As Object, ByVal settings As Object)
             DirectCast(link, Global.App.Data.MySql.MySqlDatabase).ApplySettings(DirectCast(settings, Config.ResourceLoader))
         End Sub

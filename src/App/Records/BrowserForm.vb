@@ -93,7 +93,6 @@ Namespace App.Records
             End If
 
             Dim order As New WaybillRecord
-            order = DirectCast(FindOrderByNumber(Me, orderNumber), WaybillRecord)
             If LocalStorage.IsActivated Then
                 Dim shop As New ShopInfo
                 Dim length As Integer = Len(orderNumber)
@@ -103,6 +102,8 @@ Namespace App.Records
                 Me.ComboBox1.Text = GetStoreName(shop)
                 Me.TextBox1.Text = GetStoreCode(shop)
             End If
+            ' Built after the station lookup, so the station found from the number's length is the one stored.
+            order = DirectCast(FindOrderByNumber(Me, orderNumber), WaybillRecord)
 
             If IsOrderValid(Me, order) Then
                 Dim scan As New ParcelScanRecord
