@@ -10,7 +10,7 @@ Public Class QueryTabsTests
     Private Const Summary As String = "select count(*), ifnull(sum(amount), 0) from qtabs where code = '"
     Private Const Range As String = "' and d between '"
 
-    Private Shared Function Texts() As Dictionary(Of Integer, String)
+    Friend Shared Function Texts() As Dictionary(Of Integer, String)
         Dim t As New Dictionary(Of Integer, String) From {
             {11180, "Format"}, {11196, "CustomFormat"}, {11224, "yyyy-MM-dd HH:mm:ss"}, {4296, "Width"},
             {10700, "Value"}, {10714, "yyyy-MM-dd"}, {10738, " 00:00:00"}, {10760, " 23:59:59"},

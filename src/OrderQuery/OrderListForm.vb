@@ -39,9 +39,11 @@ Namespace OrderQuery
 
         Private Sub OrderListForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
             Dim str As Date = CDate(Format(DateTimePicker1.Text, ""))
-            DateTimePicker1.Text = str & ""
+            ' Value, not Text: Mono parses a picker's Text with its own custom format, which the
+            ' date's text does not follow.
+            DateTimePicker1.Value = str
             ' Both pickers start on the same date, so the first query covers a single day.
-            DateTimePicker2.Text = str & ""
+            DateTimePicker2.Value = str
             ' These typed fields refer to the same two picker instances, giving typed access to
             ' Value.
             DateTimePicker3 = CType(DateTimePicker1, DateTimePicker)

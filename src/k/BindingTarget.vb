@@ -49,6 +49,11 @@ Namespace k
         Private Sub OnHostedFormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
             Dim owner As TabControl = TryCast(Parent, TabControl)
             If owner IsNot Nothing Then
+                ' Mono moves neither the selection nor the focus off a page it removes, and fails on
+                ' them later: both leave the page first.
+                Dim index As Integer = owner.TabPages.IndexOf(Me)
+                If owner.SelectedIndex = index Then owner.SelectedIndex = If(index > 0, index - 1, If(owner.TabCount > 1, 1, -1))
+                owner.Focus()
                 owner.TabPages.Remove(Me)
             End If
             Dispose()
