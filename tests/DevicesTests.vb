@@ -93,6 +93,24 @@ Public Class ScaleTests
         End Using
     End Sub
 
+    ' The main window opens the scale named in the INI file at load and keeps the weight it sends.
+    <Fact>
+    Public Sub MainWindowOpensTheScaleFromTheIniAndKeepsItsWeight()
+        For Each pair As String() In {({"port", portName}), ({"baud", "9600"}), ({"databits", "8"}), ({"stopbits", "1"}), ({"parity", "0"}), ({"auto", "1"})}
+            App.Ini.IniFile.fcr(Application.StartupPath & Resources2.ResourceStrings.zuo(3568), "scale", pair(0), pair(1))
+        Next
+        AppStorage.LocalStorage.Options = New StoreManagement.UserAccount()
+        AppStorage.LocalStorage.DefaultSetting = "0"
+        Using main As Form = d.AppContext.aaaa.BSForm
+            main.Show()
+            PumpUntil(Function()
+                          Send("=00.5210=00.5210")
+                          Return CStr(AppStorage.LocalStorage.DefaultSetting) = "125"
+                      End Function)
+            Assert.Equal("125", AppStorage.LocalStorage.DefaultSetting)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub FrameSentWhileNoReadIsPendingIsDroppedAndAFrameWithoutAWeightGivesTheFallback()
         App.Ini.IniFile.fcr(Application.StartupPath & Resources2.ResourceStrings.zuo(3568), "scale", "port", portName)
