@@ -292,5 +292,25 @@ Friend Class ShipmentRecord
             SequenceNumber = value
         End Set
     End Property
+
+    ' Ids 5580 and 5672 name the bill number and the to-pay amount in every record class that lists
+    ' them (WaybillRecord's _DanHao, _DaoFuJinE), so each answers to those names too.
+    Public Property DanHao As String
+        Get
+            Return OrderNumber
+        End Get
+        Set(value As String)
+            OrderNumber = value
+        End Set
+    End Property
+
+    Public Property DaoFuJinE As Decimal
+        Get
+            Return ArrivalPayAmount
+        End Get
+        Set(value As Decimal)
+            ArrivalPayAmount = value
+        End Set
+    End Property
 End Class
 End Namespace

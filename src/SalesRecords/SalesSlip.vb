@@ -136,5 +136,25 @@ Partial Friend Class SalesSlip
             SequenceNumber = value
         End Set
     End Property
+
+    ' Ids 5580 and 5672 name the bill number and the to-pay amount in every record class that lists
+    ' them (WaybillRecord's _DanHao, _DaoFuJinE), so each answers to those names too.
+    Public Property DanHao As String
+        Get
+            Return ReceiptNumber
+        End Get
+        Set(value As String)
+            ReceiptNumber = value
+        End Set
+    End Property
+
+    Public Property DaoFuJinE As Decimal
+        Get
+            Return ArrivalPaymentAmount
+        End Get
+        Set(value As Decimal)
+            ArrivalPaymentAmount = value
+        End Set
+    End Property
 End Class
 End Namespace

@@ -181,5 +181,25 @@ Friend Class WaybillRecord
             SerialNumber = value
         End Set
     End Property
+
+    ' Ids 5580 and 5672 name the bill number and the to-pay amount in every record class that lists
+    ' them (WaybillRecord's _DanHao, _DaoFuJinE), so each answers to those names too.
+    Public Property DanHao As String
+        Get
+            Return BillNumber
+        End Get
+        Set(value As String)
+            BillNumber = value
+        End Set
+    End Property
+
+    Public Property DaoFuJinE As Decimal
+        Get
+            Return CashOnArrivalAmount
+        End Get
+        Set(value As Decimal)
+            CashOnArrivalAmount = value
+        End Set
+    End Property
 End Class
 End Namespace
