@@ -114,6 +114,8 @@ Partial Class SyncForm
             Case 2
                 AppendLog(ResourceStrings.zuo(62834))
                 listenThread = New Thread(AddressOf ListenLoop)
+                ' Background threads, so the program still ends when the main window closes.
+                listenThread.IsBackground = True
                 listenThread.Start()
                 tickCount += 1
                 RefreshTimer.Enabled = True
@@ -123,6 +125,9 @@ Partial Class SyncForm
                     Exit Sub
                 ElseIf listening Then
                     tickCount += 1
+                    RefreshTimer.Enabled = True
+                Else
+                    ' Not bound yet: look again on the next tick.
                     RefreshTimer.Enabled = True
                 End If
             Case 4
@@ -154,6 +159,7 @@ Partial Class SyncForm
                 remoteEndPoint = CType(clientSocket.RemoteEndPoint, IPEndPoint)
                 currentClient = AllocateClient(remoteEndPoint.Address.ToString(), remoteEndPoint.Port, clientSocket)
                 clients(CInt(currentClient)).WorkerThread = New Thread(AddressOf ReceiveLoop)
+                clients(CInt(currentClient)).WorkerThread.IsBackground = True
                 clients(CInt(currentClient)).WorkerThread.Start()
                 Me.BeginInvoke(New EventHandler(AddressOf OnLogRequest), New Object() {ResourceStrings.zuo(62948), EventArgs.Empty})
             End While
