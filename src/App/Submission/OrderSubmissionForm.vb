@@ -131,6 +131,9 @@ Friend Class OrderSubmissionForm
             errorDialog.ShowDialog()
             TextBox3.Text = ""
             e.Handled = True
+        Finally
+            ' Every path lets the scan's connection go; only one closed it before.
+            If connector IsNot Nothing Then connector.IsOpen()
         End Try
     End Sub
 
