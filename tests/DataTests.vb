@@ -50,9 +50,8 @@ Public Class DataTests
         Return connector
     End Function
 
-    ' MySql.Data 6.9 loses the connection on a statement that leaves a note, so notes are off.
     Private Shared Sub Recreate(ByVal connection As MySqlConnection, ByVal table As String, ByVal columns As String)
-        For Each sql As String In {"set session sql_notes = 0", "drop table if exists " & table, "create table " & table & " (" & columns & ")"}
+        For Each sql As String In {"drop table if exists " & table, "create table " & table & " (" & columns & ")"}
             Using command As New MySqlCommand(sql, connection)
                 command.ExecuteNonQuery()
             End Using

@@ -226,8 +226,6 @@ Public Class TerminalServerTests
         TestStrings.UseTable(entries)
         db = New MySqlConnection("server=127.0.0.1;port=3306;database=apptest;uid=apptest;pwd=apptest;charset=utf8mb4")
         db.Open()
-        ' MySql.Data 6.9 loses the connection on a statement that leaves a note, so notes are off.
-        Run("set session sql_notes = 0")
         Recreate("dev_staff", StoreManagement.UserAccount.LabelTable, StoreManagement.UserAccount.LabelTableC)
         Recreate("dev_shop", App.Shops.ShopInfo.PrimaryLabels, App.Shops.ShopInfo.TertiaryLabels)
         Recreate("dev_dispatch", Dispatch2.DispatchRecord.StaticTableA, Dispatch2.DispatchRecord.StaticTableC)

@@ -42,11 +42,10 @@ Public Class ManagementTests
         Return t
     End Function
 
-    ' MySql.Data 6.9 loses the connection on a statement that leaves a note, so notes are off.
     Private Shared Sub Exec(ParamArray statements() As String)
         Using conn As New MySqlConnection(ConnectionText)
             conn.Open()
-            For Each sql As String In {"set session sql_notes = 0"}.Concat(statements)
+            For Each sql As String In statements
                 Call New MySqlCommand(sql, conn).ExecuteNonQuery()
             Next
         End Using

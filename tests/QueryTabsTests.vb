@@ -56,7 +56,7 @@ Public Class QueryTabsTests
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         Using connection As New MySqlConnection("Server=127.0.0.1;Database=apptest;Uid=apptest;Pwd=apptest;SslMode=None;")
             connection.Open()
-            For Each sql As String In {"set session sql_notes = 0", "drop table if exists qtabs",
+            For Each sql As String In {"drop table if exists qtabs",
                     "create table qtabs (id int auto_increment primary key, code varchar(10), d datetime, amount decimal(10,2), outlet varchar(10))",
                     "insert into qtabs (code, d, amount, outlet) values ('A', curdate() + interval 9 hour, 1.5, 'W1'), ('A', curdate() + interval 10 hour, 2.5, 'W1'), " &
                     "('B', curdate() + interval 11 hour, 4, 'W1'), ('C', curdate() + interval 12 hour, 8, 'W2'), ('A', curdate() - interval 2 day, 16, 'W1')"}

@@ -36,7 +36,6 @@ Public Class RecordsFormsTests
         AppStorage.LocalStorage.Options = New StoreManagement.UserAccount With {.WangDianDaiMa = "W1", .GongHao = "C1", .XingMing = "op", .Memo = "outlet"}
         Dim conn As New MySqlConnection("server=127.0.0.1;port=3306;database=apptest;uid=apptest;pwd=apptest")
         conn.Open()
-        Exec(conn, "set session sql_notes = 0")
         Exec(conn, "drop table if exists records_shipment")
         Exec(conn, "create table records_shipment (序号 int auto_increment primary key, 单号 varchar(30), 排件日期 datetime, 重量 decimal(10,2), 代收金额 decimal(10,2), 到付金额 decimal(10,2), 派费 decimal(10,2), 上一网点代码 varchar(20), 上一网点名称 varchar(20), 操作网点代码 varchar(20), 操作网点名称 varchar(20), 业务员工号 varchar(20), 业务员姓名 varchar(20), 业务员电话 varchar(20), 操作员工号 varchar(20), 操作员姓名 varchar(20), 操作电脑IP varchar(20))")
         Exec(conn, "drop table if exists records_scan")

@@ -84,7 +84,6 @@ Public Class ScanJobsTests
             field.SetValue(Nothing, setting.Value)
         Next
         conn.Open()
-        Exec("set session sql_notes = 0")
         Create("scan_salesman", Dispatch2.DispatchRecord.StaticTableA, Dispatch2.DispatchRecord.StaticTableC,
                "(null, 'Y007', 'Zhang', 1.5, '', '555', '', '1', 'W10001')", "(null, 'Y008', 'Li', 2, '', '556', '', '1', 'W10002')")
         Create("scan_shop", App.Shops.ShopInfo.PrimaryLabels, App.Shops.ShopInfo.TertiaryLabels,

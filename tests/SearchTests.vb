@@ -29,7 +29,7 @@ Public Class SearchTests
         Dim columns As String = String.Join(",", Logistics.ParcelScanRecord.PrimaryTexts.Skip(1).Select(Function(c) c & If(c = "CaoZuoRiQi", " datetime", " varchar(40)")))
         Using conn As New MySqlConnection("server=127.0.0.1;port=3306;database=apptest;uid=apptest;pwd=apptest")
             conn.Open()
-            For Each sql As String In {"set session sql_notes = 0", "drop table if exists search_scans", "create table search_scans (" & columns & ")",
+            For Each sql As String In {"drop table if exists search_scans", "create table search_scans (" & columns & ")",
                     "insert into search_scans (DanHao,CaoZuoRiQi,CaoZuoLeiXing,ZhongLiang,QianShouRen,ShangYiWangDianMingCheng,CaoZuoWangDianMingCheng,YeWuYuanXingMing,CaoZuoYuanXingMing,WenTiMiaoShu) values " &
                     "('A100','2024-05-06 10:00:00','SCAN','1.5','S1','P1','O1','Y1','C1',''),('A100','2024-05-07 09:00:00','PROBLEM','1.5','','P1','O2','Y1','C2','broken'),('B200','2024-05-08 08:00:00','SCAN','2','S2','P2','O3','Y2','C3','')"}
                 Using command As New MySqlCommand(sql, conn)

@@ -49,7 +49,7 @@ Public Class SessionTests
         AppStorage.LocalStorage.Tracker = New Config.ResourceLoader()
         IO.File.Delete(Application.StartupPath & Ini)
         If outletCode <> "" Then App.Ini.IniFile.fcr(Application.StartupPath & Ini, "login", "outlet", outletCode)
-        Run("set session sql_notes = 0", "drop table if exists session_staff", "drop table if exists session_shop",
+        Run("drop table if exists session_staff", "drop table if exists session_shop",
             "create table session_staff (序号 int auto_increment primary key, 工号 varchar(20), 姓名 varchar(20), 密码 varchar(20), 管理员 varchar(20), 所属王店 varchar(20), 权限 varchar(20), 启用 varchar(20), 电脑端有效日期 datetime, 移动端有效日期 datetime, DianNaoDuanID varchar(20), YiDongDuanID varchar(20))",
             "insert into session_staff values (null, 'T01', '王五', 'pw', 'yes', 'W1', '10,1013', 'yes', '2020-01-01', '2020-01-01', 'old-pc', '')",
             "create table session_shop (" & String.Join(", ", shopColumns.Select(Function(c, i) c & If(i = 0, " int", " varchar(20)"))) & ")",
@@ -60,7 +60,7 @@ Public Class SessionTests
         Dim result As Object = Nothing
         Using connection As New MySqlConnection("Server=127.0.0.1;Database=apptest;Uid=apptest;Pwd=apptest;SslMode=None;")
             connection.Open()
-            For Each sql As String In {"set session sql_notes = 0"}.Concat(sqls)
+            For Each sql As String In sqls
                 Using command As New MySqlCommand(sql, connection)
                     result = command.ExecuteScalar()
                 End Using
