@@ -86,7 +86,8 @@ Friend Class CalendarWidget
 
         'draw text
         Try
-            Dim titleSize As SizeF = g.MeasureString(GetMonthNameText(), New Font("微软雅黑", 18, FontStyle.Bold))
+            Dim titleFont As New Font("微软雅黑", 18, FontStyle.Bold)
+            Dim titleSize As SizeF = g.MeasureString(GetMonthNameText(), titleFont)
             Dim titleX As Single = Me.Panel2.Width / 2.0F - titleSize.Width / 2.0F
             Dim titleY As Single = 5
             Dim sf As New StringFormat
@@ -96,17 +97,20 @@ Friend Class CalendarWidget
             Dim titleRect As New RectangleF(titleX, titleY, titleSize.Width, titleSize.Height)
             Dim solidbrush As New SolidBrush(Color.Black)
             Try
-                g.DrawString(GetMonthNameText(), New Font("微软雅黑", 18, FontStyle.Bold), solidbrush, titleRect, format)
+                g.DrawString(GetMonthNameText(), titleFont, solidbrush, titleRect, format)
             Finally
                 If (Not solidbrush Is Nothing) Then
                     solidbrush.Dispose()
                 End If
+                titleFont.Dispose()
+                sf.Dispose()
             End Try
         Catch ex As Exception
         End Try
 
         Try
-            Dim daySize As SizeF = g.MeasureString(Now.Day.ToString, New Font("微软雅黑", 40, FontStyle.Bold))
+            Dim dayFont As New Font("微软雅黑", 40, FontStyle.Bold)
+            Dim daySize As SizeF = g.MeasureString(Now.Day.ToString, dayFont)
             ' Centred on the control's width. Panel2 is docked to fill, so it has the same width
             ' as the control. Example: width 223, text width 100, so x = 111.5 - 50 = 61.5.
             Dim dayX As Single = Me.Width / 2.0F - daySize.Width / 2.0F
@@ -120,18 +124,21 @@ Friend Class CalendarWidget
             Dim rect As New RectangleF(dayX, dayY, daySize.Width, daySize.Height)
             Dim solidbrush As New SolidBrush(Color.Black)
             Try
-                g.DrawString(Now.Day.ToString, New Font("微软雅黑", 40, FontStyle.Bold), solidbrush, rect, format)
+                g.DrawString(Now.Day.ToString, dayFont, solidbrush, rect, format)
             Finally
                 If (Not solidbrush Is Nothing) Then
                     solidbrush.Dispose()
                 End If
+                dayFont.Dispose()
+                sf.Dispose()
             End Try
         Catch ex As Exception
         End Try
 
         Try
             ' DayOfWeek.ToString gives the enum name, such as "Monday", whatever the UI culture.
-            Dim weekdaySize As SizeF = g.MeasureString(Now.DayOfWeek.ToString, New Font("微软雅黑", 15, FontStyle.Bold))
+            Dim weekdayFont As New Font("微软雅黑", 15, FontStyle.Bold)
+            Dim weekdaySize As SizeF = g.MeasureString(Now.DayOfWeek.ToString, weekdayFont)
             Dim weekdayX As Single = Me.Width / 2.0F - weekdaySize.Width / 2.0F
             ' The weekday's bottom edge sits 10 pixels above Panel2's bottom.
             Dim weekdayY As Single = Me.Panel2.Height - weekdaySize.Height - 10
@@ -142,11 +149,13 @@ Friend Class CalendarWidget
             Dim rect As New RectangleF(weekdayX, weekdayY, weekdaySize.Width, weekdaySize.Height)
             Dim solidbrush As New SolidBrush(Color.Black)
             Try
-                g.DrawString(Now.DayOfWeek.ToString, New Font("微软雅黑", 15, FontStyle.Bold), solidbrush, rect, format)
+                g.DrawString(Now.DayOfWeek.ToString, weekdayFont, solidbrush, rect, format)
             Finally
                 If (Not solidbrush Is Nothing) Then
                     solidbrush.Dispose()
                 End If
+                weekdayFont.Dispose()
+                sf.Dispose()
             End Try
         Catch ex As Exception
         End Try
