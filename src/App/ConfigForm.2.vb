@@ -127,6 +127,7 @@ Partial Friend Class ConfigForm
         Dim conn As New DatabaseConnector(DataAccess.ConnectionProfile.LoadMode.Network)
         SubmitItemArgs(conn.MySqlLink, _dataSource)
         EvaluateLmFlag(conn)
+        Try
         Dim record As New DeliveryRecord
         Dim existing As New DeliveryRecord
         existing = CType(RunPczCheck(orderNo, GetStoreCode(LocalStorage.Options), InvokeLmValue(conn)), DeliveryRecord)
@@ -213,8 +214,10 @@ Partial Friend Class ConfigForm
         Else
             SetDispatchFee(record, CDec(ParseValueObject(GetDispatchFeeOfEe(_filterValue))))
         End If
-        InvokeLmCheck(conn)
         Return record
+        Finally
+            InvokeLmCheck(conn)
+        End Try
     End Function
 End Class
 End Namespace
