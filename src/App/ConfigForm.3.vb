@@ -180,7 +180,7 @@ Partial Friend Class ConfigForm
     End Function
 
     Private Sub ProcessKeyInput(sender As Object, e As KeyPressEventArgs)
-        Dim connector As DatabaseConnector
+        Dim connector As DatabaseConnector = Nothing
         Dim existsDialog As DraggableForm, unknownDialog As DraggableForm
         Dim code As Long
         Dim isEnter As Boolean
@@ -230,6 +230,9 @@ Partial Friend Class ConfigForm
                 InvokeLmCheck(connector)
             End If
         Catch ex As Exception
+            If connector IsNot Nothing Then
+                InvokeLmCheck(connector)
+            End If
             Dim errorDialog As DraggableForm = New DraggableForm(ResourceStrings.GetString(51908), ResourceStrings.GetString(3560))
             errorDialog.ShowDialog()
             TextBox3.Text = ""
