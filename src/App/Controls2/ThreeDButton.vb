@@ -192,11 +192,13 @@ Partial Friend Class ThreeDButton
         If Me.style = ButtonStyle.Down Then
             ' An 11 by 2 bar on top. The arrow below it starts 3 pixels lower, which leaves a
             ' one-pixel gap.
-            e.Graphics.FillRectangle(New SolidBrush(Me.ForeColor), offsetX, offsetY, 11, 2)
-            path.AddPolygon(arrowPoints)
-            matrix.Translate(offsetX, offsetY + 3)
-            path.Transform(matrix)
-            e.Graphics.FillPolygon(New SolidBrush(Me.ForeColor), path.PathPoints)
+            Using brush As New SolidBrush(Me.ForeColor)
+                e.Graphics.FillRectangle(brush, offsetX, offsetY, 11, 2)
+                path.AddPolygon(arrowPoints)
+                matrix.Translate(offsetX, offsetY + 3)
+                path.Transform(matrix)
+                e.Graphics.FillPolygon(brush, path.PathPoints)
+            End Using
         Else
             ' The twelve points trace the outline of an X about 10 by 8 pixels. They must stay in
             ' order around the shape.
@@ -205,8 +207,10 @@ Partial Friend Class ThreeDButton
             path.Transform(matrix)
             ' Drawing the outline before filling puts the edge pixels in too, so the slanted
             ' strokes are not thinner.
-            e.Graphics.DrawPolygon(New Pen(Me.ForeColor), path.PathPoints)
-            e.Graphics.FillPolygon(New SolidBrush(Me.ForeColor), path.PathPoints)
+            Using pen As New Pen(Me.ForeColor), brush As New SolidBrush(Me.ForeColor)
+                e.Graphics.DrawPolygon(pen, path.PathPoints)
+                e.Graphics.FillPolygon(brush, path.PathPoints)
+            End Using
         End If
 
         path.Dispose()
