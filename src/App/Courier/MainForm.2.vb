@@ -324,7 +324,7 @@ Partial Class MainForm
     Private Function TryReadLatestDate(ByRef latestDate As DateTime, mySqlConnection As MySqlConnection) As Boolean
         Dim result As Boolean
         Dim command As MySqlCommand
-        Dim reader As MySqlDataReader
+        Dim reader As MySqlDataReader = Nothing
         Dim hasRow As Boolean
         Try
             Dim sql As String = ResourceStrings.GetString(3422)
@@ -342,6 +342,10 @@ Partial Class MainForm
             End If
         Catch ex As Exception
             result = False
+        Finally
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then
+                CloseMySqlReader(reader)
+            End If
         End Try
         Return result
     End Function
@@ -357,9 +361,12 @@ Partial Class MainForm
             LoadRepositoryNames(LocalStorage.SecondaryBuffer)
             ready = IsRunning
             If ready Then
-                ' FirstRunTime is passed ByRef, so a successful read replaces the clock base that
+                ' A successful read replaces, on the UI thread, the clock base that
                 ' HandleClockTick keeps advancing. A failed read leaves it unchanged.
-                TryReadLatestDate(LocalStorage.FirstRunTime, CType(LoadRepositoryRecords(Connection), MySqlConnection))
+                Dim latest As DateTime
+                If TryReadLatestDate(latest, CType(LoadRepositoryRecords(Connection), MySqlConnection)) Then
+                    Me.Invoke(New System.Windows.Forms.MethodInvoker(Sub() LocalStorage.FirstRunTime = latest))
+                End If
             End If
         Catch ex As Exception
         End Try
