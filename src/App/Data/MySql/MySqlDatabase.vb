@@ -21,7 +21,7 @@ Me.port = port
 Me.name = name
 Me.username = username
 Me.pwd = pwd
-strcnn = String.Format("Server=" & Me.ip & ";pwd=" & Me.pwd & ";port=" & Me.port & ";database=" & Me.name & ";uid=" & Me.username & ";")
+strcnn = "Server=" & Me.ip & ";pwd=" & Me.pwd & ";port=" & Me.port & ";database=" & Me.name & ";uid=" & Me.username & ";"
 End Sub
 
 Public Sub ApplySettings(ByVal info As Config.ResourceLoader)
@@ -30,7 +30,7 @@ Me.port = info.PromptText
 Me.name = info.HeaderText
 Me.username = info.FooterText
 Me.pwd = info.StatusText
-strcnn = String.Format("Server=" & Me.ip & ";pwd=" & Me.pwd & ";port=" & Me.port & ";database=" & Me.name & ";uid=" & Me.username & ";")
+strcnn = "Server=" & Me.ip & ";pwd=" & Me.pwd & ";port=" & Me.port & ";database=" & Me.name & ";uid=" & Me.username & ";"
 End Sub
 
 Public Function TryOpenConnection() As Boolean
