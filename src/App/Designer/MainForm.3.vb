@@ -166,6 +166,7 @@ Partial Class MainForm
         connector = New DatabaseConnector(cw.ln.LoadMode.Remote)
         ApplyLqItem(connector.MySqlLink, _dataSource2)
         IsLmReady(connector)
+        Try
         ' An empty name means no person matched the code, and the not-found dialog is shown.
         personName = CStr(GetPersonName(LookupOperatorText(value, GetLmResult(connector))))
         found = Not (CompareStrings(personName, "", False) = 0)
@@ -181,7 +182,9 @@ Partial Class MainForm
             dialog = New DraggableForm(ResourceStrings.GetString(29878), ResourceStrings.GetString(3560))
             ShowFormDialog(dialog)
         End If
+        Finally
         HasLmPending(connector)
+        End Try
     End Sub
 
     ''' <summary>
@@ -197,10 +200,13 @@ Partial Class MainForm
         connector = New DatabaseConnector(cw.ln.LoadMode.Remote)
         ApplyLqItem(connector.MySqlLink, _dataSource2)
         IsLmReady(connector)
+        Try
         outletName = CStr(GetOutletName(ResolveValue(value, GetLmResult(connector))))
+        Finally
         ' Here HasLmPending runs straight after the name is read, because no later step uses the
         ' connector.
         HasLmPending(connector)
+        End Try
         found = Not (CompareStrings(outletName, "", False) = 0)
         If found Then
             CheckSessionActive()
@@ -226,8 +232,11 @@ Partial Class MainForm
         connector = New DatabaseConnector(cw.ln.LoadMode.Remote)
         ApplyLqItem(connector.MySqlLink, _dataSource2)
         IsLmReady(connector)
+        Try
         provinceName = CStr(GetProvinceName(QueryRecords(value, GetLmResult(connector))))
+        Finally
         HasLmPending(connector)
+        End Try
         found = Not (CompareStrings(provinceName, "", False) = 0)
         If found Then
             CheckSessionActive()
