@@ -101,6 +101,7 @@ Namespace App.Designer
                 End If
                 ' Returns without running the new-record path, so an existing bill is never
                 ' inserted a second time.
+                Me.HasLmPending(connector)
                 Return
             End If
 
@@ -359,6 +360,7 @@ Namespace App.Designer
                 Me.CheckSessionLocked()
                 notFoundDialog = New DraggableForm(ResourceStrings.zuo(30104), ResourceStrings.zuo(3560))
                 Me.ShowFormDialog(notFoundDialog)
+                Me.HasLmPending(connector)
                 Return
             End If
 
