@@ -125,6 +125,7 @@ Namespace App.Dialogs
             g3 = Nothing
             gdir.Dispose()
             _pen.Dispose()
+            brush.Dispose()
         End Sub
 
         ''' <summary>
