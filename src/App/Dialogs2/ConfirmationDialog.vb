@@ -91,6 +91,7 @@ Partial Friend Class ConfirmationDialog
         ' The pen and brush are created on every paint, so they are released each time.
         bg.Dispose()
         p.Dispose()
+        b.Dispose()
     End Sub
 
     Private Sub Panel2_Paint(sender As Object, e As PaintEventArgs) Handles Panel2.Paint
