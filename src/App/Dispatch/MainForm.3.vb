@@ -47,11 +47,19 @@ Partial Friend Class MainForm
     Private Sub OnWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         Dim rowHeight, headerHeight, lastIndex, i As Integer
         Try
+            If e.Error IsNot Nothing Then
+                System.Windows.Forms.MessageBox.Show(e.Error.Message)
+            End If
             headerHeight = DataGridView1.ColumnHeadersHeight
             rowHeight = DataGridView1.RowTemplate.Height
-            Dim source As Object = CallByName(DataGridView1.DataSource, ResourceStrings.zuo(61164), CallType.Get)
-            CallByName(source, ResourceStrings.zuo(61176), CallType.Method, "")
+            If DataGridView1.DataSource IsNot Nothing Then
+                Dim source As Object = CallByName(DataGridView1.DataSource, ResourceStrings.zuo(61164), CallType.Get)
+                CallByName(source, ResourceStrings.zuo(61176), CallType.Method, "")
+            End If
             lastIndex = DataGridView1.RowCount - 1
+            If lastIndex < 0 Then
+                Return
+            End If
             Try
                 ' Sorting would reorder rows, and the sizing below assumes the filler is at the
                 ' last index.
@@ -85,8 +93,10 @@ Partial Friend Class MainForm
                     DataGridView1.Rows(lastIndex).ReadOnly = True
                 End If
             Catch ex As Exception
+                System.Windows.Forms.MessageBox.Show(ex.Message)
             End Try
         Catch ex As Exception
+            System.Windows.Forms.MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -198,6 +208,7 @@ Partial Friend Class MainForm
         If isOk Then
             confirm = New ConfirmationDialog(CStr(ResourceStrings.zuo(61186) & item.EmployeeCode), ResourceStrings.zuo(11628))
             isOk = confirm.ShowDialog() = DialogResult.OK
+            confirm.Dispose()
             If isOk Then
                 ' The failure dialog is shown when no row with this code was deleted.
                 matches = DataAccess6.QueryHelper.ExecuteCommandText(item.EmployeeCode, connector.GetMySqlConnection())
@@ -215,9 +226,11 @@ Partial Friend Class MainForm
                     ApplyToControls(New DispatchRecord())
                     doneDialog = New DraggableForm(ResourceStrings.zuo(11640), ResourceStrings.zuo(3560))
                     doneDialog.ShowDialog()
+                    doneDialog.Dispose()
                 Else
                     failDialog = New DraggableForm(ResourceStrings.zuo(11654), ResourceStrings.zuo(3560))
                     failDialog.ShowDialog()
+                    failDialog.Dispose()
                 End If
             End If
         End If
