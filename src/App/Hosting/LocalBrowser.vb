@@ -138,7 +138,7 @@ Namespace App.Hosting
                         Return
                     End If
                     REM -- Convert the path to a file path in the folder.
-                    Dim filePath As String = Path.Combine(rootFolder, request.Url.AbsolutePath.Substring(1))
+                    Dim filePath As String = Path.Combine(rootFolder, Uri.UnescapeDataString(request.Url.AbsolutePath.Substring(1)))
                     Debug.WriteLine(ResourceStrings.zuo(24696) & filePath)
                     ' A path that leaves the folder gets the same 404 as a missing file.
                     If Not IsInsideRoot(filePath) OrElse Not File.Exists(filePath) Then
