@@ -136,7 +136,7 @@ Friend Class OrderForm
         Me.BsDataGridView1.SetConnection(mes.GetMySqlConnection())
         dtp下单时间 = CType(i下单时间, DateTimePicker)
         dtp交付时间 = CType(i交付时间, DateTimePicker)
-        Me.BsDataGridView1.WhereClause = (" and (下单时间 >= '" & Format(dtp下单时间.Value, "yyyy-MM-dd") & "' and 下单时间 <= '" & Format(dtp交付时间.Value, "yyyy-MM-dd") & "')") + IIf(GetFilterString() = "", "", "" & GetFilterString())
+        Me.BsDataGridView1.WhereClause = (" and (下单时间 >= '" & Format(dtp下单时间.Value, "yyyy-MM-dd") & "' and 下单时间 < '" & Format(dtp交付时间.Value.Date.AddDays(1), "yyyy-MM-dd") & "')") + IIf(GetFilterString() = "", "", "" & GetFilterString())
         Me.BsDataGridView1.RefreshGrid()
     End Sub
 
@@ -202,7 +202,7 @@ Friend Class OrderForm
                 Me.BsDataGridView1.SetConnection(mes.GetMySqlConnection())
                 dtp下单时间 = CType(i下单时间, DateTimePicker)
                 dtp交付时间 = CType(i交付时间, DateTimePicker)
-                Me.BsDataGridView1.WhereClause = ("" & EscapeSql(str单号) & "" & "" & Format(dtp下单时间.Value, "yyyy-MM-dd") & "' and 下单时间 <= '" & Format(dtp交付时间.Value, "yyyy-MM-dd") & "')") + IIf(GetFilterString() = "", "", "" & GetFilterString())
+                Me.BsDataGridView1.WhereClause = ("" & EscapeSql(str单号) & "" & "" & Format(dtp下单时间.Value, "yyyy-MM-dd") & "' and 下单时间 < '" & Format(dtp交付时间.Value.Date.AddDays(1), "yyyy-MM-dd") & "')") + IIf(GetFilterString() = "", "", "" & GetFilterString())
                 Me.BsDataGridView1.RefreshGrid()
             End If
         End If
@@ -232,6 +232,7 @@ Friend Class OrderForm
     Private Sub 删除单号ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 删除单号ToolStripMenuItem.Click
         Dim str单号 As String
         Dim iColumn As Integer
+        Dim mes As Global.App.Sales.Connections.DatabaseConnector = Nothing
         Try
             iColumn = 0
             If iColumn >= 0 Then
@@ -240,7 +241,7 @@ Friend Class OrderForm
                 If str单号.Trim() <> "" Then
                     Dim oConfirm As New Global.App.Dialogs2.ConfirmationDialog("" & str单号, "")
                     If oConfirm.ShowDialog() = DialogResult.OK Then
-                        Dim mes As New Global.App.Sales.Connections.DatabaseConnector(Global.cw.ln.LoadMode.kfpOrderList)
+                        mes = New Global.App.Sales.Connections.DatabaseConnector(Global.cw.ln.LoadMode.kfpOrderList)
                         mes.MySqlLink.ApplySettings(iConfig)
                         mes.TryOpen()
                         If Global.Delivery2.DeliveryData2.ExecuteSimpleQuery(str单号, Global.AppStorage.LocalStorage.Options.WangDianDaiMa, mes.GetMySqlConnection()) Then
@@ -260,7 +261,9 @@ Friend Class OrderForm
                 End If
             End If
         Catch ex As Exception
-
+            If mes IsNot Nothing Then
+                MessageBox.Show(ex.Message)
+            End If
         End Try
     End Sub
 
