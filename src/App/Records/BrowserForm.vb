@@ -46,11 +46,12 @@ Namespace App.Records
         ''' character never reaches the text box.
         ''' </summary>
         Private Sub HandleEnterKeyPress(sender As Object, e As KeyPressEventArgs)
+            Dim connector As DatabaseConnector = Nothing
             Try
                 Dim code As String = Trim(UCase(Me.TextBox3.Text))
                 Dim isEnter As Boolean = e.KeyChar = ChrW(13) And code <> ""
                 If isEnter Then
-                    Dim connector As New DatabaseConnector(ConnectionConfig.ConnectionOptions.LoadMode.Network)
+                    connector = New DatabaseConnector(ConnectionConfig.ConnectionOptions.LoadMode.Network)
                     AddEntryToList(connector.MySqlLink, _dataSource)
                     CheckStatusHolder(connector)
                     Dim recordType As Long = GetRecordId(Me, code)
@@ -68,13 +69,16 @@ Namespace App.Records
                     End Select
                     Me.TextBox3.Text = ""
                     e.Handled = True
-                    HasNextRow(connector)
                 End If
             Catch ex As Exception
                 Dim errorDialog As New DraggableForm(Resources2.ResourceStrings.GetString(51520), Resources2.ResourceStrings.GetString(3560))
                 errorDialog.ShowDialog()
                 Me.TextBox3.Text = ""
                 e.Handled = True
+            Finally
+                If connector IsNot Nothing Then
+                    HasNextRow(connector)
+                End If
             End Try
         End Sub
 
@@ -288,10 +292,13 @@ Namespace App.Records
                 Me.TextBox1.Text = ""
             Else
                 Dim connector As New DatabaseConnector(ConnectionConfig.ConnectionOptions.LoadMode.Network)
-                AddEntryToList(connector.MySqlLink, _dataSource)
-                CheckStatusHolder(connector)
-                Me.TextBox1.Text = GetStoreCode(ComputeSummaryValue(Trim(Me.ComboBox1.Text), ReadRowValue(connector)))
-                HasNextRow(connector)
+                Try
+                    AddEntryToList(connector.MySqlLink, _dataSource)
+                    CheckStatusHolder(connector)
+                    Me.TextBox1.Text = GetStoreCode(ComputeSummaryValue(Trim(Me.ComboBox1.Text), ReadRowValue(connector)))
+                Finally
+                    HasNextRow(connector)
+                End Try
             End If
         End Sub
 
