@@ -42,6 +42,10 @@ Class FileAssociation
 		' Load strips exactly three trailing characters from this value, so the appended suffix
 		' must stay three characters long.
 		commandKey.SetValue("", CStr(fileType.CommandPath) & Resources2.ResourceStrings.zuo(13876))
+		commandKey.Close()
+		openKey.Close()
+		shellKey.Close()
+		iconKey.Close()
 		progIdKey.Close()
 		'注册表增加完毕.
 	End Sub
@@ -80,6 +84,10 @@ Class FileAssociation
 			openKey = shellKey.OpenSubKey(Resources2.ResourceStrings.zuo(13846))
 			commandKey = openKey.OpenSubKey(Resources2.ResourceStrings.zuo(13858), True)
 			commandKey.SetValue("", CStr(fileType.CommandPath) & Resources2.ResourceStrings.zuo(13876))
+			commandKey.Close()
+			openKey.Close()
+			shellKey.Close()
+			iconKey.Close()
 			progIdKey.Close()
 			result = True
 		End If
@@ -108,6 +116,9 @@ Class FileAssociation
 			fileType = New FileTypeInfo(CStr(fileExtension))
 			progId = CStr(fileExtension).Substring(1, CStr(fileExtension).Length - 1).ToUpper() & Resources2.ResourceStrings.zuo(13784)
 			progIdKey = Registry.ClassesRoot.OpenSubKey(progId)
+			If progIdKey Is Nothing Then
+				Return Nothing
+			End If
 			fileType.ProgIdName = progIdKey.GetValue("").ToString()
 
 			iconKey = progIdKey.OpenSubKey(Resources2.ResourceStrings.zuo(13806))
@@ -117,6 +128,11 @@ Class FileAssociation
 			openKey = shellKey.OpenSubKey(Resources2.ResourceStrings.zuo(13846))
 			commandKey = openKey.OpenSubKey(Resources2.ResourceStrings.zuo(13858))
 			command = commandKey.GetValue("").ToString()
+			commandKey.Close()
+			openKey.Close()
+			shellKey.Close()
+			iconKey.Close()
+			progIdKey.Close()
 			' Removes the three characters appended on register; a shorter command throws.
 			fileType.CommandPath = command.Substring(0, command.Length - 3)
 			result = fileType
@@ -136,6 +152,7 @@ Class FileAssociation
 		key = Registry.ClassesRoot.OpenSubKey(CStr(keyName))
 		found = key IsNot Nothing
 		If found Then
+			key.Close()
 			result = True
 		Else
 			result = False
