@@ -34,7 +34,13 @@ Friend Class ConnectionSetupForm
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         If connected Then
             ' Settings are written only after a successful test.
-            SaveSettings()
+            Try
+                SaveSettings()
+            Catch ex As Exception
+                Dim errorDialog As New DraggableForm(ex.Message, ResourceStrings.GetString(3560))
+                errorDialog.ShowDialog()
+                Return
+            End Try
             Me.Focus()
             Dim successDialog As New DraggableForm(ResourceStrings.GetString(17644), ResourceStrings.GetString(3560))
             successDialog.ShowDialog()
@@ -48,7 +54,7 @@ Friend Class ConnectionSetupForm
 
     ''' <summary>
     ''' Writes the trimmed values to the same file, section and keys that Load reads. Any write
-    ''' error is caught and nothing is reported.
+    ''' error is passed on to the caller.
     ''' </summary>
     Public Sub SaveSettings()
         Try
@@ -58,12 +64,16 @@ Friend Class ConnectionSetupForm
             IniFile.WriteValue(Application.StartupPath & ResourceStrings.GetString(17020), ResourceStrings.GetString(17544), ResourceStrings.GetString(17600), Trim(TextBox5.Text))
             IniFile.WriteValue(Application.StartupPath & ResourceStrings.GetString(17020), ResourceStrings.GetString(17544), ResourceStrings.GetString(17620), LocalStorage.Encrypt(Trim(TextBox4.Text), ResourceStrings.GetString(17632)))
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
     Private Sub CommandLink1_Click(sender As Object, e As EventArgs) Handles CommandLink1.Click
         ' Invalid input stops here, before the connection settings are changed.
         If Not validator1.Validate() Then
+            Return
+        End If
+        If BackgroundWorker1.IsBusy Then
             Return
         End If
         ' If TryOpen throws, the field keeps this False and the failure dialog is shown.
@@ -89,7 +99,13 @@ Friend Class ConnectionSetupForm
         End If
         ' Saves without testing the connection.
         CType(LocalStorage.PrimaryBuffer, DatabaseConnector).SqlLink.ConfigureConnection(Trim(TextBox1.Text), Trim(TextBox2.Text), Trim(TextBox5.Text), Trim(TextBox3.Text), Trim(TextBox4.Text))
-        SaveSettings()
+        Try
+            SaveSettings()
+        Catch ex As Exception
+            Dim errorDialog As New DraggableForm(ex.Message, ResourceStrings.GetString(3560))
+            errorDialog.ShowDialog()
+            Return
+        End Try
         Dim savedDialog As New DraggableForm(ResourceStrings.GetString(17684), ResourceStrings.GetString(3560))
         savedDialog.ShowDialog()
     End Sub
