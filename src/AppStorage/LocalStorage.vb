@@ -110,10 +110,9 @@ Module LocalStorage
                 If myIsExist = False Then
                     ReadFileText = ResourceStrings.zuo(13318)
                 Else
-                    ' FileMode.Open without a FileAccess argument asks for read-write access. A
-                    ' read-only file, or one another process is writing to, therefore throws and
-                    ' falls back to the text above.
-                    myFileStream = New FileStream(CStr(FileName), FileMode.Open)
+                    ' The file is opened for reading only, and other processes may keep it open
+                    ' for reading or writing meanwhile.
+                    myFileStream = New FileStream(CStr(FileName), FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                     ' Encoding.Default is the system ANSI code page. A byte order mark in the file
                     ' still takes precedence over it.
                     myStreamReader = New StreamReader(myFileStream, System.Text.Encoding.Default)
@@ -159,6 +158,7 @@ Module LocalStorage
             ' CStr turns non-string registry data, such as a DWORD, into its text form.
             ReadRegistryValue = CStr(myKey.GetValue(ResourceStrings.zuo(13332)))
         End If
+        myKey.Close()
 
     End Function
 
@@ -187,6 +187,7 @@ Module LocalStorage
         Else
             myKey.SetValue(ResourceStrings.zuo(13332), strValue)
         End If
+        myKey.Close()
 
     End Sub
 
@@ -213,6 +214,7 @@ Module LocalStorage
         Else
             ReadRegistryFallback = CStr(myKey.GetValue(ResourceStrings.zuo(13366)))
         End If
+        myKey.Close()
 
     End Function
 
@@ -238,6 +240,7 @@ Module LocalStorage
         Else
             myKey.SetValue(ResourceStrings.zuo(13366), strValue)
         End If
+        myKey.Close()
 
     End Sub
 
@@ -266,6 +269,7 @@ Module LocalStorage
         Else
             ReadRegistryAltKey = CStr(myKey.GetValue(ResourceStrings.zuo(13412)))
         End If
+        myKey.Close()
 
     End Function
 
@@ -291,6 +295,7 @@ Module LocalStorage
         Else
             myKey.SetValue(ResourceStrings.zuo(13412), strValue)
         End If
+        myKey.Close()
 
     End Sub
 
