@@ -110,7 +110,7 @@ Friend Class FilterComboBox
     ''' </summary>
     <Category("MyCustomize")> _
     <Description("提示文本.")> _
-    <DefaultValue(0)> _
+    <DefaultValue("")> _
     Public Property HintText() As String
         Get
             Return hintTextValue
@@ -161,10 +161,10 @@ Friend Class FilterComboBox
         '如果开启提示文本
         If showHintValue Then
             If hintActive Then
-                If Not hasUserText Then
+                If Not hasUserText AndAlso Text = hintTextValue Then
                     Text = ""
-                    ForeColor = Color.Black
                 End If
+                ForeColor = Color.Black
             End If
         End If
     End Sub
@@ -193,7 +193,7 @@ Friend Class FilterComboBox
     ''' </summary>
     Private Sub FilterComboBox_HandleCreated(sender As Object, e As System.EventArgs) Handles Me.HandleCreated
         If showHintValue Then
-            If Len(hintTextValue) > 0 Then
+            If Len(hintTextValue) > 0 AndAlso (Len(Text) = 0 OrElse Text = hintTextValue) Then
                 Text = hintTextValue
                 ForeColor = Color.Silver
                 hintActive = True
