@@ -42,6 +42,7 @@ Friend Class CachingComboBox
     Private Sub HandleMeasureItem(sender As Object, e As MeasureItemEventArgs)
         Dim measureGraphics As Graphics = CreateGraphics()
         Dim itemWidth As Integer = 0
+        measureGraphics.Dispose()
     End Sub
     Private Sub HandleDrawItem(sender As Object, e As DrawItemEventArgs)
         e.DrawBackground()
