@@ -50,6 +50,9 @@ Partial Friend Class DatabaseWriter
             Dim m As Integer = ExecuteCommand(command)
         Catch ex As Exception
             Dim Filee As String = CStr(GetExceptionMessage(ex))
+            CloseConnection(connection)
+            SaveRecord = False
+            Exit Function
         End Try
 
         sql = CStr(JoinThreeText(ToText(JoinThreeText(ToText(Resources2.ResourceStrings.zuo(31436)), dbName, Resources2.ResourceStrings.zuo(31472))), dbName, Resources2.ResourceStrings.zuo(31484)))
