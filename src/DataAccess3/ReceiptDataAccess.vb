@@ -39,7 +39,7 @@ Friend Class ReceiptDataAccess
             RS = DS.Tables(CStr(TableName))
             Return RS
         Catch ex As Exception
-            Return RS
+            Throw
         End Try
     End Function
 
@@ -80,7 +80,7 @@ Friend Class ReceiptDataAccess
         Receipt = New Waybill2
         Database = AppStorage.LocalStorage.SecondaryBuffer.GetMySqlConnection()
 
-        SQL = "" & CStr(OrderNumber) & "'"
+        SQL = "" & MySqlHelper.EscapeString(CStr(OrderNumber)) & "'"
         Adp = New MySqlCommand(SQL, Database)
         DataR = Adp.ExecuteReader
 
@@ -201,7 +201,7 @@ Friend Class ReceiptDataAccess
         Dim Database As MySqlConnection
         Dim SQL As String
 
-        SQL = "" & CStr(Key) & "'"
+        SQL = "" & MySqlHelper.EscapeString(CStr(Key)) & "'"
         Database = AppStorage.LocalStorage.SecondaryBuffer.GetMySqlConnection()
         Adp = New MySqlCommand(SQL, Database)
 
@@ -220,7 +220,7 @@ Friend Class ReceiptDataAccess
         Dim SQL As String
         Dim QueryString() As String
 
-        QueryString = New String() {"", Format(CType(BeginDate, DateTimePicker).Value, ""), "", Format(CType(EndDate, DateTimePicker).Value, ""), "", CStr(Code), "'"}
+        QueryString = New String() {"", Format(CType(BeginDate, DateTimePicker).Value, ""), "", Format(CType(EndDate, DateTimePicker).Value, ""), "", MySqlHelper.EscapeString(CStr(Code)), "'"}
         SQL = String.Concat(QueryString)
         Adp = New MySqlCommand(SQL, CType(Database, MySqlConnection))
         DataR = Adp.ExecuteReader
@@ -251,7 +251,7 @@ Friend Class ReceiptDataAccess
         Dim QueryString() As String
 
         Try
-            QueryString = New String() {"", CStr(FieldName), "", Format(CType(BeginDate, DateTimePicker).Value, ""), "", Format(CType(EndDate, DateTimePicker).Value, ""), "", CStr(Code), "'"}
+            QueryString = New String() {"", MySqlHelper.EscapeString(CStr(FieldName)), "", Format(CType(BeginDate, DateTimePicker).Value, ""), "", Format(CType(EndDate, DateTimePicker).Value, ""), "", MySqlHelper.EscapeString(CStr(Code)), "'"}
             SQL = String.Concat(QueryString)
             Adp = New MySqlCommand(SQL, CType(Database, MySqlConnection))
             DataR = Adp.ExecuteReader
@@ -308,7 +308,7 @@ Friend Class ReceiptDataAccess
         Dim DataR As MySqlDataReader
         Dim SQL As String
 
-        SQL = "" & CStr(Key) & "'"
+        SQL = "" & MySqlHelper.EscapeString(CStr(Key)) & "'"
         Adp = New MySqlCommand(SQL, CType(Database, MySqlConnection))
         DataR = Adp.ExecuteReader
 
@@ -346,7 +346,7 @@ Friend Class ReceiptDataAccess
             End If
         Next
 
-        QueryString = New String() {"", Fields, "", CStr(OrderNumber), "'"}
+        QueryString = New String() {"", Fields, "", MySqlHelper.EscapeString(CStr(OrderNumber)), "'"}
         SQL = String.Concat(QueryString)
         Adp = New MySqlCommand(SQL, CType(Database, MySqlConnection))
         DataR = Adp.ExecuteReader
@@ -445,7 +445,7 @@ Friend Class ReceiptDataAccess
             End If
         Next
 
-        QueryString = New String() {"", SetList, "", CStr(Key), "'"}
+        QueryString = New String() {"", SetList, "", MySqlHelper.EscapeString(CStr(Key)), "'"}
         SQL = String.Concat(QueryString)
         Params = New MySqlParameter(Last - 1) {}
 
@@ -487,7 +487,7 @@ Friend Class ReceiptDataAccess
         Dim SQL As String
         Dim QueryString() As String
 
-        QueryString = New String() {"", CStr(Target), "", CStr(KeyValue), "'"}
+        QueryString = New String() {"", MySqlHelper.EscapeString(CStr(Target)), "", MySqlHelper.EscapeString(CStr(KeyValue)), "'"}
         SQL = String.Concat(QueryString)
         Adp = New MySqlCommand(SQL, CType(Database, MySqlConnection))
 
