@@ -78,14 +78,18 @@ Namespace DataAccess5
             Dim sql As String = ResourceStrings.zuo(54008) & EscapeValue(key) & ResourceStrings.zuo(7008)
             Dim command As New MySqlCommand(sql, connection)
             Dim reader As MySqlDataReader = command.ExecuteReader()
-            If reader.Read() Then
-                record.SequenceNumber = CInt(reader.GetValue(0))
-                record.ShengFen = CStr(reader.GetValue(1))
-                record.Code = CStr(reader.GetValue(2))
+            Try
+                If reader.Read() Then
+                    record.SequenceNumber = CInt(reader.GetValue(0))
+                    record.ShengFen = CStr(reader.GetValue(1))
+                    record.Code = CStr(reader.GetValue(2))
+                    reader.Close()
+                Else
+                    reader.Close()
+                End If
+            Finally
                 reader.Close()
-            Else
-                reader.Close()
-            End If
+            End Try
             Return record
         End Function
 
@@ -222,14 +226,18 @@ Namespace DataAccess5
             Dim sql As String = ResourceStrings.zuo(9308) & columns & ResourceStrings.zuo(54512) & EscapeValue(key) & ResourceStrings.zuo(7008)
             Dim command As New MySqlCommand(sql, CType(connection, MySqlConnection))
             Dim reader As MySqlDataReader = command.ExecuteReader()
-            If reader.Read() Then
-                For j As Integer = 0 To lastIndex
-                    recordType.GetProperty(CStr(CodeRecord.LabelTemplates(j))).SetValue(record, reader.GetValue(j), Nothing)
-                Next
+            Try
+                If reader.Read() Then
+                    For j As Integer = 0 To lastIndex
+                        recordType.GetProperty(CStr(CodeRecord.LabelTemplates(j))).SetValue(record, reader.GetValue(j), Nothing)
+                    Next
+                    reader.Close()
+                Else
+                    reader.Close()
+                End If
+            Finally
                 reader.Close()
-            Else
-                reader.Close()
-            End If
+            End Try
             Return record
         End Function
 
@@ -252,14 +260,18 @@ Namespace DataAccess5
             Dim sql As String = ResourceStrings.zuo(9308) & columns & ResourceStrings.zuo(54560) & EscapeValue(key) & ResourceStrings.zuo(7008)
             Dim command As New MySqlCommand(sql, CType(connection, MySqlConnection))
             Dim reader As MySqlDataReader = command.ExecuteReader()
-            If reader.Read() Then
-                For j As Integer = 0 To lastIndex
-                    recordType.GetProperty(CStr(CodeRecord.LabelTemplates(j))).SetValue(record, reader.GetValue(j), Nothing)
-                Next
+            Try
+                If reader.Read() Then
+                    For j As Integer = 0 To lastIndex
+                        recordType.GetProperty(CStr(CodeRecord.LabelTemplates(j))).SetValue(record, reader.GetValue(j), Nothing)
+                    Next
+                    reader.Close()
+                Else
+                    reader.Close()
+                End If
+            Finally
                 reader.Close()
-            Else
-                reader.Close()
-            End If
+            End Try
             Return record
         End Function
 
