@@ -108,6 +108,7 @@ Friend Class WaybillRepository
         Records = look_for_cmd.ExecuteReader()
         hasrecor = Records.Read()
 
+        Try
         Do While hasrecor
             ' Column positions 0 to 18 are fixed, so the statement text must list its columns in
             ' exactly this order. The Visual Basic conversions throw if a column holds NULL.
@@ -134,7 +135,9 @@ Friend Class WaybillRepository
 
             Return saq
         Loop
+        Finally
         Records.Close()
+        End Try
 
         ' With no matching row the caller gets a new SalesSlip with default field values, never
         ' Nothing.
@@ -491,6 +494,7 @@ Friend Class WaybillRepository
         Records = look_for_cmd.ExecuteReader()
         has_record = Records.Read()
 
+        Try
         If has_record Then
             For j = 0 To count
                 ' Index j pairs column j of StringTableOne with property j of StringTableTwo, so
@@ -501,7 +505,9 @@ Friend Class WaybillRepository
             Records.Close()
             Return saq
         End If
+        Finally
         Records.Close()
+        End Try
 
         Return saq
     End Function
