@@ -189,13 +189,13 @@ Partial Friend Class RecordForm
     Private Sub 删除记录ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 删除记录ToolStripMenuItem.Click
         Dim orderNumber As String
         Dim confirm As ConfirmationDialog
-        Dim conn As DatabaseConnector
+        Dim conn As DatabaseConnector = Nothing
         Dim deletedMessage As DraggableForm
         Dim failedMessage As DraggableForm
         Try
             ' The row index is captured before the modal dialog, and that same index is removed on
-            ' success. Any exception, including having no current cell, is swallowed without a
-            ' message.
+            ' success. An exception before the database is reached, such as having no current cell,
+            ' is swallowed without a message; a later one shows the failure message.
             Dim rowIndex As Long = -1
             rowIndex = BsDataGridView1.DataGridView1.CurrentCell.RowIndex
             orderNumber = CStr(BsDataGridView1.DataGridView1.Rows(CInt(rowIndex)).Cells(0).Value)
@@ -221,6 +221,14 @@ Partial Friend Class RecordForm
                 End If
             End If
         Catch ex As Exception
+            If conn IsNot Nothing Then
+                failedMessage = New DraggableForm(ResourceStrings.GetString(11654), ResourceStrings.GetString(3560))
+                failedMessage.ShowDialog()
+            End If
+        Finally
+            If conn IsNot Nothing Then
+                conn.IsOpen()
+            End If
         End Try
     End Sub
 End Class
