@@ -89,6 +89,7 @@ Partial Friend Class DeliveryReceiptForm
     End Function
 
     Private Sub TextBox3_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox3.KeyPress
+        Dim hisWt As DatabaseConnector = Nothing
         Try
             Dim st As String
             ' Trimmed and upper-cased before the length check, so surrounding spaces do not count
@@ -96,7 +97,7 @@ Partial Friend Class DeliveryReceiptForm
             st = Trim((Me.TextBox3.Text).ToUpper)
             If e.KeyChar = ChrW(13) And st <> "" Then
                 If Me.existMentMeth(st) Then
-                    Dim hisWt As New DatabaseConnector(ConnectionConfig.LoadMode.Server)
+                    hisWt = New DatabaseConnector(ConnectionConfig.LoadMode.Server)
                     hisWt.MySqlLink.ApplySettings(Me.loader)
                     hisWt.TryOpen()
                     Dim his_kdhm As New DeliveryRecord
@@ -169,6 +170,7 @@ Partial Friend Class DeliveryReceiptForm
             End If
 
         Catch ex As Exception
+            If hisWt IsNot Nothing Then hisWt.IsOpen()
             Dim kde As New DraggableForm("数据库查询失败！", "提示")
             kde.ShowDialog()
             Me.TextBox3.Text = ""
@@ -181,6 +183,7 @@ Partial Friend Class DeliveryReceiptForm
     End Sub
 
     Private Sub 删除ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles 删除ToolStripMenuItem.Click
+        Dim hisWt As DatabaseConnector = Nothing
         Try
             Dim His_rq As Long = -1
             ' The row index is captured before the dialog. It is used both to rebuild the record
@@ -189,7 +192,7 @@ Partial Friend Class DeliveryReceiptForm
             Dim his As String = CStr(Me.DataGridView1.Rows(CInt(His_rq)).Cells(0).Value)
             Dim kdhm As New ConfirmationDialog("确定删除单号：" & Trim(his), "提醒")
             If kdhm.ShowDialog = DialogResult.OK Then
-                Dim hisWt As New DatabaseConnector(ConnectionConfig.LoadMode.Server)
+                hisWt = New DatabaseConnector(ConnectionConfig.LoadMode.Server)
                 hisWt.MySqlLink.ApplySettings(Me.loader)
                 hisWt.TryOpen()
                 ' The grid row is removed only when this call returns True, and only after the
@@ -217,7 +220,9 @@ Partial Friend Class DeliveryReceiptForm
                 hisWt.IsOpen()
             End If
         Catch ex As Exception
-
+            If hisWt IsNot Nothing Then hisWt.IsOpen()
+            Dim kde As New DraggableForm("操作失败！", "提示")
+            kde.ShowDialog()
         End Try
     End Sub
 
