@@ -40,6 +40,7 @@ Namespace Delivery2
             selt = ResourceStrings.zuo(7102) & EscapeValue(billNo) & ResourceStrings.zuo(7008)
             query = New MySqlCommand(selt, sqlConnect)
             Dim oc As MySqlDataReader = query.ExecuteReader
+            Try
             If oc.Read Then
                 g.XuHao = CInt(oc.GetValue(0))
                 g.DanHao = CStr(oc.GetValue(1))
@@ -67,6 +68,9 @@ Namespace Delivery2
                 oc.Close()
                 ReadDeliveryRecord = g
             End If
+            Finally
+                oc.Close()
+            End Try
         End Function
 
         '写入一条数据
@@ -296,6 +300,7 @@ Namespace Delivery2
             Dim selt As String = ResourceStrings.zuo(9308) & columns & ResourceStrings.zuo(9466) & EscapeValue(value) & ResourceStrings.zuo(7008)
             Dim query As New MySqlCommand(selt, CType(connection, MySqlConnection))
             Dim oc As MySqlDataReader = query.ExecuteReader
+            Try
             If oc.Read Then
                 For i = 0 To last
                     recordType.GetProperty(SettlementRecord.LookupTableB(i)).SetValue(g, oc.GetValue(i), Nothing)
@@ -306,6 +311,9 @@ Namespace Delivery2
                 oc.Close()
                 LoadRecordByCondition = g
             End If
+            Finally
+                oc.Close()
+            End Try
         End Function
 
         Public Shared Function FindRecord(ByVal firstValue As Object, ByVal secondValue As Object, ByVal connection As Object) As SettlementRecord
@@ -324,6 +332,7 @@ Namespace Delivery2
             Dim selt As String = ResourceStrings.zuo(9308) & columns & ResourceStrings.zuo(9466) & EscapeValue(firstValue) & ResourceStrings.zuo(8612) & EscapeValue(secondValue) & ResourceStrings.zuo(7008)
             Dim query As New MySqlCommand(selt, CType(connection, MySqlConnection))
             Dim oc As MySqlDataReader = query.ExecuteReader
+            Try
             If oc.Read Then
                 For i = 0 To last
                     recordType.GetProperty(SettlementRecord.LookupTableB(i)).SetValue(g, oc.GetValue(i), Nothing)
@@ -334,6 +343,9 @@ Namespace Delivery2
                 oc.Close()
                 FindRecord = g
             End If
+            Finally
+                oc.Close()
+            End Try
         End Function
 
         Public Shared Function ExecuteWithParameters(ByVal record As Object, ByVal connection As Object) As Boolean
