@@ -210,6 +210,10 @@ Namespace Desktop.Main
                     mygb.DrawString(ic(Ss).ToString(), myf, brushb, 3 + Ss * 12, 3)
                 End If
             Next
+            mygb.Dispose()
+            myf.Dispose()
+            brushb.Dispose()
+            mybj.Dispose()
             stre = New MemoryStream()
             imgd.Save(stre, ImageFormat.Jpeg)
             Me.pictureBox2.Image = imgd
@@ -256,7 +260,11 @@ Namespace Desktop.Main
                 If StaffDataAccess.ValidateInput(LocalStorage.NormalizeText(ImagedComboBox1.Text), LocalStorage.NormalizeText(MyTextBox1.Text.Trim()), my3.GetMySqlConnection()) Then
                     LocalStorage.Options = StaffDataAccess.LoadStaffRecord(LocalStorage.NormalizeText(ImagedComboBox1.Text.Trim()), my3.GetMySqlConnection())
                     LocalStorage.Options.Memo = ShopQueries.MapShopRecordAlt(LocalStorage.Options.WangDianDaiMa, my3.GetMySqlConnection()).WangDianMingCheng
-                    ReadServerTime(LocalStorage.FirstRunTime, my3.GetMySqlConnection())
+                    If Not ReadServerTime(LocalStorage.FirstRunTime, my3.GetMySqlConnection()) Then
+                        my3.IsOpen()
+                        ShowTip(ResourceStrings.zuo(16692))
+                        Return
+                    End If
                     lastTime = LocalStorage.Options.DianNaoDuan
                     ' The check compares against server time, not the local clock. With a last
                     ' login at 10:00:00, a server time of 10:00:25 is refused and 10:00:31 is
@@ -409,6 +417,7 @@ Namespace Desktop.Main
             Dim reader As MySqlDataReader
             Dim found As Boolean
 
+            reader = Nothing
             Try
                 Dim sql As String = ResourceStrings.zuo(3422)
                 cmd = New MySqlCommand(sql, conn)
@@ -425,6 +434,10 @@ Namespace Desktop.Main
                 End If
             Catch ex As Exception
                 result = False
+            Finally
+                If reader IsNot Nothing Then
+                    reader.Close()
+                End If
             End Try
             Return result
         End Function
