@@ -46,6 +46,7 @@ Namespace Dialogs
         ''' This font is shared by every dialog and label and is never replaced.
         ''' </summary>
         Private Shared LabelFont As Font = New Font(Resources2.ResourceStrings.zuo(12898), 9, FontStyle.Regular)
+        Private Shared ButtonFont As Font = New Font(Resources2.ResourceStrings.zuo(12918), 9, FontStyle.Regular)
 
         'For drag and drop
         Private Shared LastCursorPosition As Point
@@ -273,6 +274,7 @@ Namespace Dialogs
             ' ShowDialog blocks until a button click disposes WinMsg.
             WinMsg.Refresh()
             WinMsg.ShowDialog()
+            If Pic.Image IsNot Nothing Then Pic.Image.Dispose()
 
             ' ClickResult is Shared and is set only in Button_Click; this method never resets it.
             Return ClickResult
@@ -358,8 +360,8 @@ Namespace Dialogs
                 .Location = Location
                 .Anchor = AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
                 .TextAlign = ContentAlignment.MiddleCenter
-                ' Every button gets its own new Font object.
-                .Font = New Font(Resources2.ResourceStrings.zuo(12918), 9, FontStyle.Regular)
+                ' Every button shares the same Font object.
+                .Font = ButtonFont
                 .FlatStyle = FlatStyle.Flat
                 .Visible = True
                 .Refresh()
@@ -541,6 +543,7 @@ Namespace Dialogs
             'Dispose
             brush.Dispose()
             HighQualityPen.Dispose()
+            textBrush.Dispose()
 
         End Sub
 
