@@ -76,6 +76,7 @@ Namespace ImageButtonApp
 				.TextRenderingHint = TextRenderingHint.ClearTypeGridFit
 				.DrawString(Me.Text, Me.Font, textBrush, textPoint)
 			End With
+			textBrush.Dispose()
 			brush.Dispose()
 			borderPen.Dispose()
 		End Sub
