@@ -133,11 +133,9 @@ Namespace ImageButtons
             ' The pressed look uses DisabledImage, while PressedImage is kept for the selected
             ' state.
             Me.BackgroundImage = Me.DisabledImage
-            ' Saves the screen position of the top-left corner of whichever control got the press,
-            ' because e is relative to the sender. For a cursor at (500, 300) and e at (20, 10),
-            ' the origin is (480, 290).
-            Me._origin.X = System.Windows.Forms.Cursor.Position.X - e.X
-            Me._origin.Y = System.Windows.Forms.Cursor.Position.Y - e.Y
+            ' Saves the screen position of this button's top-left corner, whichever control got
+            ' the press, since e is relative to the sender.
+            Me._origin = Me.PointToScreen(Point.Empty)
         End Sub
 
         Private Sub ImageButton_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.MouseEnter, Label1.MouseEnter, Panel2.MouseEnter
