@@ -33,6 +33,7 @@ Namespace OleDbAccess
 
             ' Connection is replaced before Open is tried, so after a failed open it holds an
             ' unopened object and HasOpenConnection returns False.
+            IsOpen()
             Me.Connection = New OleDbConnection(CStr(Me.connectionString))
             Try
                 OpenConnection(Me.Connection)
@@ -58,6 +59,7 @@ Namespace OleDbAccess
             strlist(4) = Resources2.ResourceStrings.zuo(7008)
             pwdstr = CStr(JoinStrings(strlist))
 
+            IsOpen()
             Me.Connection = New OleDbConnection(pwdstr)
             Try
                 OpenConnection(Me.Connection)
