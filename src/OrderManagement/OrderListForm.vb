@@ -91,6 +91,7 @@ Partial Class OrderListForm
         con = New DatabaseConnector(cw.ln.LoadMode.MySql)
         CType(con.MySqlLink, MySqlDatabase).ApplySettings(Me.objSettings)
         con.TryOpen()
+        Try
         ' Runs one summary query per entry, all over the same connection.
         For 循环 = 0 To UBound(Me.objdrs, 1)
             Item = New ListViewItem(CStr(Me.objdrs(循环)))
@@ -102,6 +103,9 @@ Partial Class OrderListForm
             Me.ListView1.Items.Add(Item)
         Next
         con.IsOpen()
+        Finally
+            CType(con.MySqlLink, MySqlDatabase).Connection.Close()
+        End Try
     End Sub
 
     Public Sub New()
@@ -230,9 +234,10 @@ Partial Class OrderListForm
                     con = New DatabaseConnector(cw.ln.LoadMode.MySql)
                     CType(con.MySqlLink, MySqlDatabase).ApplySettings(Me.objSettings)
                     con.TryOpen()
+                    Try
                     ' The grid row is removed only when HasCondition returns True. Otherwise a
-                    ' failure message is shown and the grid is left as it is. Exceptions are
-                    ' swallowed with no message.
+                    ' failure message is shown and the grid is left as it is. Exceptions from
+                    ' here on show it too.
                     If ShipmentDataAccess.HasCondition(Trim(单号), LocalStorage.Options.WangDianDaiMa, con.GetMySqlConnection()) Then
                         Me.BsDataGridView1.DataGridView1.Rows.RemoveAt(CInt(Rows))
                         成功提示 = New DraggableForm(ResourceStrings.zuo(11640), ResourceStrings.zuo(3560))
@@ -242,6 +247,12 @@ Partial Class OrderListForm
                         失败提示.ShowDialog()
                     End If
                     con.IsOpen()
+                    Catch ex As Exception
+                        失败提示 = New DraggableForm(ResourceStrings.zuo(11654), ResourceStrings.zuo(3560))
+                        失败提示.ShowDialog()
+                    Finally
+                        con.GetMySqlConnection().Close()
+                    End Try
                 End If
             End If
         Catch ex As Exception
