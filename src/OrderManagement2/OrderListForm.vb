@@ -197,6 +197,7 @@ Namespace OrderManagement2
                         Dim conn As New DatabaseConnector(cw.ln.LoadMode.MySql)
                         CType(conn.MySqlLink, MySqlDatabase).ApplySettings(rs1)
                         conn.TryOpen()
+                        Try
                         ' On True the row is removed from the grid directly, without querying
                         ' again. On False the grid stays as it is.
                         If ReceiptDataAccess.ExecuteLookup(Trim(orderNo), LocalStorage.Options.WangDianDaiMa, conn.GetMySqlConnection()) Then
@@ -208,6 +209,12 @@ Namespace OrderManagement2
                             msg.ShowDialog()
                         End If
                         conn.IsOpen()
+                        Catch ex As Exception
+                            Dim msg As New DraggableForm(ResourceStrings.zuo(11654), ResourceStrings.zuo(3560))
+                            msg.ShowDialog()
+                        Finally
+                            conn.GetMySqlConnection().Close()
+                        End Try
                     End If
                 End If
             Catch ex As Exception
