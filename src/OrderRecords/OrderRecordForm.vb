@@ -199,12 +199,13 @@ Namespace OrderRecords
 
         ''' <summary>
         ''' The grid row is removed only after confirmation and only when HasQueryRows returns True;
-        ''' the grid is not re-queried. Exceptions anywhere here end the action with no message.
+        ''' the grid is not re-queried. Exceptions before the database is reached end the action with
+        ''' no message; later ones show the failure message.
         ''' </summary>
         Private Sub 删除记录ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles 删除记录ToolStripMenuItem.Click
             Dim orderNumber As String
             Dim confirm As App.Dialogs2.ConfirmationDialog
-            Dim connector As DatabaseConnector
+            Dim connector As DatabaseConnector = Nothing
             Dim doneMessage As App.Dialogs.DraggableForm, failMessage As App.Dialogs.DraggableForm
             Dim ok As Boolean
             Try
@@ -232,6 +233,12 @@ Namespace OrderRecords
                     End If
                 End If
             Catch ex As Exception
+                If connector IsNot Nothing Then
+                    failMessage = New App.Dialogs.DraggableForm(ResourceStrings.GetString(11654), ResourceStrings.GetString(3560))
+                    failMessage.ShowDialog()
+                End If
+            Finally
+                If connector IsNot Nothing Then connector.IsOpen()
             End Try
         End Sub
 
