@@ -80,6 +80,7 @@ Partial Class OrderQueryForm
             Dim conn As New DatabaseConnector(cw.ln.LoadMode.MySql)
             CType(conn.MySqlLink, MySqlDatabase).ApplySettings(mySettings)
             conn.TryOpen()
+            Try
             For i As Long = 0 To UBound(str1)
                 Dim lvItem As New ListViewItem(CType(str1(i), String))
                 Dim zj1 As New ap.QueryResult
@@ -91,6 +92,9 @@ Partial Class OrderQueryForm
                 ListView1.Items.Add(lvItem)
             Next
             conn.IsOpen()
+            Finally
+                CType(conn.MySqlLink, MySqlDatabase).Connection.Close()
+            End Try
         End If
     End Sub
 
@@ -184,7 +188,9 @@ Partial Class OrderQueryForm
                     Dim conn As New DatabaseConnector(cw.ln.LoadMode.MySql)
                     CType(conn.MySqlLink, MySqlDatabase).ApplySettings(mySettings)
                     conn.TryOpen()
-                    If SalesData.RunDeleteCommand(Trim(str), conn.GetMySqlConnection()) Then
+                    Dim delConn As MySqlConnection = conn.GetMySqlConnection()
+                    Try
+                    If SalesData.RunDeleteCommand(Trim(str), delConn) Then
                         ' The grid row is removed only after the database delete reports success,
                         ' so the grid stays in step with the table. The index was read before the
                         ' modal dialog, and the dialog prevents the current row from changing
@@ -197,10 +203,14 @@ Partial Class OrderQueryForm
                         failMsg.ShowDialog()
                     End If
                     conn.IsOpen()
+                    Finally
+                        delConn.Close()
+                    End Try
                 End If
             End If
         Catch ex As Exception
-
+            Dim errMsg As New DraggableForm(ex.Message, ResourceStrings.zuo(3560))
+            errMsg.ShowDialog()
         End Try
     End Sub
 End Class
