@@ -94,7 +94,7 @@ Partial Friend Class OverlayForm
         ' beneath.
         Dim exStyle = NativeMethods.GetWindowLong(Me.Handle, -20)
         ' WS_EX_LAYERED Or WS_EX_TRANSPARENT
-        Dim styleRes = NativeMethods.SetWindowLong(Me.Handle, -20, &H80020)
+        Dim styleRes = NativeMethods.SetWindowLong(Me.Handle, -20, exStyle Or &H80020)
     End Sub
 
     Public Sub RenderLayeredBitmap()
@@ -117,6 +117,7 @@ Partial Friend Class OverlayForm
         g.SmoothingMode = SmoothingMode.HighQuality
         g.PixelOffsetMode = PixelOffsetMode.HighQuality
         Painting.SkinPainter.DrawNineGrid(g, Resources.ResourceLoader.ResourceBitmap18(), Me.ClientRectangle, Rectangle.FromLTRB(margins.X, margins.Y, margins.Width, margins.Height), 1, 1)
+        g.Dispose()
 
         ' Per-pixel alpha blending needs an alpha format. A new Bitmap is 32bppArgb, so this only
         ' fails if that changes.
@@ -163,6 +164,7 @@ Partial Friend Class OverlayForm
             ' These run even on failure, so the screen DC and memory DC are never leaked.
             NativeMethods.ReleaseDC(IntPtr.Zero, screenDc)
             NativeMethods.DeleteDC(memDc)
+            bmp.Dispose()
         End Try
     End Sub
 
