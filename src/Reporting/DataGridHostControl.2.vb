@@ -201,6 +201,8 @@ Partial Friend Class DataGridHostControl
 
             Return ExecutePageQuery(pageIndex, pageSize, primaryKey, str_sql, tableExpression, whereClause, Resources2.ResourceStrings.GetString(13440) & primaryKey & Resources2.ResourceStrings.GetString(26038), pageCount, recordCount)
         Catch ex As Exception
+            pageCount = 0
+            recordCount = 0
             Return New DataTable
         End Try
 
