@@ -33,7 +33,8 @@ Namespace Reporting
             End Using
             ' Substring(1) drops the first character of the accumulated text. If no row was
             ' appended (empty result, or skipCount at least the row count), the string is empty
-            ' and this throws ArgumentOutOfRangeException.
+            ' and is returned as it is.
+            If result.Length = 0 Then Return result
             Return result.Substring(1)
         End Function
 
