@@ -80,6 +80,7 @@ Partial Class ReportForm
             Dim conn As New DatabaseConnector(LoadMode.已发邮件)
             conn.MySqlLink.ApplySettings(ddl)
             conn.TryOpen()
+            Try
             ' When f2read is True, DataList must already be assigned, since UBound on Nothing
             ' raises.
             For i As Long = 0 To UBound(DataList, 1)
@@ -99,6 +100,9 @@ Partial Class ReportForm
                 End If
             Next
             conn.IsOpen()
+            Finally
+                conn.MySqlLink.Connection.Close()
+            End Try
         End If
     End Sub
 
