@@ -41,14 +41,14 @@ Namespace ScriptData
                 dt = ds.Tables.Item(CStr(tableName))  'ds.tables可以包括多张表，指定选择的表名 dt只是一张表
                 dt1 = dt
             Catch ex As Exception
-                dt1 = dt
+                Throw
             End Try
             Return dt1
         End Function
 
         Public Shared Function RecordExists(ByVal key As Object) As Boolean
             Dim con As MySqlConnection = LocalStorage.SecondaryBuffer.GetMySqlConnection()
-            Dim sql As String = ResourceStrings.zuo(52840) & CStr(key) & ResourceStrings.zuo(7008)
+            Dim sql As String = ResourceStrings.zuo(52840) & MySqlHelper.EscapeString(CStr(key)) & ResourceStrings.zuo(7008)
             Dim cmd As New MySqlCommand(sql, con)
             Dim dr As MySqlDataReader = cmd.ExecuteReader
 
@@ -65,10 +65,11 @@ Namespace ScriptData
             Dim p As TextbookInfo
             p = New TextbookInfo
             Dim con As MySqlConnection = LocalStorage.SecondaryBuffer.GetMySqlConnection()
-            Dim sql As String = ResourceStrings.zuo(52904) & CStr(key) & ResourceStrings.zuo(7008)
+            Dim sql As String = ResourceStrings.zuo(52904) & MySqlHelper.EscapeString(CStr(key)) & ResourceStrings.zuo(7008)
             Dim cmd As New MySqlCommand(sql, con)
             Dim dr As MySqlDataReader = cmd.ExecuteReader
 
+            Try
             If dr.Read Then
                 p.SequenceNo = CInt(dr.GetValue(0))
                 p.JiaoBenMingCheng = CStr(dr.GetValue(1))
@@ -79,6 +80,9 @@ Namespace ScriptData
                 dr.Close()
                 Return p
             End If
+            Finally
+                dr.Close()
+            End Try
         End Function
 
         Public Shared Function InsertScriptRecord(ByVal info As Object) As Boolean
@@ -116,7 +120,7 @@ Namespace ScriptData
         End Function
 
         Public Shared Function DeleteScriptRecord(ByVal key As Object) As Boolean
-            Dim sql As String = ResourceStrings.zuo(53220) & CStr(key) & ResourceStrings.zuo(7008)
+            Dim sql As String = ResourceStrings.zuo(53220) & MySqlHelper.EscapeString(CStr(key)) & ResourceStrings.zuo(7008)
             Dim con As MySqlConnection = LocalStorage.SecondaryBuffer.GetMySqlConnection()
             Dim cmd As New MySqlCommand(sql, con)
             If cmd.ExecuteNonQuery > 0 Then
@@ -148,7 +152,7 @@ Namespace ScriptData
         End Function
 
         Public Shared Function LoadFilteredNames(ByRef selectObject() As String, ByVal filter As Object, ByVal con As Object) As Boolean
-            Dim sql As String = ResourceStrings.zuo(53344) & CStr(filter) & ResourceStrings.zuo(53446)
+            Dim sql As String = ResourceStrings.zuo(53344) & MySqlHelper.EscapeString(CStr(filter)) & ResourceStrings.zuo(53446)
             Dim cmd As New MySqlCommand(sql, con)
             Dim dr As MySqlDataReader = cmd.ExecuteReader
             Dim size As Long
@@ -185,7 +189,7 @@ Namespace ScriptData
         End Function
 
         Public Shared Function ScriptExists(ByVal key As Object, ByVal con As Object) As Boolean
-            Dim sql As String = ResourceStrings.zuo(53482) & CStr(key) & ResourceStrings.zuo(7008)
+            Dim sql As String = ResourceStrings.zuo(53482) & MySqlHelper.EscapeString(CStr(key)) & ResourceStrings.zuo(7008)
             Dim cmd As New MySqlCommand(sql, con)
             Dim dr As MySqlDataReader = cmd.ExecuteReader
             If dr.Read Then
@@ -215,7 +219,7 @@ Namespace ScriptData
             sqlTemp(0) = ResourceStrings.zuo(9308)
             sqlTemp(1) = fields
             sqlTemp(2) = ResourceStrings.zuo(53550)
-            sqlTemp(3) = CStr(key)
+            sqlTemp(3) = MySqlHelper.EscapeString(CStr(key))
             sqlTemp(4) = ResourceStrings.zuo(7008)
             Dim sql As String = String.Concat(sqlTemp)
 
@@ -302,7 +306,7 @@ Namespace ScriptData
             sqlTemp(0) = ResourceStrings.zuo(53640)
             sqlTemp(1) = assignments
             sqlTemp(2) = ResourceStrings.zuo(53682)
-            sqlTemp(3) = CStr(key)
+            sqlTemp(3) = MySqlHelper.EscapeString(CStr(key))
             sqlTemp(4) = ResourceStrings.zuo(7008)
             Dim sql As String = String.Concat(sqlTemp)
 
@@ -337,7 +341,7 @@ Namespace ScriptData
         End Function
 
         Public Shared Function ExecuteNonQueryCheck(ByVal key As Object, ByVal con As Object) As Boolean
-            Dim sql As String = ResourceStrings.zuo(53712) & CStr(key) & ResourceStrings.zuo(7008)
+            Dim sql As String = ResourceStrings.zuo(53712) & MySqlHelper.EscapeString(CStr(key)) & ResourceStrings.zuo(7008)
             Dim cmd As New MySqlCommand(sql, con)
             If cmd.ExecuteNonQuery > 0 Then
                 Return True
