@@ -125,13 +125,12 @@ ByVal lParam As Int32) As Int32
 
     ''' <summary>
     ''' Runs on a serial-port worker thread, so the read goes through Invoke onto the UI thread.
-    ''' Invoke blocks until ReadData returns, and only then is the timeout timer stopped.
+    ''' ReadData stops the timeout timer and clears the pending flag on the UI thread, in turn
+    ''' with Timer1_Tick.
     ''' </summary>
     Public Sub OnSerialDataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
         If waitingForData Then
             Me.Invoke(New EventHandler(AddressOf ReadData))
-            Timer1.Enabled = False
-            waitingForData = False
         End If
 
         ' Any bytes that arrive while no request is pending are dropped here, so the next request
@@ -141,6 +140,9 @@ ByVal lParam As Int32) As Int32
 
     Private Sub ReadData(ByVal sender As Object, ByVal e As EventArgs)
         Dim data As String
+        If Not waitingForData Then Exit Sub
+        Timer1.Enabled = False
+        waitingForData = False
         Try
             If SerialPort1.BytesToRead > 0 Then
                 ' Waits 100 ms so the rest of the reply can arrive before ReadExisting. This runs
