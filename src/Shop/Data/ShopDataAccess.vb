@@ -15,7 +15,7 @@ Namespace Shop.Data
 
             '查询语句及Where条件语句
             sWhere = New String(4) {}
-            sWhere(0) = "SELECT a1.XuHao,a1.LieName,a2.LieName,a3.LieName,a1.DanHao,a1,ShiFou,a1.ZhuangBu,a1.ShiFou,a1.ZhuangBu,a1.DianMing,a1.DiKou,a1.Memo,a1.ShiFou,a1.SheBeiBianHao,a1.ShiFou,a1.BeiZhu,a1.ShiFou,a1.DiaoRu,a1.ShiFou,a1.ZhiXing,a1.ShiFou,a1.SheBeiZhuangTai FROM shebeidiaoru AS a1 LEFT OUTER JOIN jigou AS a2 ON a2.XuHao = a1.JiGouXuHao LEFT OUTER JOIN wangdian AS a3 ON a3.XuHao = a1.WangDianXuHao  WHERE a1.DiaoRuRiQi >= '"
+            sWhere(0) = "SELECT a1.XuHao,a1.LieName,a2.LieName,a3.LieName,a1.DanHao,a1.ShiFou,a1.ZhuangBu,a1.ShiFou,a1.ZhuangBu,a1.DianMing,a1.DiKou,a1.Memo,a1.ShiFou,a1.SheBeiBianHao,a1.ShiFou,a1.BeiZhu,a1.ShiFou,a1.DiaoRu,a1.ShiFou,a1.ZhiXing,a1.ShiFou,a1.SheBeiZhuangTai FROM shebeidiaoru AS a1 LEFT OUTER JOIN jigou AS a2 ON a2.XuHao = a1.JiGouXuHao LEFT OUTER JOIN wangdian AS a3 ON a3.XuHao = a1.WangDianXuHao  WHERE a1.DiaoRuRiQi >= '"
             sWhere(1) = Format(CType(tm0, DateTimePicker).Value, "yyyy-MM-dd")
             sWhere(2) = "' AND a1.DiaoRuRiQi <= '"
             sWhere(3) = Format(CType(tm1, DateTimePicker).Value, "yyyy-MM-dd")
@@ -156,7 +156,7 @@ Namespace Shop.Data
             sSql += "values(?,?,?) "
 
             '添加参数子项
-            pa = New MySql.Data.MySqlClient.MySqlParameter() {New MySql.Data.MySqlClient.MySqlParameter("@JiGouXuHao", MySql.Data.MySqlClient.MySqlDbType.VarChar), New MySql.Data.MySqlClient.MySqlParameter("@WangDianXuHao", MySql.Data.MySqlClient.MySqlDbType.VarChar)}
+            pa = New MySql.Data.MySqlClient.MySqlParameter() {New MySql.Data.MySqlClient.MySqlParameter("@JiGouXuHao", MySql.Data.MySqlClient.MySqlDbType.VarChar), New MySql.Data.MySqlClient.MySqlParameter("@WangDianXuHao", MySql.Data.MySqlClient.MySqlDbType.VarChar), New MySql.Data.MySqlClient.MySqlParameter("@DanHao", MySql.Data.MySqlClient.MySqlDbType.VarChar)}
 
             '设置数据
             conn = AppStorage.LocalStorage.PrimaryBuffer.GetMySqlConnection()
