@@ -96,6 +96,7 @@ Namespace ShopData
             sql = ResourceStrings.GetString(56210) & EscapeValue(code) & ResourceStrings.GetString(7008)
             command = New MySqlCommand(sql, conn)
             reader = command.ExecuteReader
+            Try
             If reader.Read Then
                 ' Column positions 0 to 7 must follow the column order of the SELECT in string
                 ' 56210. Each value must be non-null for CInt and CStr to convert it.
@@ -113,6 +114,9 @@ Namespace ShopData
                 reader.Close()
                 result = info
             End If
+            Finally
+                reader.Close()
+            End Try
             Return result
         End Function
 
@@ -210,6 +214,7 @@ Namespace ShopData
             ' each row, so 3 rows leave values(0..2). A longer array from the caller is cut down
             ' to the row count.
             index = -1
+            Try
             If reader.HasRows Then
                 Do While reader.Read
                     index = index + 1
@@ -222,6 +227,9 @@ Namespace ShopData
                 reader.Close()
                 result = False
             End If
+            Finally
+                reader.Close()
+            End Try
             Return result
         End Function
 
@@ -350,6 +358,7 @@ Namespace ShopData
             reader = command.ExecuteReader
             ' With no matching row the fresh ShopInfo comes back with default fields, never
             ' Nothing.
+            Try
             If reader.Read Then
                 For j = 0 To lastIndex
                     ' Reader column j is written to the property named SecondaryLabels(j).
@@ -363,6 +372,9 @@ Namespace ShopData
                 reader.Close()
                 result = info
             End If
+            Finally
+                reader.Close()
+            End Try
             Return result
         End Function
 
@@ -394,6 +406,7 @@ Namespace ShopData
             sql = ResourceStrings.GetString(9308) & columns & ResourceStrings.GetString(57124) & EscapeValue(code) & ResourceStrings.GetString(7008)
             command = New MySqlCommand(sql, CType(connection, MySqlConnection))
             reader = command.ExecuteReader
+            Try
             If reader.Read Then
                 For j = 0 To lastIndex
                     shopType.GetProperty(ShopInfo.SecondaryLabels(j)).SetValue(info, reader.GetValue(j), Nothing)
@@ -404,6 +417,9 @@ Namespace ShopData
                 reader.Close()
                 result = info
             End If
+            Finally
+                reader.Close()
+            End Try
             Return result
         End Function
 
@@ -435,6 +451,7 @@ Namespace ShopData
             sql = ResourceStrings.GetString(9308) & columns & ResourceStrings.GetString(57176) & EscapeValue(code) & ResourceStrings.GetString(7008)
             command = New MySqlCommand(sql, CType(connection, MySqlConnection))
             reader = command.ExecuteReader
+            Try
             If reader.Read Then
                 For j = 0 To lastIndex
                     shopType.GetProperty(ShopInfo.SecondaryLabels(j)).SetValue(info, reader.GetValue(j), Nothing)
@@ -445,6 +462,9 @@ Namespace ShopData
                 reader.Close()
                 result = info
             End If
+            Finally
+                reader.Close()
+            End Try
             Return result
         End Function
 
