@@ -326,8 +326,10 @@ Namespace ShopManagement
             rowHeight = Me.DataGridView1.RowTemplate.Height
             ' From here on, the last grid row is treated as a filler row, not a shop. RowCount is
             ' read only after this late-bound call on the data source.
-            CallByName(CallByName(Me.DataGridView1.DataSource, ResourceStrings.GetString(61164), CallType.Get), _
-                       ResourceStrings.GetString(61176), CallType.Method, "")
+            If Me.DataGridView1.DataSource IsNot Nothing Then
+                CallByName(CallByName(Me.DataGridView1.DataSource, ResourceStrings.GetString(61164), CallType.Get), _
+                           ResourceStrings.GetString(61176), CallType.Method, "")
+            End If
             lastIndex = Me.DataGridView1.RowCount - 1
 
             ' Sorting is turned off so the filler row always stays at the last index.
@@ -407,8 +409,9 @@ Namespace ShopManagement
         End Sub
 
         Private Sub DataGridView1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DataGridView1.MouseClick
+            Dim connector As DatabaseConnector = Nothing
             Try
-                Dim connector As New DatabaseConnector(ConnectionInfo.LoadMode.Remote)
+                connector = New DatabaseConnector(ConnectionInfo.LoadMode.Remote)
                 connector.MySqlLink.ApplySettings(dbConfig)
                 Dim IsSuc As Boolean = connector.TryOpen()
                 If IsSuc Then
@@ -422,11 +425,11 @@ Namespace ShopManagement
                     ' query result.
                     shopCode = CStr(Me.DataGridView1.Rows(CInt(rowIndex)).Cells(0).Value)
                     CostObj = CType(ShopQueries.MapShopRecordAlt(shopCode, connector.GetMySqlConnection()), ShopInfo)
-                    ' currentShop is replaced even when the name check below fails. When it fails,
+                    ' currentShop is replaced only when the name check below passes. When it fails,
                     ' the form and buttons are left unchanged.
-                    Me.currentShop = CostObj
                     IsSuc = CostObj.WangDianMingCheng <> ""
                     If IsSuc Then
+                        Me.currentShop = CostObj
                         ShowShop(CostObj)
                         LockInputs()
                         Me.ToolStripLabel1.Enabled = True
@@ -438,7 +441,7 @@ Namespace ShopManagement
                 End If
                 connector.IsOpen()
             Catch ex As Exception
-
+                If connector IsNot Nothing Then connector.IsOpen()
             End Try
         End Sub
 
