@@ -167,7 +167,9 @@ Namespace SplitterControls
             End If
 
             ' Outer color
-            e.Graphics.DrawRectangle(New Pen(OutlineColor), New Rectangle(0, 0, Width - 1, Height - 1))
+            Using outlinePen As New Pen(OutlineColor)
+                e.Graphics.DrawRectangle(outlinePen, New Rectangle(0, 0, Width - 1, Height - 1))
+            End Using
 
             If TypeOf darkBrush Is IDisposable Then
                 darkBrush.Dispose()
