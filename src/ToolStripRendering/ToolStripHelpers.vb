@@ -24,7 +24,8 @@ Namespace ToolStripRendering
             ' the brush is reshaped below.
             bmp = New Bitmap(1, rect.Height)
             g = Graphics.FromImage(bmp)
-            g.FillRectangle(brush, New Rectangle(0, 0, 1, rect.Height))
+            g.TranslateTransform(0, -rect.Y)
+            g.FillRectangle(brush, New Rectangle(0, rect.Y, 1, rect.Height))
             cb = New ColorBlend(4)
             cb.Colors(0) = bmp.GetPixel(0, 0)
             ' CInt rounds half to even. A height of 30 samples row 10; a height of 1 or 2 samples
