@@ -98,14 +98,18 @@ Partial Friend Class WaybillForm
             conn = New DatabaseConnector(cw.ln.LoadMode.MySql)
             conn.MySqlLink.ApplySettings(connSettings)
             conn.TryOpen()
-            upper = UBound(tqueryparam, 1)
-            For i = 0 To upper
-                lv = New ListViewItem(CStr(tqueryparam(i)))
-                tddd = ConsignmentDataAccess.GetRecordCount(tqueryparam(i), DTP1_Value, DTP1_Value2, CType(conn.MySqlLink, MySqlDatabase).Connection)
-                lv.SubItems.Add(tddd.ToString)
-                Me.ListView1.Items.Add(lv)
-            Next
-            conn.IsOpen()
+            Try
+                upper = UBound(tqueryparam, 1)
+                For i = 0 To upper
+                    lv = New ListViewItem(CStr(tqueryparam(i)))
+                    tddd = ConsignmentDataAccess.GetRecordCount(tqueryparam(i), DTP1_Value, DTP1_Value2, CType(conn.MySqlLink, MySqlDatabase).Connection)
+                    lv.SubItems.Add(tddd.ToString)
+                    Me.ListView1.Items.Add(lv)
+                Next
+                conn.IsOpen()
+            Finally
+                CType(conn.MySqlLink, MySqlDatabase).Connection.Close()
+            End Try
         End If
     End Sub
 
@@ -217,18 +221,25 @@ Partial Friend Class WaybillForm
                     conn = New DatabaseConnector(cw.ln.LoadMode.MySql)
                     conn.MySqlLink.ApplySettings(connSettings)
                     conn.TryOpen()
-                    ok = ConsignmentDataAccess.HasRecords(Trim(key), conn.GetMySqlConnection())
-                    If ok Then
-                        ' Only the local grid row is removed, by the index read before the
-                        ' dialogs. The grid is not re-queried.
-                        BsDataGridView1.DataGridView1.Rows.RemoveAt(CInt(rowIndex))
-                        okMsg = New DraggableForm("", "")
-                        okMsg.ShowDialog()
-                    Else
+                    Try
+                        ok = ConsignmentDataAccess.HasRecords(Trim(key), conn.GetMySqlConnection())
+                        If ok Then
+                            ' Only the local grid row is removed, by the index read before the
+                            ' dialogs. The grid is not re-queried.
+                            BsDataGridView1.DataGridView1.Rows.RemoveAt(CInt(rowIndex))
+                            okMsg = New DraggableForm("", "")
+                            okMsg.ShowDialog()
+                        Else
+                            failMsg = New DraggableForm("", "")
+                            failMsg.ShowDialog()
+                        End If
+                        conn.IsOpen()
+                    Catch ex As Exception
                         failMsg = New DraggableForm("", "")
                         failMsg.ShowDialog()
-                    End If
-                    conn.IsOpen()
+                    Finally
+                        conn.GetMySqlConnection().Close()
+                    End Try
                 End If
             End If
         Catch ex As Exception
