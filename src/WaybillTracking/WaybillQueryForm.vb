@@ -182,7 +182,7 @@ Partial Friend Class WaybillQueryForm
     Private Sub 删除记录ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles 删除记录ToolStripMenuItem.Click
         Dim Table As String
         Dim 确认 As App.Dialogs2.ConfirmationDialog
-        Dim bshd As App.Sales.Connections.DatabaseConnector
+        Dim bshd As App.Sales.Connections.DatabaseConnector = Nothing
         Dim stb As App.Dialogs.DraggableForm
         Dim bOK As Boolean
         Try
@@ -201,7 +201,7 @@ Partial Friend Class WaybillQueryForm
                     bOK = DataAccess7.WaybillRepository.HasAnyAffectedRows(Trim(Table), bshd.GetMySqlConnection())
                     If bOK Then
                         ' Only the grid row is removed; the grid is not re-queried. Any exception
-                        ' above ends the handler silently, with no message shown.
+                        ' above shows its message in a dialog.
                         Me.BsDataGridView1.DataGridView1.Rows.RemoveAt(Row)
                         stb = New App.Dialogs.DraggableForm("删除成功！", Resources2.ResourceStrings.zuo(3560))
                         stb.ShowDialog()
@@ -213,6 +213,10 @@ Partial Friend Class WaybillQueryForm
                 End If
             End If
         Catch ex As Exception
+            stb = New App.Dialogs.DraggableForm(ex.Message, Resources2.ResourceStrings.zuo(3560))
+            stb.ShowDialog()
+        Finally
+            If bshd IsNot Nothing Then bshd.IsOpen()
         End Try
 
     End Sub
