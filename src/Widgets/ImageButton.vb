@@ -29,10 +29,9 @@ Namespace Widgets
         Private Sub ImageButton_MouseDown(sender As Object, e As MouseEventArgs) Handles Me.MouseDown, Label1.MouseDown, Panel2.MouseDown
             ' Pressing always shows the active image, whatever hovered is.
             BackgroundImage = GetActiveImage()
-            ' Screen position minus client position gives the sender's origin on screen; e.g.
-            ' cursor at (500, 300) with e at (20, 10) stores (480, 290).
-            mouseOffset.X = Cursor.Position.X - e.X
-            mouseOffset.Y = Cursor.Position.Y - e.Y
+            ' Stores this control's client origin on screen, whichever child was pressed; e.g.
+            ' origin at (480, 290) stores (480, 290).
+            mouseOffset = PointToScreen(Point.Empty)
         End Sub
 
         Private Sub ImageButton_MouseEnter(sender As Object, e As EventArgs) Handles Me.MouseEnter, Label1.MouseEnter, Panel2.MouseEnter
