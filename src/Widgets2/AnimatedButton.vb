@@ -180,7 +180,7 @@ Friend Class AnimatedButton
         Dim alpha As Integer
         Dim textBrush As SolidBrush
         Dim textPath As Drawing2D.GraphicsPath
-        Dim pressedBrush As SolidBrush
+        Dim pressedBrush As SolidBrush = Nothing
 
         ' Drawn into a bitmap first, then copied to the screen in one call.
         buffer = New Bitmap(Width, Height)
@@ -271,6 +271,25 @@ Friend Class AnimatedButton
         bufferGraphics.FillPath(textBrush, textPath)
         screenGraphics = e.Graphics
         screenGraphics.DrawImage(buffer, 0, 0)
+        textPath.Dispose()
+        textBrush.Dispose()
+        textFormat.Dispose()
+        glowPath1.Dispose()
+        glowPath2.Dispose()
+        glowPath3.Dispose()
+        glowPen1.Dispose()
+        glowPen2.Dispose()
+        glowPen3.Dispose()
+        topBrush.Dispose()
+        bottomBrush.Dispose()
+        If pressedBrush IsNot Nothing Then
+            pressedBrush.Dispose()
+        End If
+        whiteBrush.Dispose()
+        borderPath.Dispose()
+        borderPen.Dispose()
+        bufferGraphics.Dispose()
+        buffer.Dispose()
     End Sub
     ''' <summary>
     ''' From 0, glowAlpha and shadeLevel both reach their caps after 16 ticks and stop together; if
