@@ -39,13 +39,17 @@ Namespace Wmi
         Public Shared Function GetFirstWmiValue() As String
             Try
                 Dim searcher As New ManagementObjectSearcher(Resources2.ResourceStrings.GetString(15670))
+                Using searcher
                 Dim mo As ManagementObject
                 ' Only the first result is read; no results or a query error returns "".
-                For Each mo In searcher.Get()
+                Using results As ManagementObjectCollection = searcher.Get()
+                For Each mo In results
                     Return ReadWmiValueAsText(mo(Resources2.ResourceStrings.GetString(15722)))
                 Next
+                End Using
                 mo = Nothing
                 searcher = Nothing
+                End Using
             Catch ex As Exception
             End Try
             Return ""
@@ -80,10 +84,13 @@ Namespace Wmi
             Try
                 Dim searcher As New ManagementObjectSearcher(Resources2.ResourceStrings.GetString(15838))
                 Dim searcher2 As New ManagementObjectSearcher(Resources2.ResourceStrings.GetString(15936))
+                Using searcher
+                Using searcher2
                 Dim mo2 As ManagementObject
                 Dim index As Integer = -1
                 Dim mo As ManagementObject
-                For Each mo In searcher.Get()
+                Using results As ManagementObjectCollection = searcher.Get()
+                For Each mo In results
                     ' Objects whose flag property is not true are skipped; the first true one
                     ' fills the record.
                     If CBool(mo(Resources2.ResourceStrings.GetString(16008))) Then
@@ -93,10 +100,13 @@ Namespace Wmi
                         Return rec
                     End If
                 Next
+                End Using
                 mo = Nothing
                 searcher = Nothing
                 mo2 = Nothing
                 searcher2 = Nothing
+                End Using
+                End Using
             Catch ex As Exception
             End Try
             ' With no match or an error, the record keeps its empty-string defaults.
