@@ -36,7 +36,11 @@ Partial Friend Class MainForm
     Private Sub DoWorkLoadData(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles _backgroundWorker2.DoWork
         ' This runs on the worker thread. IsConnected and QueryResult are read later by
         ' ValidateCompleted on the form's thread.
-        IsConnected = TryReadLatestDate(AppStorage.LocalStorage.FirstRunTime, CType(LoadRepositoryRecords(Connection), MySqlConnection))
+        Dim latest As DateTime
+        IsConnected = TryReadLatestDate(latest, CType(LoadRepositoryRecords(Connection), MySqlConnection))
+        If IsConnected Then
+            Me.Invoke(New System.Windows.Forms.MethodInvoker(Sub() AppStorage.LocalStorage.FirstRunTime = latest))
+        End If
         QueryResult = ForwardToSettingsHelper(GetEmployeeNumber(AppStorage.LocalStorage.Options), LoadRepositoryRecords(Connection))
         ' The session date is checked only when the latest-date read succeeded.
         If IsConnected Then
