@@ -325,10 +325,11 @@ Partial Class UserManagementForm
     ''' including a database failure, is swallowed and the screen is left unchanged.
     ''' </summary>
     Private Sub TreeView1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView1.MouseClick
+        Dim conn As App.Sales.Connections.DatabaseConnector = Nothing
         Try
             Dim listhaved As Boolean = ListView1.SelectedItems.Count <> 0 '是否选中了列表中的人员
             If listhaved = True Then
-                Dim conn As New App.Sales.Connections.DatabaseConnector(cw.ln.LoadMode.MySql)
+                conn = New App.Sales.Connections.DatabaseConnector(cw.ln.LoadMode.MySql)
                 conn.MySqlLink.ApplySettings(dbsetting)
                 If conn.TryOpen() Then
                     Dim tmp_mx As New StoreManagement.UserAccount()
@@ -352,7 +353,7 @@ Partial Class UserManagementForm
                 conn.IsOpen()
             End If
         Catch ex As Exception
-
+            If conn IsNot Nothing Then conn.IsOpen()
         End Try
 
     End Sub
