@@ -196,12 +196,13 @@ Friend Class RecordForm
     Private Sub 删除记录ToolStripMenuItem_Click(sender As Object, e As System.EventArgs) Handles 删除记录ToolStripMenuItem.Click
         Dim number As String
         Dim confirm As ConfirmationDialog
-        Dim connector As DatabaseConnector
+        Dim connector As DatabaseConnector = Nothing
         Dim doneTip As DraggableForm
         Dim failTip As DraggableForm
         Try
             Dim rowIndex As Long = -1
-            ' Any exception, including no current cell, is swallowed and no tip is shown.
+            ' An exception before the database is reached, such as no current cell, is swallowed
+            ' and no tip is shown; a later one shows the failure tip.
             rowIndex = BsDataGridView1.DataGridView1.CurrentCell.RowIndex
             number = CStr(BsDataGridView1.DataGridView1.Rows(rowIndex).Cells(0).Value)
             If number <> "" Then
@@ -225,6 +226,11 @@ Friend Class RecordForm
                 End If
             End If
         Catch ex As Exception
+            If connector IsNot Nothing Then
+                connector.IsOpen()
+                failTip = New DraggableForm(ResourceStrings.zuo(11654), ResourceStrings.zuo(3560))
+                failTip.ShowDialog()
+            End If
         End Try
     End Sub
 
