@@ -84,6 +84,7 @@ Friend Class ReportEntryForm
     End Function
 
     Private Sub TextBox3_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles TextBox3.KeyPress
+        Dim connector As App.Sales.Connections.DatabaseConnector = Nothing
         Try
             Dim number As String = Trim(Me.TextBox3.Text.ToUpper())
 
@@ -102,7 +103,7 @@ Friend Class ReportEntryForm
                     Exit Sub
                 End If
 
-                Dim connector As New App.Sales.Connections.DatabaseConnector(CType(2, cw.ln.LoadMode))
+                connector = New App.Sales.Connections.DatabaseConnector(CType(2, cw.ln.LoadMode))
                 connector.MySqlLink.ApplySettings(loaderSettings)
                 connector.TryOpen()
 
@@ -189,6 +190,7 @@ Friend Class ReportEntryForm
                 e.Handled = True
             End If
         Catch ex As Exception
+            If connector IsNot Nothing Then connector.IsOpen()
             Dim errorDialog As New App.Dialogs.DraggableForm(ResourceStrings.zuo(52584), ResourceStrings.zuo(3560))
             errorDialog.ShowDialog()
             Me.TextBox3.Text = ""
@@ -268,12 +270,13 @@ Friend Class ReportEntryForm
     End Sub
 
     Private Sub sad(ByVal sender As Object, ByVal e As EventArgs)
+        Dim connector As App.Sales.Connections.DatabaseConnector = Nothing
         Try
             Dim rowIndex As Integer = Me.DataGridView1.CurrentCell.RowIndex
             Dim record As Delivery.ShipmentRecord = ReadRowRecord(rowIndex)
             Dim confirmDialog As New App.Dialogs2.ConfirmationDialog(record.OrderNumber, ResourceStrings.zuo(3560))
             If confirmDialog.ShowDialog() = DialogResult.OK Then
-                Dim connector As New App.Sales.Connections.DatabaseConnector(CType(2, cw.ln.LoadMode))
+                connector = New App.Sales.Connections.DatabaseConnector(CType(2, cw.ln.LoadMode))
                 connector.MySqlLink.ApplySettings(loaderSettings)
                 connector.TryOpen()
                 If App.Reports.ReportDataAccess.InsertRecordLog(record.OrderNumber, LocalStorage.Options.WangDianDaiMa, record.ShangBaoRiQi, connector.GetMySqlConnection()) Then
@@ -284,6 +287,10 @@ Friend Class ReportEntryForm
                 connector.IsOpen()
             End If
         Catch ex As Exception
+            If connector IsNot Nothing Then
+                connector.IsOpen()
+                ao.AccessChecker.fyk()
+            End If
         End Try
     End Sub
 
