@@ -451,6 +451,7 @@ Namespace DataAccess4
             Dim cmd As New MySql.Data.MySqlClient.MySqlCommand(sqlcomm, connection)
             Dim reader As MySql.Data.MySqlClient.MySqlDataReader
             reader = cmd.ExecuteReader
+            Try
             If reader.Read = True Then
                 For j As Integer = 0 To lastIndex
                     ' Values go to properties by column position, as in MapSingleRecord, with the
@@ -458,7 +459,9 @@ Namespace DataAccess4
                     recordType.GetProperty(Logistics.Waybill.WaybillRecord.StringTableB(j)).SetValue(record, reader.GetValue(j), Nothing)
                 Next
             End If
-            reader.Close()
+            Finally
+                reader.Close()
+            End Try
             Return record
         End Function
 
