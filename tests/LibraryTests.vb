@@ -31,6 +31,10 @@ Public Class LibraryTests
         Try
             Assert.False(App.Registration.FileAssociation.IsRegistered(info))
             Assert.Null(App.Registration.FileAssociation.Load(ext))
+            ' An extension key that another program made, without this program's type, loads as none.
+            Registry.ClassesRoot.CreateSubKey(ext).Close()
+            Assert.Null(App.Registration.FileAssociation.Load(ext))
+            Registry.ClassesRoot.DeleteSubKey(ext)
 
             App.Registration.FileAssociation.Register(info)
             Dim loaded As App.Settings.FileTypeInfo = App.Registration.FileAssociation.Load(ext)
