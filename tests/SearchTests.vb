@@ -105,11 +105,13 @@ Public Class SearchTests
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "search-test-" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(folder)
         IO.File.WriteAllText(IO.Path.Combine(folder, "head.css"), "td{}")
+        IO.File.WriteAllText(IO.Path.Combine(folder, "head 2.css"), "th{}")
         Using browser As New App.Hosting.LocalBrowser()
             browser.NavigateToPage("<p>页</p>", folder)
 
             Assert.Equal("<p>页</p>", Fetch(browser, ""))
             Assert.Equal("td{}", Fetch(browser, "head.css"))
+            Assert.Equal("th{}", Fetch(browser, "head 2.css"))
             Dim e As WebException = Assert.Throws(Of WebException)(Function() Fetch(browser, "none.css"))
             Assert.Equal(HttpStatusCode.NotFound, CType(e.Response, HttpWebResponse).StatusCode)
         End Using
