@@ -130,6 +130,13 @@ Public Class DataTests
     End Sub
 
     <Fact>
+    Public Sub ABraceInAConnectionSettingIsSentAsTyped()
+        Dim link As New App.Data.MySql.MySqlDatabase()
+        link.ConfigureConnection("127.0.0.1", "3306", "apptest", "apptest", "{apptest}")
+        Assert.False(link.TryOpenConnection())
+    End Sub
+
+    <Fact>
     Public Sub ScanFormsSaveFindListSumAndDeleteDeliveryRecords()
         UseDatabaseTable()
         Dim connector As DatabaseConnector = Open(cw.ln.LoadMode.MySql)
