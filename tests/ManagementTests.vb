@@ -199,6 +199,9 @@ Public Class ManagementTests
             Raise(form.DataGridView1, "OnMouseClick", LeftClick)
             Assert.Equal("一店", form.MyTextBox2.Text)
             Assert.Equal("in use", Run(AddressOf form.ToolStripButton2.PerformClick))
+            ' A click on the blank row below the outlets leaves the shown outlet as the one edited.
+            form.DataGridView1.CurrentCell = form.DataGridView1.Rows(2).Cells(0)
+            Raise(form.DataGridView1, "OnMouseClick", LeftClick)
 
             form.ToolStripLabel2.PerformClick()
             form.MyTextBox4.Text = "新路"
@@ -265,6 +268,14 @@ Public Class ManagementTests
             Assert.Equal("3 +", Scalar("select 内容 from m_script where 名称 = '续重'"))
             Assert.Equal("", Run(AddressOf buttons(2).PerformClick, ""))
             Assert.Equal(3L, Scalar("select count(*) from m_script"))
+            ' A name with a quote in it is saved, loaded and deleted as typed.
+            Assert.Equal("saved", Run(AddressOf buttons(2).PerformClick, "王's"))
+            WaitFor(Function() form.ListView1.Items.Count = 4)
+            form.ListView1.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "王's").Selected = True
+            Raise(form.ListView1, "OnMouseClick", LeftClick)
+            Assert.Equal("王's", form.Label1.Text)
+            Assert.Equal("delete 王's|deleted", Run(AddressOf form.删除脚本ToolStripMenuItem.PerformClick))
+            WaitFor(Function() form.ListView1.Items.Count = 3)
 
             form.ListView1.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "三重").Selected = True
             Assert.Equal("delete 三重|deleted", Run(AddressOf form.删除脚本ToolStripMenuItem.PerformClick))
@@ -314,6 +325,14 @@ Public Class ManagementTests
             Assert.Equal("1433", App.Ini.IniFile.ReadValue(file, "db", "port", ""))
             Assert.Equal("settings saved", Run(AddressOf form.CommandLink2.PerformClick))
             Assert.Equal("Server=127.0.0.1,1;pwd=new secret;database=backup;uid=sa;", link.GetType().GetField("strcnn", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(link))
+            ' A settings file that can't be written is reported, not said to be saved.
+            IO.File.Move(file, file & ".bak")
+            IO.Directory.CreateDirectory(file)
+            Dim refused As String = Run(AddressOf form.CommandLink2.PerformClick)
+            IO.Directory.Delete(file)
+            IO.File.Move(file & ".bak", file)
+            Assert.NotEqual("", refused)
+            Assert.DoesNotContain("settings saved", refused)
         End Using
         Dim stored As String = App.Ini.IniFile.ReadValue(file, "db", "password", "")
         Assert.NotEqual("new secret", stored)
