@@ -125,7 +125,7 @@ Public Class DataTests
         For Each mode As cw.ln.LoadMode In modes
             Dim connector As DatabaseConnector = Open(mode)
             Assert.Equal(ConnectionState.Open, connector.GetMySqlConnection().State)
-            Assert.True(connector.IsOpen())
+            Assert.True(connector.TryClose())
         Next
     End Sub
 
@@ -166,7 +166,7 @@ Public Class DataTests
 
         Assert.True(DataAccess2.ShipmentDataAccess.HasCondition("A1", "W1", conn))
         Assert.False(DataAccess2.ShipmentDataAccess.ExistsWithParameters("A1", "W1", conn))
-        connector.IsOpen()
+        connector.TryClose()
     End Sub
 
     <Fact>
@@ -183,13 +183,13 @@ Public Class DataTests
         Dim account As New StoreManagement.UserAccount With {.GongHao = "T01", .XingMing = "王五", .Password = "pw", .GuanLiYuan = "A9",
             .WangDianDaiMa = "W1", .QuanXian = "all", .QiYong = "yes", .DianNaoDuan = #2024-01-02 03:04:05#, .YiDongDuan = #2024-02-03#}
         Assert.True(StaffManagement.StaffDataAccess.InsertStaff(account))
-        buffer.IsOpen()
+        buffer.TryClose()
 
         Assert.False(StaffManagement.StaffDataAccess.ValidateInput("T01", "bad", conn))
         Assert.True(StaffManagement.StaffDataAccess.ValidateInput("T01", "pw", conn))
         Dim loaded As StoreManagement.UserAccount = StaffManagement.StaffDataAccess.LoadStaffRecord("T01", conn)
         Assert.Equal(New Object() {"T01", "王五", "pw", "A9", "W1", "all", "yes", #2024-01-02 03:04:05#, #2024-02-03#},
                      New Object() {loaded.GongHao, loaded.XingMing, loaded.Password, loaded.GuanLiYuan, loaded.WangDianDaiMa, loaded.QuanXian, loaded.QiYong, loaded.DianNaoDuan, loaded.YiDongDuan})
-        connector.IsOpen()
+        connector.TryClose()
     End Sub
 End Class

@@ -111,10 +111,10 @@ Partial Friend Class ConfigForm
             SetTextBoxText(GetTextBox1(Me), "")
         Else
             conn = New DatabaseConnector(DataAccess.ConnectionProfile.LoadMode.Network)
-            SubmitItemArgs(conn.MySqlLink, _dataSource)
-            EvaluateLmFlag(conn)
-            SetTextBoxText(GetTextBox1(Me), GetWorkerNumber(ComputeTbk(TrimText(GetComboBoxText(GetComboBox1(Me))), InvokeLmValue(conn))))
-            InvokeLmCheck(conn)
+            ApplyLinkSettings(conn.MySqlLink, _dataSource)
+            OpenConnector(conn)
+            SetTextBoxText(GetTextBox1(Me), GetWorkerNumber(ComputeTbk(TrimText(GetComboBoxText(GetComboBox1(Me))), ConnectionOf(conn))))
+            CloseConnector(conn)
         End If
     End Sub
 
@@ -125,12 +125,12 @@ Partial Friend Class ConfigForm
     ''' </summary>
     Private Function LoadRecord(ByVal orderNo As String) As DeliveryRecord
         Dim conn As New DatabaseConnector(DataAccess.ConnectionProfile.LoadMode.Network)
-        SubmitItemArgs(conn.MySqlLink, _dataSource)
-        EvaluateLmFlag(conn)
+        ApplyLinkSettings(conn.MySqlLink, _dataSource)
+        OpenConnector(conn)
         Try
         Dim record As New DeliveryRecord
         Dim existing As New DeliveryRecord
-        existing = CType(RunPczCheck(orderNo, GetStoreCode(LocalStorage.Options), InvokeLmValue(conn)), DeliveryRecord)
+        existing = CType(RunPczCheck(orderNo, GetStoreCode(LocalStorage.Options), ConnectionOf(conn)), DeliveryRecord)
         ' An empty order number on the earlier scan means there is none, so the record starts
         ' blank and takes its weight from the weight box.
         If CompareStringValues(GetOrderNumber(existing), "", False) = 0 Then
@@ -148,7 +148,7 @@ Partial Friend Class ConfigForm
         End If
 
         Dim waybill As New WaybillRecord
-        waybill = CType(RunPwiQuery(orderNo, GetStoreCode(LocalStorage.Options), InvokeLmValue(conn)), WaybillRecord)
+        waybill = CType(RunPwiQuery(orderNo, GetStoreCode(LocalStorage.Options), ConnectionOf(conn)), WaybillRecord)
         SetOrderNumber(record, orderNo)
         SetDispatchDate(record, ToDateValue(FormatValue(LocalStorage.FirstRunTime, Resources2.ResourceStrings.GetText(6256))))
         ' Waybill data is used only when its order number matches this waybill. Otherwise nothing
@@ -182,7 +182,7 @@ Partial Friend Class ConfigForm
         SetOperatorName(record, GetComboBoxText(GetComboBox1(Me)))
         ' The operator looked up here supplies both the phone number and the fee rule. The
         ' operator number is the one OnValidateInput placed in TextBox1.
-        _filterValue = ComputeTbj(GetOperatorNumber(record), InvokeLmValue(conn))
+        _filterValue = ComputeTbj(GetOperatorNumber(record), ConnectionOf(conn))
         SetOperatorPhone(record, GetContactPhone(_filterValue))
         ' CheckBox5 makes the weight box win over both the scan and the waybill. This must run
         ' before the fee calculation below.
@@ -209,14 +209,14 @@ Partial Friend Class ConfigForm
         ' station name. Otherwise the operator's fixed fee is used.
         If CompareStringValues(GetDispatchScript(_filterValue), "", False) <> 0 Then
             Dim scriptText As String = ""
-            scriptText = CStr(GetScriptContent(RunSmzQuery(GetDispatchScript(_filterValue), InvokeLmValue(conn))))
+            scriptText = CStr(GetScriptContent(RunSmzQuery(GetDispatchScript(_filterValue), ConnectionOf(conn))))
             SetDispatchFee(record, CDec(ParseNumber(RunOyyQuery(scriptText, ToStringDecimal(GetGrossWeight(record)), GetPreviousStoreName(record)))))
         Else
             SetDispatchFee(record, CDec(ParseValueObject(GetDispatchFeeOfEe(_filterValue))))
         End If
         Return record
         Finally
-            InvokeLmCheck(conn)
+            CloseConnector(conn)
         End Try
     End Function
 End Class

@@ -136,10 +136,10 @@ Partial Friend Class ConfigForm
             CheckBox4.Checked = False
         Else
             connector = New DatabaseConnector(LoadMode.Standard)
-            SubmitItemArgs(connector.MySqlLink, _dataSource)
-            EvaluateLmFlag(connector)
-            TextBox4.Text = GetWangDianDaiMaOfEc(RunSwwQuery(Trim(ComboBox2.Text), InvokeLmValue(connector)))
-            InvokeLmCheck(connector)
+            ApplyLinkSettings(connector.MySqlLink, _dataSource)
+            OpenConnector(connector)
+            TextBox4.Text = GetWangDianDaiMaOfEc(RunSwwQuery(Trim(ComboBox2.Text), ConnectionOf(connector)))
+            CloseConnector(connector)
         End If
     End Sub
 
@@ -194,11 +194,11 @@ Partial Friend Class ConfigForm
 
             If isEnter Then
                 connector = New DatabaseConnector(LoadMode.Standard)
-                SubmitItemArgs(connector.MySqlLink, _dataSource)
-                EvaluateLmFlag(connector)
+                ApplyLinkSettings(connector.MySqlLink, _dataSource)
+                OpenConnector(connector)
 
-                isEnter = RunPjuCheck(inputText, InvokeLmValue(connector))
-                ' When RunPjuCheck reports the code, the box is cleared and InvokeLmCheck still
+                isEnter = RunPjuCheck(inputText, ConnectionOf(connector))
+                ' When RunPjuCheck reports the code, the box is cleared and CloseConnector still
                 ' runs before the early exit, matching the normal path below.
                 If isEnter Then
                     CheckAoFlagFirst()
@@ -206,7 +206,7 @@ Partial Friend Class ConfigForm
                     existsDialog.ShowDialog()
                     TextBox3.Text = ""
                     e.Handled = True
-                    InvokeLmCheck(connector)
+                    CloseConnector(connector)
                     Exit Sub
                 End If
 
@@ -218,20 +218,20 @@ Partial Friend Class ConfigForm
                         unknownDialog = New DraggableForm(ResourceStrings.GetString(29934), ResourceStrings.GetString(3560))
                         unknownDialog.ShowDialog()
                     Case 1
-                        ExecuteQxm(Me, inputText, InvokeLmValue(connector))
+                        ExecuteQxm(Me, inputText, ConnectionOf(connector))
                     Case 2
-                        ExecuteQxn(Me, inputText, InvokeLmValue(connector))
+                        ExecuteQxn(Me, inputText, ConnectionOf(connector))
                     Case 4
-                        SyncRecord(inputText, InvokeLmValue(connector))
+                        SyncRecord(inputText, ConnectionOf(connector))
                 End Select
 
                 TextBox3.Text = ""
                 e.Handled = True
-                InvokeLmCheck(connector)
+                CloseConnector(connector)
             End If
         Catch ex As Exception
             If connector IsNot Nothing Then
-                InvokeLmCheck(connector)
+                CloseConnector(connector)
             End If
             Dim errorDialog As DraggableForm = New DraggableForm(ResourceStrings.GetString(51908), ResourceStrings.GetString(3560))
             errorDialog.ShowDialog()

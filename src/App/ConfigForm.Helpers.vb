@@ -21,21 +21,21 @@ Partial Friend Class ConfigForm
     Private Sub OnFetchWorkerDoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs)
         Dim names() As String = Nothing
         Dim conn As New DatabaseConnector(cw.ln.LoadMode.MySql)
-        SubmitItemArgs(conn.MySqlLink, _dataSource)
-        EvaluateLmFlag(conn)
-        _hasMoreRows = QueryHelper.ReadStringRows(names, GetStoreCode(LocalStorage.Options), InvokeLmValue(conn))
+        ApplyLinkSettings(conn.MySqlLink, _dataSource)
+        OpenConnector(conn)
+        _hasMoreRows = QueryHelper.ReadStringRows(names, GetStoreCode(LocalStorage.Options), ConnectionOf(conn))
         _rowData = names
-        InvokeLmCheck(conn)
+        CloseConnector(conn)
     End Sub
 
     Private Sub OnSaveWorkerDoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs)
         Dim names() As String = Nothing
         Dim conn As New DatabaseConnector(cw.ln.LoadMode.MySql)
-        SubmitItemArgs(conn.MySqlLink, _dataSource)
-        EvaluateLmFlag(conn)
-        _hasMoreBuffer = ShopQueries.LoadFirstColumn(names, InvokeLmValue(conn))
+        ApplyLinkSettings(conn.MySqlLink, _dataSource)
+        OpenConnector(conn)
+        _hasMoreBuffer = ShopQueries.LoadFirstColumn(names, ConnectionOf(conn))
         _currentFolder = names
-        InvokeLmCheck(conn)
+        CloseConnector(conn)
     End Sub
 
     ''' <summary>
@@ -49,15 +49,15 @@ Partial Friend Class ConfigForm
             Dim orderNo As String = CStr(DataGridView1.Rows(rowIndex).Cells(0).Value)
             If orderNo <> "" AndAlso New App.Dialogs2.ConfirmationDialog(Resources2.ResourceStrings.GetString(11610) & Trim(orderNo), Resources2.ResourceStrings.GetString(11628)).ShowDialog() = DialogResult.OK Then
                 Dim conn As New DatabaseConnector(cw.ln.LoadMode.MySql)
-                SubmitItemArgs(conn.MySqlLink, _dataSource)
-                EvaluateLmFlag(conn)
-                If ShipmentDataAccess.HasCondition(Trim(orderNo), GetStoreCode(LocalStorage.Options), InvokeLmValue(conn)) Then
+                ApplyLinkSettings(conn.MySqlLink, _dataSource)
+                OpenConnector(conn)
+                If ShipmentDataAccess.HasCondition(Trim(orderNo), GetStoreCode(LocalStorage.Options), ConnectionOf(conn)) Then
                     DataGridView1.Rows.RemoveAt(rowIndex)
                     Call New App.Dialogs.DraggableForm(Resources2.ResourceStrings.GetString(11640), Resources2.ResourceStrings.GetString(3560)).ShowDialog()
                 Else
                     Call New App.Dialogs.DraggableForm(Resources2.ResourceStrings.GetString(11654), Resources2.ResourceStrings.GetString(3560)).ShowDialog()
                 End If
-                InvokeLmCheck(conn)
+                CloseConnector(conn)
             End If
         Catch ex As Exception
             Call New App.Dialogs.DraggableForm(Resources2.ResourceStrings.GetString(11654), Resources2.ResourceStrings.GetString(3560)).ShowDialog()
@@ -220,20 +220,20 @@ Partial Friend Class ConfigForm
         Global.ao.AccessChecker.fyj()
     End Sub
 
-    Friend Shared Sub SubmitItemArgs(ByVal link As Object, ByVal settings As Object)
+    Friend Shared Sub ApplyLinkSettings(ByVal link As Object, ByVal settings As Object)
         DirectCast(link, Global.App.Data.MySql.MySqlDatabase).ApplySettings(DirectCast(settings, Config.ResourceLoader))
     End Sub
 
-    Friend Shared Sub EvaluateLmFlag(ByVal connector As DatabaseConnector)
+    Friend Shared Sub OpenConnector(ByVal connector As DatabaseConnector)
         connector.TryOpen()
     End Sub
 
-    Friend Shared Function InvokeLmValue(ByVal connector As DatabaseConnector) As Object
+    Friend Shared Function ConnectionOf(ByVal connector As DatabaseConnector) As Object
         Return connector.GetMySqlConnection()
     End Function
 
-    Friend Shared Sub InvokeLmCheck(ByVal connector As DatabaseConnector)
-        connector.IsOpen()
+    Friend Shared Sub CloseConnector(ByVal connector As DatabaseConnector)
+        connector.TryClose()
     End Sub
 
     Friend Shared Function GetStoreCode(ByVal account As Object) As String

@@ -74,7 +74,7 @@ Partial Friend Class RecordForm
         conn.MySqlLink.ApplySettings(DbSettings)
         conn.TryOpen()
         LoadOk = WaybillDataAccess.CollectWaybillCodes(BranchNames, SelectedStartPicker, SelectedEndPicker, LocalStorage.Options.WangDianDaiMa, conn.MySqlLink.Connection)
-        conn.IsOpen()
+        conn.TryClose()
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
@@ -100,7 +100,7 @@ Partial Friend Class RecordForm
             item.SubItems.Add(CStr(summary.TotalAmount))
             ListView1.Items.Add(item)
         Next
-        conn.IsOpen()
+        conn.TryClose()
     End Sub
 
     Private Sub ToolStripButton1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton1.Click
@@ -217,7 +217,7 @@ Partial Friend Class RecordForm
                         failedMessage = New DraggableForm(ResourceStrings.GetString(11654), ResourceStrings.GetString(3560))
                         failedMessage.ShowDialog()
                     End If
-                    conn.IsOpen()
+                    conn.TryClose()
                 End If
             End If
         Catch ex As Exception
@@ -227,7 +227,7 @@ Partial Friend Class RecordForm
             End If
         Finally
             If conn IsNot Nothing Then
-                conn.IsOpen()
+                conn.TryClose()
             End If
         End Try
     End Sub

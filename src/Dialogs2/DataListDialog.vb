@@ -69,7 +69,7 @@ Class DataListDialog
         ' input trimmed and upper-cased. The table travels as the EventHandler's sender argument.
         ' Both EventHandler arguments are passed: Mono's Invoke hands the array over as the argument list.
         Me.Invoke(New EventHandler(AddressOf SetResultTable), New Object() {OrderDataAccess.QueryByFields(Trim(BsInquireText1.GetInputText().ToUpper()), CType(connector.MySqlLink, MySqlDatabase).Connection), EventArgs.Empty})
-        connector.IsOpen()
+        connector.TryClose()
     End Sub
 
     ''' <summary>

@@ -33,7 +33,7 @@ Namespace OleDbAccess
 
             ' Connection is replaced before Open is tried, so after a failed open it holds an
             ' unopened object and HasOpenConnection returns False.
-            IsOpen()
+            TryCloseConnection()
             Me.Connection = New OleDbConnection(CStr(Me.connectionString))
             Try
                 OpenConnection(Me.Connection)
@@ -59,7 +59,7 @@ Namespace OleDbAccess
             strlist(4) = Resources2.ResourceStrings.zuo(7008)
             pwdstr = CStr(JoinStrings(strlist))
 
-            IsOpen()
+            TryCloseConnection()
             Me.Connection = New OleDbConnection(pwdstr)
             Try
                 OpenConnection(Me.Connection)
@@ -71,7 +71,7 @@ Namespace OleDbAccess
         End Function
 
         '关闭已打开的数据库连接
-        Public Function IsOpen() As Boolean
+        Public Function TryCloseConnection() As Boolean
             Dim iktrue As Boolean, ij As Boolean, ik As Boolean
             ' This closes the connection rather than testing it. It closes only when the state is
             ' exactly Open; Nothing or any other state returns False with no action.

@@ -72,7 +72,7 @@ Partial Class OrderListForm
         CType(con.MySqlLink, MySqlDatabase).ApplySettings(Me.objSettings)
         con.TryOpen()
         Me.detailsReady = ShipmentDataAccess.ReadCodeList(Me.objdrs, Me.dtp11, Me.dtp22, LocalStorage.Options.WangDianDaiMa, CType(con.MySqlLink, MySqlDatabase).Connection)
-        con.IsOpen()
+        con.TryClose()
     End Sub
 
     ''' <summary>
@@ -102,7 +102,7 @@ Partial Class OrderListForm
             Item.SubItems.Add(CStr(result.fza))
             Me.ListView1.Items.Add(Item)
         Next
-        con.IsOpen()
+        con.TryClose()
         Finally
             CType(con.MySqlLink, MySqlDatabase).Connection.Close()
         End Try
@@ -246,7 +246,7 @@ Partial Class OrderListForm
                         失败提示 = New DraggableForm(ResourceStrings.zuo(11654), ResourceStrings.zuo(3560))
                         失败提示.ShowDialog()
                     End If
-                    con.IsOpen()
+                    con.TryClose()
                     Catch ex As Exception
                         失败提示 = New DraggableForm(ResourceStrings.zuo(11654), ResourceStrings.zuo(3560))
                         失败提示.ShowDialog()

@@ -73,7 +73,7 @@ Namespace OrderManagement2
             CType(conn.MySqlLink, MySqlDatabase).ApplySettings(rs1)
             conn.TryOpen()
             isok = ReceiptDataAccess.CollectRowKeys(ResultCS, Text5Beg, Text5end, LocalStorage.Options.WangDianDaiMa, CType(conn.MySqlLink, MySqlDatabase).Connection)
-            conn.IsOpen()
+            conn.TryClose()
         End Sub
 
         ''' <summary>
@@ -99,7 +99,7 @@ Namespace OrderManagement2
                     list1.SubItems.Add(CStr(report.fza))
                     ListView1.Items.Add(list1)
                 Next
-                conn.IsOpen()
+                conn.TryClose()
             End If
         End Sub
 
@@ -208,7 +208,7 @@ Namespace OrderManagement2
                             Dim msg As New DraggableForm(ResourceStrings.zuo(11654), ResourceStrings.zuo(3560))
                             msg.ShowDialog()
                         End If
-                        conn.IsOpen()
+                        conn.TryClose()
                         Catch ex As Exception
                             Dim msg As New DraggableForm(ResourceStrings.zuo(11654), ResourceStrings.zuo(3560))
                             msg.ShowDialog()

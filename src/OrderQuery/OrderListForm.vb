@@ -76,7 +76,7 @@ Namespace OrderQuery
             CType(Cpx.MySqlLink, MySqlDatabase).ApplySettings(Aos)
             Cpx.TryOpen()
             hasData = DataAccess2.ShipmentDataAccess.ReadCodeList(aosr, DateTimePicker3, DateTimePicker4, AppStorage.LocalStorage.Options.WangDianDaiMa, CType(Cpx.MySqlLink, MySqlDatabase).Connection)
-            Cpx.IsOpen()
+            Cpx.TryClose()
         End Sub
 
         ''' <summary>
@@ -122,7 +122,7 @@ Namespace OrderQuery
                 End If
             Next
 
-            Cpx.IsOpen()
+            Cpx.TryClose()
         End Sub
 
         Private Sub ToolStripButton1_Click(sender As Object, e As EventArgs) Handles ToolStripButton1.Click

@@ -82,7 +82,7 @@ Namespace OrderRecords
             connector.MySqlLink.ApplySettings(dbSettings)
             connector.TryOpen()
             recordsReady = DataAccess4.MySqlDataHelper.ReadStringColumn(records, TempDate1, TempDate2, LocalStorage.Options.WangDianDaiMa, connector.MySqlLink.Connection)
-            connector.IsOpen()
+            connector.TryClose()
         End Sub
 
         ''' <summary>
@@ -106,7 +106,7 @@ Namespace OrderRecords
                 toolitem.SubItems.Add(k.ToString)
                 ListView1.Items.Add(toolitem)
             Next
-            connector.IsOpen()
+            connector.TryClose()
         End Sub
 
         Private Sub ToolStripButton1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
@@ -229,7 +229,7 @@ Namespace OrderRecords
                             failMessage = New App.Dialogs.DraggableForm(ResourceStrings.GetString(11654), ResourceStrings.GetString(3560))
                             failMessage.ShowDialog()
                         End If
-                        connector.IsOpen()
+                        connector.TryClose()
                     End If
                 End If
             Catch ex As Exception
@@ -238,7 +238,7 @@ Namespace OrderRecords
                     failMessage.ShowDialog()
                 End If
             Finally
-                If connector IsNot Nothing Then connector.IsOpen()
+                If connector IsNot Nothing Then connector.TryClose()
             End Try
         End Sub
 

@@ -70,7 +70,7 @@ Partial Class OrderQueryForm
         CType(conn.MySqlLink, MySqlDatabase).ApplySettings(mySettings)
         conn.TryOpen()
         goo = SalesData.FetchStringRow(str1, d1, d2, CType(conn.MySqlLink, MySqlDatabase).Connection)
-        conn.IsOpen()
+        conn.TryClose()
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
@@ -91,7 +91,7 @@ Partial Class OrderQueryForm
                 lvItem.SubItems.Add(CStr(zj1.fza))
                 ListView1.Items.Add(lvItem)
             Next
-            conn.IsOpen()
+            conn.TryClose()
             Finally
                 CType(conn.MySqlLink, MySqlDatabase).Connection.Close()
             End Try
@@ -202,7 +202,7 @@ Partial Class OrderQueryForm
                         Dim failMsg As New DraggableForm(ResourceStrings.zuo(11654), ResourceStrings.zuo(3560))
                         failMsg.ShowDialog()
                     End If
-                    conn.IsOpen()
+                    conn.TryClose()
                     Finally
                         delConn.Close()
                     End Try

@@ -69,7 +69,7 @@ Friend Class RecordForm
         CType(connector.MySqlLink, MySqlDatabase).ApplySettings(SettingsLoader)
         connector.TryOpen()
         posjButton = Global.DeliveryData.DataAccess7.ReadRowValues(sqls, StartPicker, EndPicker, CType(connector.MySqlLink, MySqlDatabase).Connection)
-        connector.IsOpen()
+        connector.TryClose()
     End Sub
 
     ''' <summary>
@@ -98,7 +98,7 @@ Friend Class RecordForm
                 sglistView.SubItems.Add(CStr(CrossSingleParameter.fza))
                 ListView1.Items.Add(sglistView)
             Next
-            connector.IsOpen()
+            connector.TryClose()
         End If
     End Sub
 
@@ -222,12 +222,12 @@ Friend Class RecordForm
                         failTip = New DraggableForm(ResourceStrings.zuo(11654), ResourceStrings.zuo(3560))
                         failTip.ShowDialog()
                     End If
-                    connector.IsOpen()
+                    connector.TryClose()
                 End If
             End If
         Catch ex As Exception
             If connector IsNot Nothing Then
-                connector.IsOpen()
+                connector.TryClose()
                 failTip = New DraggableForm(ResourceStrings.zuo(11654), ResourceStrings.zuo(3560))
                 failTip.ShowDialog()
             End If

@@ -26,7 +26,7 @@ Namespace RegionLookup
             If connector.TryOpen() Then
                 DataGridView1.DataSource = DatabaseGateway.BuildTable(connector.GetMySqlConnection())
             End If
-            connector.IsOpen()
+            connector.TryClose()
         End Sub
     End Class
 End Namespace

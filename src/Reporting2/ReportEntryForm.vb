@@ -117,9 +117,9 @@ Friend Class ReportEntryForm
                     existsDialog.ShowDialog()
                     Me.TextBox3.Text = ""
                     e.Handled = True
-                    ' Every exit after TryOpen calls connector.IsOpen(), the same as the normal
+                    ' Every exit after TryOpen calls connector.TryClose(), the same as the normal
                     ' path does. Keep that pairing when adding new exits.
-                    connector.IsOpen()
+                    connector.TryClose()
                     Exit Sub
                 End If
 
@@ -135,7 +135,7 @@ Friend Class ReportEntryForm
                     missingDialog.ShowDialog()
                     Me.TextBox3.Text = ""
                     e.Handled = True
-                    connector.IsOpen()
+                    connector.TryClose()
                     Exit Sub
                 End If
 
@@ -185,12 +185,12 @@ Friend Class ReportEntryForm
                     failDialog.ShowDialog()
                 End If
 
-                connector.IsOpen()
+                connector.TryClose()
                 Me.TextBox3.Text = ""
                 e.Handled = True
             End If
         Catch ex As Exception
-            If connector IsNot Nothing Then connector.IsOpen()
+            If connector IsNot Nothing Then connector.TryClose()
             Dim errorDialog As New App.Dialogs.DraggableForm(ResourceStrings.zuo(52584), ResourceStrings.zuo(3560))
             errorDialog.ShowDialog()
             Me.TextBox3.Text = ""
@@ -284,11 +284,11 @@ Friend Class ReportEntryForm
                 Else
                     ao.AccessChecker.fyk()
                 End If
-                connector.IsOpen()
+                connector.TryClose()
             End If
         Catch ex As Exception
             If connector IsNot Nothing Then
-                connector.IsOpen()
+                connector.TryClose()
                 ao.AccessChecker.fyk()
             End If
         End Try

@@ -70,7 +70,7 @@ Partial Class ReportForm
         conn.MySqlLink.ApplySettings(ddl)
         conn.TryOpen()
         f2read = WaybillDataAccess.LoadStringColumns(DataList, startPicker, endPicker, conn.MySqlLink.Connection)
-        conn.IsOpen()
+        conn.TryClose()
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
@@ -99,7 +99,7 @@ Partial Class ReportForm
                     ListView1.Items.Add(item)
                 End If
             Next
-            conn.IsOpen()
+            conn.TryClose()
             Finally
                 conn.MySqlLink.Connection.Close()
             End Try

@@ -125,7 +125,7 @@ Partial Class SalesForm
             deliveryInfo = ShipmentDataAccess.MapRecord(TextBox3.Text.Trim(), LocalStorage.Options.WangDianDaiMa, connector.GetMySqlConnection())
             TextBox4.Text = deliveryInfo.YeWuYuanXingMing
             TextBox5.Text = deliveryInfo.ShangYiWangDianMingCheng
-            connector.IsOpen()
+            connector.TryClose()
             TextBox2.Focus()
         End If
     End Sub
@@ -193,7 +193,7 @@ Partial Class SalesForm
             Dim missingDialog As New DraggableForm(ResourceStrings.zuo(12466), ResourceStrings.zuo(3560))
             missingDialog.ShowDialog()
         End If
-        connector.IsOpen()
+        connector.TryClose()
     End Sub
 
     ''' <summary>

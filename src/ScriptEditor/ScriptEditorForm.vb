@@ -57,7 +57,7 @@ Partial Friend Class ScriptEditorForm
         If connector.TryOpen() Then
             loadSucceeded = ScriptDataAccess.LoadScriptNames(scriptNames, connector.GetMySqlConnection())
         End If
-        connector.IsOpen()
+        connector.TryClose()
     End Sub
 
     Private Sub BackgroundWorker2_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker2.DoWork
@@ -68,7 +68,7 @@ Partial Friend Class ScriptEditorForm
         If connector.TryOpen() Then
             loadSucceeded = ScriptDataAccess.LoadFilteredNames(scriptNames, filter, connector.GetMySqlConnection())
         End If
-        connector.IsOpen()
+        connector.TryClose()
     End Sub
 
     ''' <summary>
@@ -170,7 +170,7 @@ Partial Friend Class ScriptEditorForm
                         Me.Label1.Text = script.JiaoBenMingCheng
                     End If
                 End If
-                connector.IsOpen()
+                connector.TryClose()
             End If
         End If
     End Sub
@@ -195,7 +195,7 @@ Partial Friend Class ScriptEditorForm
                 Dim failed As DraggableForm = New DraggableForm(ResourceStrings.GetString(63956), ResourceStrings.GetString(3560))
                 failed.ShowDialog()
             End If
-            connector.IsOpen()
+            connector.TryClose()
         Else
             Dim f As es.ValidatedEntryForm = New es.ValidatedEntryForm
             f.ShowDialog()
@@ -240,7 +240,7 @@ Partial Friend Class ScriptEditorForm
                         End If
                     End If
                 End If
-                connector.IsOpen()
+                connector.TryClose()
             End If
         End If
     End Sub
@@ -289,7 +289,7 @@ Partial Friend Class ScriptEditorForm
                     End If
                 End If
             End If
-            connector.IsOpen()
+            connector.TryClose()
         End If
     End Sub
 
@@ -362,7 +362,7 @@ Partial Friend Class ScriptEditorForm
                             End If
                         End If
                     End If
-                    connector.IsOpen()
+                    connector.TryClose()
                 End If
             End If
         Catch ex As Exception

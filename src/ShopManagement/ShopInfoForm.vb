@@ -122,7 +122,7 @@ Namespace ShopManagement
                     Dim inUseInfo As New DraggableForm(ResourceStrings.GetString(63360), ResourceStrings.GetString(3560))
                     inUseInfo.ShowDialog()
                     ' Every exit path from this handler ends with this call on the connector.
-                    connector.IsOpen()
+                    connector.TryClose()
                     Return
                 End If
 
@@ -150,7 +150,7 @@ Namespace ShopManagement
                     End If
                 End If
             End If
-            connector.IsOpen()
+            connector.TryClose()
         End Sub
 
         Private Sub ToolStripLabel2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripLabel2.Click
@@ -209,7 +209,7 @@ Namespace ShopManagement
             connector.MySqlLink.ApplySettings(dbConfig)
             isOpened = connector.TryOpen()
             If Not isOpened Then
-                connector.IsOpen()
+                connector.TryClose()
                 Return
             End If
 
@@ -291,7 +291,7 @@ Namespace ShopManagement
                     updateFailedInfo.ShowDialog()
                 End If
             End If
-            connector.IsOpen()
+            connector.TryClose()
         End Sub
 
         ''' <summary>
@@ -314,7 +314,7 @@ Namespace ShopManagement
                 ' Both arguments are passed: Mono calls the delegate with the array as given.
                 Me.Invoke(New EventHandler(AddressOf Me.BindDataTable), New Object() {ShopQueries.QueryByFilter(connector.GetMySqlConnection()), EventArgs.Empty})
             End If
-            connector.IsOpen()
+            connector.TryClose()
         End Sub
 
         Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
@@ -439,9 +439,9 @@ Namespace ShopManagement
                         Me.ToolStripButton3.Enabled = False
                     End If
                 End If
-                connector.IsOpen()
+                connector.TryClose()
             Catch ex As Exception
-                If connector IsNot Nothing Then connector.IsOpen()
+                If connector IsNot Nothing Then connector.TryClose()
             End Try
         End Sub
 

@@ -378,7 +378,7 @@ Partial Class SyncForm
             Else
                 SendReply((1003L).ToString() & ResourceStrings.zuo(63214), clientIndex)
             End If
-            conn.IsOpen()
+            conn.TryClose()
         End If
     End Sub
 
@@ -453,10 +453,10 @@ Partial Class SyncForm
             scan = BuildDropOffScan(waybill)
             If MySqlDataHelper.BuildSearchParameters(waybill, waybill.BillNumber, CType(LocalStorage.Options, UserAccount).WangDianDaiMa, conn.GetMySqlConnection()) Then
                 OrderDataAccess.BindSearchParameters(scan, conn.GetMySqlConnection())
-                conn.IsOpen()
+                conn.TryClose()
                 Return 1
             Else
-                conn.IsOpen()
+                conn.TryClose()
                 Return 0
             End If
         Else
@@ -466,10 +466,10 @@ Partial Class SyncForm
             scan = BuildDropOffScan(waybill)
             If MySqlDataHelper.BuildParameterList(waybill, conn.GetMySqlConnection()) Then
                 OrderDataAccess.BindSearchParameters(scan, conn.GetMySqlConnection())
-                conn.IsOpen()
+                conn.TryClose()
                 Return 1
             Else
-                conn.IsOpen()
+                conn.TryClose()
                 Return 0
             End If
         End If
@@ -489,7 +489,7 @@ Partial Class SyncForm
         waybill.CaoZuoDianNaoIP = LocalStorage.KeyText
         waybill.CaoZuoWangDianMingCheng = CType(LocalStorage.Options, UserAccount).Memo
         waybill.CaoZuoWangDianDaiMa = CType(LocalStorage.Options, UserAccount).WangDianDaiMa
-        conn.IsOpen()
+        conn.TryClose()
         Return waybill
     End Function
 
@@ -521,10 +521,10 @@ Partial Class SyncForm
             scan = BuildDispatchScan(delivery)
             If ShipmentDataAccess.PrepareCommand(delivery, delivery.WaybillNumber, CType(LocalStorage.Options, UserAccount).WangDianDaiMa, conn.GetMySqlConnection()) Then
                 OrderDataAccess.BindSearchParameters(scan, conn.GetMySqlConnection())
-                conn.IsOpen()
+                conn.TryClose()
                 Return 1
             Else
-                conn.IsOpen()
+                conn.TryClose()
                 Return 0
             End If
         Else
@@ -534,10 +534,10 @@ Partial Class SyncForm
             scan = BuildDispatchScan(delivery)
             If ShipmentDataAccess.BuildParameters(delivery, conn.GetMySqlConnection()) Then
                 OrderDataAccess.BindSearchParameters(scan, conn.GetMySqlConnection())
-                conn.IsOpen()
+                conn.TryClose()
                 Return 1
             Else
-                conn.IsOpen()
+                conn.TryClose()
                 Return 0
             End If
         End If
@@ -565,7 +565,7 @@ Partial Class SyncForm
         delivery.CaoZuoYuanGongHao = CType(LocalStorage.Options, UserAccount).GongHao
         delivery.CaoZuoYuanXingMing = CType(LocalStorage.Options, UserAccount).XingMing
         delivery.CaoZuoDianNaoIP = LocalStorage.KeyText
-        conn.IsOpen()
+        conn.TryClose()
         Return delivery
     End Function
 
@@ -596,13 +596,13 @@ Partial Class SyncForm
         conn.TryOpen()
         ' ReceiptDataAccess, the twin these calls first named, has blank SQL; DataAccess7 holds the same jobs.
         If Global.DeliveryData.DataAccess7.ExecuteCheck(billNumber, conn.GetMySqlConnection()) Then
-            conn.IsOpen()
+            conn.TryClose()
             Return 2
         Else
             Dim delivery As DeliveryRecord = New DeliveryRecord()
             delivery = ShipmentDataAccess.MapRecord(billNumber, CType(LocalStorage.Options, UserAccount).WangDianDaiMa, conn.GetMySqlConnection())
             If delivery.WaybillNumber = "" Then
-                conn.IsOpen()
+                conn.TryClose()
                 Return 4
             Else
                 Dim waybill As Waybill2 = New Waybill2()
@@ -618,10 +618,10 @@ Partial Class SyncForm
                 scan = BuildSignScan(waybill)
                 If Global.DeliveryData.DataAccess7.BindAndExecute(waybill, conn.GetMySqlConnection()) Then
                     OrderDataAccess.BindSearchParameters(scan, conn.GetMySqlConnection())
-                    conn.IsOpen()
+                    conn.TryClose()
                     Return 1
                 Else
-                    conn.IsOpen()
+                    conn.TryClose()
                     Return 0
                 End If
             End If
@@ -676,7 +676,7 @@ Partial Class SyncForm
         conn.TryOpen()
         sendFirstList = ShopQueries.LoadFirstColumn(firstList, conn.GetMySqlConnection())
         sendThirdList = QueryHelper.LoadStringRows(thirdList, conn.GetMySqlConnection())
-        conn.IsOpen()
+        conn.TryClose()
     End Sub
 
     Private Sub Timer3_Tick(sender As Object, e As EventArgs) Handles Timer3.Tick

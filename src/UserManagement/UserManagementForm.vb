@@ -92,7 +92,7 @@ Partial Class UserManagementForm
                     ListView1.Items.Add(item)
                 Next
             End If
-            conn.IsOpen()
+            conn.TryClose()
         End If
     End Sub
 
@@ -105,7 +105,7 @@ Partial Class UserManagementForm
             yuanshiwenben = StaffManagement.StaffDataAccess.ReadColumnList(keys, conn.GetMySqlConnection())
             array_list = keys
         End If
-        conn.IsOpen()
+        conn.TryClose()
     End Sub
 
     Private Sub ComboBox2_DropDown(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -120,7 +120,7 @@ Partial Class UserManagementForm
                 ComboBox2.Text = current
             End If
         End If
-        conn.IsOpen()
+        conn.TryClose()
     End Sub
 
     '自动处理
@@ -201,7 +201,7 @@ Partial Class UserManagementForm
                     End If
                 End If
             End If
-            conn.IsOpen()
+            conn.TryClose()
         End If
     End Sub
 
@@ -317,7 +317,7 @@ Partial Class UserManagementForm
                 End If
             End If
         End If
-        conn.IsOpen()
+        conn.TryClose()
     End Sub
 
     ''' <summary>
@@ -350,10 +350,10 @@ Partial Class UserManagementForm
                         setyhq()
                     End If
                 End If
-                conn.IsOpen()
+                conn.TryClose()
             End If
         Catch ex As Exception
-            If conn IsNot Nothing Then conn.IsOpen()
+            If conn IsNot Nothing Then conn.TryClose()
         End Try
 
     End Sub

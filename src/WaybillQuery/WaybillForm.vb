@@ -80,7 +80,7 @@ Partial Friend Class WaybillForm
         conn.MySqlLink.ApplySettings(connSettings)
         conn.TryOpen()
         GroupMode = ConsignmentDataAccess.ReadRecordKeys(tqueryparam, DTP1_Value, DTP1_Value2, CType(conn.MySqlLink, MySqlDatabase).Connection)
-        conn.IsOpen()
+        conn.TryClose()
     End Sub
 
     ''' <summary>
@@ -106,7 +106,7 @@ Partial Friend Class WaybillForm
                     lv.SubItems.Add(tddd.ToString)
                     Me.ListView1.Items.Add(lv)
                 Next
-                conn.IsOpen()
+                conn.TryClose()
             Finally
                 CType(conn.MySqlLink, MySqlDatabase).Connection.Close()
             End Try
@@ -233,7 +233,7 @@ Partial Friend Class WaybillForm
                             failMsg = New DraggableForm("", "")
                             failMsg.ShowDialog()
                         End If
-                        conn.IsOpen()
+                        conn.TryClose()
                     Catch ex As Exception
                         failMsg = New DraggableForm("", "")
                         failMsg.ShowDialog()

@@ -62,7 +62,7 @@ Partial Friend Class WaybillQueryForm
         bshd.MySqlLink.ApplySettings(ResourceLoader1)
         bshd.TryOpen()
         DataReady = DataAccess7.WaybillRepository.ReadCodeList(ComPorts, DateTimePicker1, DateTimePicker2, bshd.MySqlLink.Connection)
-        bshd.IsOpen()
+        bshd.TryClose()
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
@@ -87,7 +87,7 @@ Partial Friend Class WaybillQueryForm
                 Listviewitem1.SubItems.Add(results.fza)
                 ListView1.Items.Add(Listviewitem1)
             Next
-            bshd.IsOpen()
+            bshd.TryClose()
         End If
     End Sub
 
@@ -209,14 +209,14 @@ Partial Friend Class WaybillQueryForm
                         stb = New App.Dialogs.DraggableForm("表或者记录不存在，请检查！", Resources2.ResourceStrings.zuo(3560))
                         stb.ShowDialog()
                     End If
-                    bshd.IsOpen()
+                    bshd.TryClose()
                 End If
             End If
         Catch ex As Exception
             stb = New App.Dialogs.DraggableForm(ex.Message, Resources2.ResourceStrings.zuo(3560))
             stb.ShowDialog()
         Finally
-            If bshd IsNot Nothing Then bshd.IsOpen()
+            If bshd IsNot Nothing Then bshd.TryClose()
         End Try
 
     End Sub

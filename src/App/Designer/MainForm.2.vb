@@ -106,11 +106,11 @@ Partial Friend Class MainForm
             Me.TextBox1.Text = ""
         Else
             Dim pm As New Global.App.Sales.Connections.DatabaseConnector(cw.ln.LoadMode.MySql)
-            ApplyLqItem(pm.MySqlLink, _dataSource2)
-            IsLmReady(pm)
+            ApplyLinkSettings(pm.MySqlLink, _dataSource2)
+            OpenConnector(pm)
             ' Trim drops leading and trailing spaces before the staff name is looked up.
-            Me.TextBox1.Text = GetEmployeeNumber(LookupEfValue(Trim(Me.ComboBox1.Text), GetLmResult(pm)))
-            HasLmPending(pm)
+            Me.TextBox1.Text = GetEmployeeNumber(LookupEfValue(Trim(Me.ComboBox1.Text), ConnectionOf(pm)))
+            CloseConnector(pm)
         End If
     End Sub
 
@@ -119,11 +119,11 @@ Partial Friend Class MainForm
             Me.TextBox5.Text = ""
         Else
             Dim pm As New Global.App.Sales.Connections.DatabaseConnector(cw.ln.LoadMode.MySql)
-            ApplyLqItem(pm.MySqlLink, _dataSource2)
-            IsLmReady(pm)
+            ApplyLinkSettings(pm.MySqlLink, _dataSource2)
+            OpenConnector(pm)
             ' Trim drops leading and trailing spaces before the branch name is looked up.
-            Me.TextBox5.Text = GetBranchCode(ComputeEdValue(Trim(Me.ComboBox2.Text), GetLmResult(pm)))
-            HasLmPending(pm)
+            Me.TextBox5.Text = GetBranchCode(ComputeEdValue(Trim(Me.ComboBox2.Text), ConnectionOf(pm)))
+            CloseConnector(pm)
         End If
     End Sub
 

@@ -164,26 +164,26 @@ Partial Class MainForm
         Dim found As Boolean
         personName = ""
         connector = New DatabaseConnector(cw.ln.LoadMode.Remote)
-        ApplyLqItem(connector.MySqlLink, _dataSource2)
-        IsLmReady(connector)
+        ApplyLinkSettings(connector.MySqlLink, _dataSource2)
+        OpenConnector(connector)
         Try
         ' An empty name means no person matched the code, and the not-found dialog is shown.
-        personName = CStr(GetPersonName(LookupOperatorText(value, GetLmResult(connector))))
+        personName = CStr(GetPersonName(LookupOperatorText(value, ConnectionOf(connector))))
         found = Not (CompareStrings(personName, "", False) = 0)
         If found Then
             CheckSessionActive()
             SetComboText(GetComboBox1(Me), personName)
             SetTextBoxText(GetTextBox1(Me), value)
-            ' This second lookup reads GetLmResult(connector) again, so HasLmPending must stay
+            ' This second lookup reads ConnectionOf(connector) again, so CloseConnector must stay
             ' after it, at the end of the method.
-            _dataSource = LookupOperatorText(personName, GetLmResult(connector))
+            _dataSource = LookupOperatorText(personName, ConnectionOf(connector))
         Else
             CheckSessionLocked()
             dialog = New DraggableForm(ResourceStrings.GetString(29878), ResourceStrings.GetString(3560))
             ShowFormDialog(dialog)
         End If
         Finally
-        HasLmPending(connector)
+        CloseConnector(connector)
         End Try
     End Sub
 
@@ -198,14 +198,14 @@ Partial Class MainForm
         Dim found As Boolean
         outletName = ""
         connector = New DatabaseConnector(cw.ln.LoadMode.Remote)
-        ApplyLqItem(connector.MySqlLink, _dataSource2)
-        IsLmReady(connector)
+        ApplyLinkSettings(connector.MySqlLink, _dataSource2)
+        OpenConnector(connector)
         Try
-        outletName = CStr(GetOutletName(ResolveValue(value, GetLmResult(connector))))
+        outletName = CStr(GetOutletName(ResolveValue(value, ConnectionOf(connector))))
         Finally
-        ' Here HasLmPending runs straight after the name is read, because no later step uses the
+        ' Here CloseConnector runs straight after the name is read, because no later step uses the
         ' connector.
-        HasLmPending(connector)
+        CloseConnector(connector)
         End Try
         found = Not (CompareStrings(outletName, "", False) = 0)
         If found Then
@@ -230,12 +230,12 @@ Partial Class MainForm
         Dim found As Boolean
         provinceName = ""
         connector = New DatabaseConnector(cw.ln.LoadMode.Remote)
-        ApplyLqItem(connector.MySqlLink, _dataSource2)
-        IsLmReady(connector)
+        ApplyLinkSettings(connector.MySqlLink, _dataSource2)
+        OpenConnector(connector)
         Try
-        provinceName = CStr(GetProvinceName(QueryRecords(value, GetLmResult(connector))))
+        provinceName = CStr(GetProvinceName(QueryRecords(value, ConnectionOf(connector))))
         Finally
-        HasLmPending(connector)
+        CloseConnector(connector)
         End Try
         found = Not (CompareStrings(provinceName, "", False) = 0)
         If found Then

@@ -79,11 +79,11 @@ Namespace App.Designer
             ' what was on screen at entry time.
             slip = Me.ReadInputValue(Me, billNo)
             connector = New DatabaseConnector(cw.ln.LoadMode.Network)
-            ' The link is configured and readied before the first GetLmResult query. Every later
+            ' The link is configured and readied before the first ConnectionOf query. Every later
             ' query in this method shares this one connector.
-            Me.ApplyLqItem(connector.MySqlLink, Me._dataSource2)
-            Me.IsLmReady(connector)
-            found = Me.MatchRecordFields(billNo, Me.GetLmResult(connector))
+            Me.ApplyLinkSettings(connector.MySqlLink, Me._dataSource2)
+            Me.OpenConnector(connector)
+            found = Me.MatchRecordFields(billNo, Me.ConnectionOf(connector))
 
             If found Then
                 Me.CheckSessionLocked()
@@ -92,7 +92,7 @@ Namespace App.Designer
                 existing = New SalesSlip()
                 ' The existing record is resolved separately from the match. The form is filled
                 ' and _isBusy is set only if that lookup returns a non-empty bill number.
-                existing = Me.ResolveRecordField(billNo, Me.GetLmResult(connector))
+                existing = Me.ResolveRecordField(billNo, Me.ConnectionOf(connector))
                 found = Me.TrimText2(Me.GetBillNumber(existing)) <> ""
                 If found Then
                     Me.ApplyConsignment(Me, existing)
@@ -101,7 +101,7 @@ Namespace App.Designer
                 End If
                 ' Returns without running the new-record path, so an existing bill is never
                 ' inserted a second time.
-                Me.HasLmPending(connector)
+                Me.CloseConnector(connector)
                 Return
             End If
 
@@ -111,11 +111,11 @@ Namespace App.Designer
                 ' The scan entry is built from the slip before the insert, so it holds the same
                 ' field values as the inserted row.
                 scan = Me.GetConsignmentValue(Me, slip)
-                found = Me.CompareRecordsStrict(slip, Me.GetLmResult(connector))
+                found = Me.CompareRecordsStrict(slip, Me.ConnectionOf(connector))
                 If found Then
                     ' The scan is logged only after CompareRecordsStrict succeeds. A failed insert
                     ' leaves no scan entry.
-                    Me.MatchWaybillRecord(scan, Me.GetLmResult(connector))
+                    Me.MatchWaybillRecord(scan, Me.ConnectionOf(connector))
                     Me.CheckSessionActive()
                     Me.ApplyConsignment(Me, slip)
                 Else
@@ -125,7 +125,7 @@ Namespace App.Designer
                 End If
             End If
 
-            Me.HasLmPending(connector)
+            Me.CloseConnector(connector)
         End Sub
 
         ''' <summary>
@@ -242,14 +242,14 @@ Namespace App.Designer
                 hasBill = billNo <> ""
                 If hasBill Then
                     connector = New DatabaseConnector(cw.ln.LoadMode.Network)
-                    Me.ApplyLqItem(connector.MySqlLink, Me._dataSource2)
-                    Me.IsLmReady(connector)
+                    Me.ApplyLinkSettings(connector.MySqlLink, Me._dataSource2)
+                    Me.OpenConnector(connector)
                     confirmDialog = New ConfirmationDialog(Me.ConcatText(ResourceStrings.zuo(11610), Me.TrimText(billNo)), ResourceStrings.zuo(11628))
                     hasBill = Me.ShowFormDialog(confirmDialog) = DialogResult.OK
                     If hasBill Then
                         ' MatchRecordsWithOptions does the database delete. It is keyed on the
                         ' trimmed bill number together with the operator's store code.
-                        matched = Me.MatchRecordsWithOptions(Me.TrimText(billNo), Me.GetStoreCode(LocalStorage.Options), Me.GetLmResult(connector))
+                        matched = Me.MatchRecordsWithOptions(Me.TrimText(billNo), Me.GetStoreCode(LocalStorage.Options), Me.ConnectionOf(connector))
                         If matched Then
                             scan = New ParcelScanRecord()
                             slip = New SalesSlip()
@@ -263,7 +263,7 @@ Namespace App.Designer
                             Me.SetRecordOperatorId(scan, Me.GetEmployeeId(LocalStorage.Options))
                             Me.SetRecordOperatorName(scan, Me.GetEmployeeName(LocalStorage.Options))
                             Me.SetRecordOperatorPcIp(scan, LocalStorage.KeyText)
-                            Me.MatchWaybillRecord(scan, Me.GetLmResult(connector))
+                            Me.MatchWaybillRecord(scan, Me.ConnectionOf(connector))
                             ' The grid row is removed only after the delete and the scan log have
                             ' both run, so a failure leaves the row visible.
                             Me.RemoveGridRowAt(Me.GetDataGridRows(Me.GetDataGridView1(Me)), CInt(rowIndex))
@@ -274,7 +274,7 @@ Namespace App.Designer
                             Me.ShowFormDialog(failDialog)
                         End If
                     End If
-                    Me.HasLmPending(connector)
+                    Me.CloseConnector(connector)
                 End If
             Catch ex As Exception
                 ' Any exception shows the same message as a failed delete.
@@ -348,19 +348,19 @@ Namespace App.Designer
             End If
 
             connector = New DatabaseConnector(cw.ln.LoadMode.Network)
-            Me.ApplyLqItem(connector.MySqlLink, Me._dataSource2)
-            Me.IsLmReady(connector)
+            Me.ApplyLinkSettings(connector.MySqlLink, Me._dataSource2)
+            Me.OpenConnector(connector)
             slip = New SalesSlip()
             slip = Me.ReadInputValue(Me, billNo)
 
             ' CompareRecordsByKey must find the bill under the operator's store code. Otherwise
             ' the save stops with a not-found message.
-            result = Not Me.CompareRecordsByKey(billNo, Me.GetStoreCode(LocalStorage.Options), Me.GetLmResult(connector))
+            result = Not Me.CompareRecordsByKey(billNo, Me.GetStoreCode(LocalStorage.Options), Me.ConnectionOf(connector))
             If result Then
                 Me.CheckSessionLocked()
                 notFoundDialog = New DraggableForm(ResourceStrings.zuo(30104), ResourceStrings.zuo(3560))
                 Me.ShowFormDialog(notFoundDialog)
-                Me.HasLmPending(connector)
+                Me.CloseConnector(connector)
                 Return
             End If
 
@@ -372,7 +372,7 @@ Namespace App.Designer
                 exists = Me.CheckConsignment(Me, slip)
                 ' If CheckConsignment rejects the slip, nothing is saved and no message is shown.
                 If exists Then
-                    matched = Me.CompareRecordsByValue(slip, Me.GetStoreCode(LocalStorage.Options), Me.GetLmResult(connector))
+                    matched = Me.CompareRecordsByValue(slip, Me.GetStoreCode(LocalStorage.Options), Me.ConnectionOf(connector))
                     If matched Then
                         Me.CheckSessionActive()
                         Me.ApplyConsignment(Me, slip)
@@ -389,7 +389,7 @@ Namespace App.Designer
                 Me.SetTextBoxText(Me.GetTextBox3(Me), "")
             End If
 
-            Me.HasLmPending(connector)
+            Me.CloseConnector(connector)
         End Sub
 
         Friend Shared Sub StartApplication()

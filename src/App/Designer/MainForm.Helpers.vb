@@ -12,15 +12,15 @@ Namespace App.Designer
             Dim outlets() As String = Nothing
             Dim provinces() As String = Nothing
             Dim pm As New DatabaseConnector(cw.ln.LoadMode.MySql)
-            ApplyLqItem(pm.MySqlLink, _dataSource2)
-            IsLmReady(pm)
-            _isPending = Global.DataAccess6.QueryHelper.LoadStringRows(names, GetLmResult(pm))
+            ApplyLinkSettings(pm.MySqlLink, _dataSource2)
+            OpenConnector(pm)
+            _isPending = Global.DataAccess6.QueryHelper.LoadStringRows(names, ConnectionOf(pm))
             _nameList = names
-            _isCached = Global.ShopData.ShopQueries.LoadFirstColumn(outlets, GetLmResult(pm))
+            _isCached = Global.ShopData.ShopQueries.LoadFirstColumn(outlets, ConnectionOf(pm))
             _cachedState = outlets
-            _isDirty = Global.DataAccess5.DatabaseGateway.ReadIntoArray(provinces, GetLmResult(pm))
+            _isDirty = Global.DataAccess5.DatabaseGateway.ReadIntoArray(provinces, ConnectionOf(pm))
             _loadedState = provinces
-            HasLmPending(pm)
+            CloseConnector(pm)
         End Sub
 
         Private Sub AddConsignmentRow(ByVal record As SalesSlip)
@@ -876,20 +876,20 @@ Namespace App.Designer
 #End Region
 
 #Region "connection and sounds"
-        Friend Shared Sub ApplyLqItem(ByVal link As Object, ByVal settings As Object)
+        Friend Shared Sub ApplyLinkSettings(ByVal link As Object, ByVal settings As Object)
             DirectCast(link, Global.App.Data.MySql.MySqlDatabase).ApplySettings(DirectCast(settings, Global.Config.ResourceLoader))
         End Sub
 
-        Friend Shared Sub IsLmReady(ByVal connector As DatabaseConnector)
+        Friend Shared Sub OpenConnector(ByVal connector As DatabaseConnector)
             connector.TryOpen()
         End Sub
 
-        Friend Shared Function GetLmResult(ByVal connector As DatabaseConnector) As MySql.Data.MySqlClient.MySqlConnection
+        Friend Shared Function ConnectionOf(ByVal connector As DatabaseConnector) As MySql.Data.MySqlClient.MySqlConnection
             Return connector.GetMySqlConnection()
         End Function
 
-        Friend Shared Sub HasLmPending(ByVal connector As DatabaseConnector)
-            connector.IsOpen()
+        Friend Shared Sub CloseConnector(ByVal connector As DatabaseConnector)
+            connector.TryClose()
         End Sub
 
         Friend Shared Sub CheckSessionActive()

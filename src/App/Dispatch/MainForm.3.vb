@@ -41,7 +41,7 @@ Partial Friend Class MainForm
             ' Invoke, with both handler arguments (Mono passes only the ones given).
             Me.Invoke(New EventHandler(AddressOf OnTableChanged), New Object() {DataAccess6.QueryHelper.BuildColumnTable(connector.GetMySqlConnection()), EventArgs.Empty})
         End If
-        connector.IsOpen()
+        connector.TryClose()
     End Sub
 
     Private Sub OnWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
@@ -236,7 +236,7 @@ Partial Friend Class MainForm
         End If
         ' This is reached on every path once the connector exists, including an invalid entry or a
         ' cancelled confirmation.
-        connector.IsOpen()
+        connector.TryClose()
     End Sub
 
     Private Sub OnResetClick(sender As Object, e As EventArgs) Handles ToolStripButton4.Click

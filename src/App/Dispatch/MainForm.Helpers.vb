@@ -27,7 +27,7 @@ Partial Friend Class MainForm
                 OnResetClick(sender, e)
             End If
         End If
-        connector.IsOpen()
+        connector.TryClose()
     End Sub
 
     Private Sub OnGridMouseClick(sender As Object, e As MouseEventArgs) Handles DataGridView1.MouseClick

@@ -147,7 +147,7 @@ Friend Class OrderForm
         ' The completion reads YSarray.Length before the flag, so the array is never left Nothing.
         YSarray = New String() {}
         iLockcolumn = Global.DataAccess6.QueryHelper.ReadStringRows(YSarray, Global.AppStorage.LocalStorage.Options.WangDianDaiMa, mes.GetMySqlConnection())
-        mes.IsOpen()
+        mes.TryClose()
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
@@ -180,7 +180,7 @@ Friend Class OrderForm
                 ListView1.Items.Add(Item信息)
             End If
         Next i
-        mes.IsOpen()
+        mes.TryClose()
     End Sub
 
     Private Sub ToolStripButton2_Click(sender As Object, e As EventArgs) Handles ToolStripButton2.Click
@@ -256,7 +256,7 @@ Friend Class OrderForm
                             Me.Focus()
                             oError.ShowDialog()
                         End If
-                        mes.IsOpen()
+                        mes.TryClose()
                     End If
                 End If
             End If

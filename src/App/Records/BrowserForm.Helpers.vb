@@ -16,11 +16,11 @@ Namespace App.Records
         Private Sub OnWorkerDoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs)
             Dim names() As String = Nothing
             Dim connector As New DatabaseConnector(cw.ln.LoadMode.MySql)
-            AddEntryToList(connector.MySqlLink, _dataSource)
-            CheckStatusHolder(connector)
-            _hasRows = ShopQueries.LoadFirstColumn(names, ReadRowValue(connector))
+            ApplyLinkSettings(connector.MySqlLink, _dataSource)
+            OpenConnector(connector)
+            _hasRows = ShopQueries.LoadFirstColumn(names, ConnectionOf(connector))
             _pendingState = names
-            HasNextRow(connector)
+            CloseConnector(connector)
         End Sub
 
         ' The main window keeps this tab's slot (GridBound) as it does for the other tabs; closing the
@@ -29,20 +29,20 @@ Namespace App.Records
             My.Forms.MainForm.GridBound = False
         End Sub
 
-        Friend Shared Sub AddEntryToList(ByVal link As Object, ByVal settings As Object)
+        Friend Shared Sub ApplyLinkSettings(ByVal link As Object, ByVal settings As Object)
             DirectCast(link, Global.App.Data.MySql.MySqlDatabase).ApplySettings(DirectCast(settings, Config.ResourceLoader))
         End Sub
 
-        Friend Shared Sub CheckStatusHolder(ByVal connector As DatabaseConnector)
+        Friend Shared Sub OpenConnector(ByVal connector As DatabaseConnector)
             connector.TryOpen()
         End Sub
 
-        Friend Shared Function ReadRowValue(ByVal connector As DatabaseConnector) As Object
+        Friend Shared Function ConnectionOf(ByVal connector As DatabaseConnector) As Object
             Return connector.GetMySqlConnection()
         End Function
 
-        Friend Shared Sub HasNextRow(ByVal connector As DatabaseConnector)
-            connector.IsOpen()
+        Friend Shared Sub CloseConnector(ByVal connector As DatabaseConnector)
+            connector.TryClose()
         End Sub
 
         Friend Shared Sub IsSessionValid()

@@ -52,8 +52,8 @@ Namespace App.Records
                 Dim isEnter As Boolean = e.KeyChar = ChrW(13) And code <> ""
                 If isEnter Then
                     connector = New DatabaseConnector(ConnectionConfig.ConnectionOptions.LoadMode.Network)
-                    AddEntryToList(connector.MySqlLink, _dataSource)
-                    CheckStatusHolder(connector)
+                    ApplyLinkSettings(connector.MySqlLink, _dataSource)
+                    OpenConnector(connector)
                     Dim recordType As Long = GetRecordId(Me, code)
                     ' Results other than 0, 1 and 4 do nothing, but the input is still cleared
                     ' below.
@@ -63,9 +63,9 @@ Namespace App.Records
                             Dim dialog As New DraggableForm(Resources2.ResourceStrings.GetString(29934), Resources2.ResourceStrings.GetString(3560))
                             dialog.ShowDialog()
                         Case 1
-                            FillFromDatabase(Me, code, ReadRowValue(connector))
+                            FillFromDatabase(Me, code, ConnectionOf(connector))
                         Case 4
-                            SaveToDatabase(Me, code, ReadRowValue(connector))
+                            SaveToDatabase(Me, code, ConnectionOf(connector))
                     End Select
                     Me.TextBox3.Text = ""
                     e.Handled = True
@@ -77,7 +77,7 @@ Namespace App.Records
                 e.Handled = True
             Finally
                 If connector IsNot Nothing Then
-                    HasNextRow(connector)
+                    CloseConnector(connector)
                 End If
             End Try
         End Sub
@@ -293,11 +293,11 @@ Namespace App.Records
             Else
                 Dim connector As New DatabaseConnector(ConnectionConfig.ConnectionOptions.LoadMode.Network)
                 Try
-                    AddEntryToList(connector.MySqlLink, _dataSource)
-                    CheckStatusHolder(connector)
-                    Me.TextBox1.Text = GetStoreCode(ComputeSummaryValue(Trim(Me.ComboBox1.Text), ReadRowValue(connector)))
+                    ApplyLinkSettings(connector.MySqlLink, _dataSource)
+                    OpenConnector(connector)
+                    Me.TextBox1.Text = GetStoreCode(ComputeSummaryValue(Trim(Me.ComboBox1.Text), ConnectionOf(connector)))
                 Finally
-                    HasNextRow(connector)
+                    CloseConnector(connector)
                 End Try
             End If
         End Sub

@@ -61,7 +61,7 @@ Friend Class OrderSubmissionForm
                         AccessChecker.IsActionAuthorized()
                         Dim storeDialog As New DraggableForm(ResourceStrings.GetString(12176), ResourceStrings.GetString(3560))
                         storeDialog.ShowDialog()
-                        connector.IsOpen()
+                        connector.TryClose()
                         Return
                     End If
 
@@ -133,7 +133,7 @@ Friend Class OrderSubmissionForm
             e.Handled = True
         Finally
             ' Every path lets the scan's connection go; only one closed it before.
-            If connector IsNot Nothing Then connector.IsOpen()
+            If connector IsNot Nothing Then connector.TryClose()
         End Try
     End Sub
 
@@ -162,7 +162,7 @@ Friend Class OrderSubmissionForm
         ' Mono's Invoke hands the array to the delegate as its parameters, so both are given.
         Me.Invoke(New EventHandler(AddressOf BindFirstGrid), New Object() {DeliveryData2.QueryTable(salesmanName, connector.GetMySqlConnection()), EventArgs.Empty})
         Me.Invoke(New EventHandler(AddressOf BindSecondGrid), New Object() {DeliveryData2.QueryByCondition(salesmanName, StartPicker, EndPicker, connector.GetMySqlConnection()), EventArgs.Empty})
-        connector.IsOpen()
+        connector.TryClose()
     End Sub
 
     ''' <summary>

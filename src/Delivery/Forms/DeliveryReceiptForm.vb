@@ -122,7 +122,7 @@ Partial Friend Class DeliveryReceiptForm
                             kda.ShowDialog()
                             Me.TextBox3.Text = ""
                             e.Handled = True
-                            hisWt.IsOpen()
+                            hisWt.TryClose()
                             Exit Sub
                         End If
 
@@ -152,7 +152,7 @@ Partial Friend Class DeliveryReceiptForm
                             kdb.ShowDialog()
                         End If
                     End If
-                    hisWt.IsOpen()
+                    hisWt.TryClose()
                 Else
                     AccessChecker.IsOperationOk()
                     Dim kdc As New DraggableForm("单号长度不正确！", "提示")
@@ -170,7 +170,7 @@ Partial Friend Class DeliveryReceiptForm
             End If
 
         Catch ex As Exception
-            If hisWt IsNot Nothing Then hisWt.IsOpen()
+            If hisWt IsNot Nothing Then hisWt.TryClose()
             Dim kde As New DraggableForm("数据库查询失败！", "提示")
             kde.ShowDialog()
             Me.TextBox3.Text = ""
@@ -217,10 +217,10 @@ Partial Friend Class DeliveryReceiptForm
                     Dim kda As New DraggableForm("删除失败！", "提示")
                     kda.ShowDialog()
                 End If
-                hisWt.IsOpen()
+                hisWt.TryClose()
             End If
         Catch ex As Exception
-            If hisWt IsNot Nothing Then hisWt.IsOpen()
+            If hisWt IsNot Nothing Then hisWt.TryClose()
             Dim kde As New DraggableForm("操作失败！", "提示")
             kde.ShowDialog()
         End Try

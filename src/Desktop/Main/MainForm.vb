@@ -261,7 +261,7 @@ Namespace Desktop.Main
                     LocalStorage.Options = StaffDataAccess.LoadStaffRecord(LocalStorage.NormalizeText(ImagedComboBox1.Text.Trim()), my3.GetMySqlConnection())
                     LocalStorage.Options.Memo = ShopQueries.MapShopRecordAlt(LocalStorage.Options.WangDianDaiMa, my3.GetMySqlConnection()).WangDianMingCheng
                     If Not ReadServerTime(LocalStorage.FirstRunTime, my3.GetMySqlConnection()) Then
-                        my3.IsOpen()
+                        my3.TryClose()
                         ShowTip(ResourceStrings.zuo(16692))
                         Return
                     End If
@@ -280,18 +280,18 @@ Namespace Desktop.Main
                         ' identifier before the main window opens. That record feeds the 30-second
                         ' check on the next attempt.
                         StaffDataAccess.SaveWithTimestamp(LocalStorage.Options.GongHao, LocalStorage.FirstRunTime, LocalStorage.UserNameText, my3.GetMySqlConnection())
-                        my3.IsOpen()
+                        my3.TryClose()
                         d.AppContext.aaaa.BSForm.Show()
                         Me.Close()
                     End If
                 Else
-                    my3.IsOpen()
+                    my3.TryClose()
                     ShowTip(ResourceStrings.zuo(16900))
                     StatusText = GenerateCode(4)
                     RenderCodeImage(StatusText)
                 End If
             Else
-                my3.IsOpen()
+                my3.TryClose()
                 ShowTip(ResourceStrings.zuo(16920))
             End If
         End Sub
@@ -332,7 +332,7 @@ Namespace Desktop.Main
         Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
             Dim dialog As ConfirmationDialog
 
-            my3.IsOpen()
+            my3.TryClose()
             If shiwang Then
                 gkw()
                 ShowLoginControls()
@@ -456,7 +456,7 @@ Namespace Desktop.Main
                     ImagedComboBox1.ItemSource.Add2(New App.Imaging.ImageHolder(name))
                 Next
             End If
-            my3.IsOpen()
+            my3.TryClose()
         End Sub
     End Class
 End Namespace

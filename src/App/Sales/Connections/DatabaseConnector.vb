@@ -109,18 +109,17 @@ Namespace App.Sales.Connections
         End Function
 
         '按连接类型关闭数据库连接
-        Public Function IsOpen() As Boolean
+        Public Function TryClose() As Boolean
             Dim iktrue As Boolean
-            ' This closes the connection rather than testing it. Types 1 and 2 return whatever
-            ' TryCloseConnection reports. Type 3 returns True only when an open connection was
-            ' closed.
+            ' Types 1 and 2 return whatever TryCloseConnection reports. Type 3 returns True only when
+            ' an open connection was closed.
             Select Case Me.connectionType
                 Case 1
-                    iktrue = IsSqlOpen(Me.SqlLink)
+                    iktrue = CloseSql(Me.SqlLink)
                 Case 2
-                    iktrue = IsMySqlOpen(Me.MySqlLink)
+                    iktrue = CloseMySql(Me.MySqlLink)
                 Case 3
-                    iktrue = IsOleDbOpen(Me.OleDbLink)
+                    iktrue = CloseOleDb(Me.OleDbLink)
                 Case Else
                     iktrue = False
             End Select
@@ -215,16 +214,16 @@ Namespace App.Sales.Connections
             Return DirectCast(link, OleDbConnector).TryOpenConnection()
         End Function
 
-        Friend Shared Function IsSqlOpen(ByVal link As Object) As Boolean
+        Friend Shared Function CloseSql(ByVal link As Object) As Boolean
             Return DirectCast(link, SqlServerDatabase).TryCloseConnection()
         End Function
 
-        Friend Shared Function IsMySqlOpen(ByVal link As Object) As Boolean
+        Friend Shared Function CloseMySql(ByVal link As Object) As Boolean
             Return DirectCast(link, MySqlDatabase).TryCloseConnection()
         End Function
 
-        Friend Shared Function IsOleDbOpen(ByVal link As Object) As Boolean
-            Return DirectCast(link, OleDbConnector).IsOpen()
+        Friend Shared Function CloseOleDb(ByVal link As Object) As Boolean
+            Return DirectCast(link, OleDbConnector).TryCloseConnection()
         End Function
 
         Friend Shared Function HasSqlOpen(ByVal link As Object) As Boolean
