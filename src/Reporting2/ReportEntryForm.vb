@@ -103,7 +103,7 @@ Friend Class ReportEntryForm
                     Exit Sub
                 End If
 
-                connector = New App.Sales.Connections.DatabaseConnector(CType(2, cw.ln.LoadMode))
+                connector = New App.Sales.Connections.DatabaseConnector(cw.ln.LoadMode.MySql)
                 connector.MySqlLink.ApplySettings(loaderSettings)
                 connector.TryOpen()
 
@@ -276,7 +276,7 @@ Friend Class ReportEntryForm
             Dim record As Delivery.ShipmentRecord = ReadRowRecord(rowIndex)
             Dim confirmDialog As New App.Dialogs2.ConfirmationDialog(record.OrderNumber, ResourceStrings.zuo(3560))
             If confirmDialog.ShowDialog() = DialogResult.OK Then
-                connector = New App.Sales.Connections.DatabaseConnector(CType(2, cw.ln.LoadMode))
+                connector = New App.Sales.Connections.DatabaseConnector(cw.ln.LoadMode.MySql)
                 connector.MySqlLink.ApplySettings(loaderSettings)
                 connector.TryOpen()
                 If App.Reports.ReportDataAccess.InsertRecordLog(record.OrderNumber, LocalStorage.Options.WangDianDaiMa, record.ShangBaoRiQi, connector.GetMySqlConnection()) Then

@@ -362,7 +362,7 @@ Partial Class SyncForm
         If storeCode <> CType(LocalStorage.Options, UserAccount).WangDianDaiMa Then
             SendReply((1004L).ToString() & ResourceStrings.zuo(63150), clientIndex)
         Else
-            Dim conn As DatabaseConnector = New DatabaseConnector(CType(2, cw.ln.LoadMode))
+            Dim conn As DatabaseConnector = New DatabaseConnector(cw.ln.LoadMode.MySql)
             conn.MySqlLink.ApplySettings(resourceLoader)
             conn.TryOpen()
             If StaffDataAccess.ValidateInput(userName, password, conn.GetMySqlConnection()) Then
@@ -443,7 +443,7 @@ Partial Class SyncForm
     End Sub
 
     Private Function SaveDropOff(billNumber As String, operatorCode As String, previousStation As String) As Long
-        Dim conn As DatabaseConnector = New DatabaseConnector(CType(2, cw.ln.LoadMode))
+        Dim conn As DatabaseConnector = New DatabaseConnector(cw.ln.LoadMode.MySql)
         conn.MySqlLink.ApplySettings(resourceLoader)
         conn.TryOpen()
         If MySqlDataHelper.ExistsByFields(billNumber, CType(LocalStorage.Options, UserAccount).WangDianDaiMa, conn.GetMySqlConnection()) Then
@@ -476,7 +476,7 @@ Partial Class SyncForm
     End Function
 
     Private Function BuildWaybillRecord(billNumber As String, operatorCode As String, previousStation As String) As WaybillRecord
-        Dim conn As DatabaseConnector = New DatabaseConnector(CType(2, cw.ln.LoadMode))
+        Dim conn As DatabaseConnector = New DatabaseConnector(cw.ln.LoadMode.MySql)
         conn.MySqlLink.ApplySettings(resourceLoader)
         conn.TryOpen()
         Dim waybill As WaybillRecord = New WaybillRecord()
@@ -511,7 +511,7 @@ Partial Class SyncForm
     End Function
 
     Private Function SaveDispatch(billNumber As String, operatorCode As String, employeeCode As String) As Long
-        Dim conn As DatabaseConnector = New DatabaseConnector(CType(2, cw.ln.LoadMode))
+        Dim conn As DatabaseConnector = New DatabaseConnector(cw.ln.LoadMode.MySql)
         conn.MySqlLink.ApplySettings(resourceLoader)
         conn.TryOpen()
         If ShipmentDataAccess.ExistsWithParameters(billNumber, CType(LocalStorage.Options, UserAccount).WangDianDaiMa, conn.GetMySqlConnection()) Then
@@ -546,7 +546,7 @@ Partial Class SyncForm
     Private Function BuildDeliveryRecord(billNumber As String, operatorCode As String, employeeCode As String) As DeliveryRecord
         Dim delivery As DeliveryRecord = New DeliveryRecord()
         Dim employee As DispatchRecord = New DispatchRecord()
-        Dim conn As DatabaseConnector = New DatabaseConnector(CType(2, cw.ln.LoadMode))
+        Dim conn As DatabaseConnector = New DatabaseConnector(cw.ln.LoadMode.MySql)
         conn.MySqlLink.ApplySettings(resourceLoader)
         conn.TryOpen()
         employee = QueryHelper.BuildRecordFromReaderAlt(employeeCode, conn.GetMySqlConnection())
@@ -591,7 +591,7 @@ Partial Class SyncForm
     End Function
 
     Private Function SaveSignature(billNumber As String, operatorCode As String, signer As String) As Long
-        Dim conn As DatabaseConnector = New DatabaseConnector(CType(2, cw.ln.LoadMode))
+        Dim conn As DatabaseConnector = New DatabaseConnector(cw.ln.LoadMode.MySql)
         conn.MySqlLink.ApplySettings(resourceLoader)
         conn.TryOpen()
         ' ReceiptDataAccess, the twin these calls first named, has blank SQL; DataAccess7 holds the same jobs.
@@ -671,7 +671,7 @@ Partial Class SyncForm
     End Function
 
     Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
-        Dim conn As DatabaseConnector = New DatabaseConnector(CType(2, cw.ln.LoadMode))
+        Dim conn As DatabaseConnector = New DatabaseConnector(cw.ln.LoadMode.MySql)
         conn.MySqlLink.ApplySettings(resourceLoader)
         conn.TryOpen()
         sendFirstList = ShopQueries.LoadFirstColumn(firstList, conn.GetMySqlConnection())
