@@ -213,11 +213,11 @@ Partial Friend Class ConfigForm
     End Function
 
     Friend Shared Sub CheckAoFlagFirst()
-        Global.ao.AccessChecker.fyk()
+        Global.ao.ScanCues.PlayFailure()
     End Sub
 
     Friend Shared Sub CheckAoFlagSecond()
-        Global.ao.AccessChecker.fyj()
+        Global.ao.ScanCues.PlaySuccess()
     End Sub
 
     Friend Shared Sub ApplyLinkSettings(ByVal link As Object, ByVal settings As Object)

@@ -95,7 +95,7 @@ Friend Class ReportEntryForm
                 ' The length check runs before any connection is opened, so a number of the wrong
                 ' length never touches the database.
                 If Not IsAllowedLength(number) Then
-                    ao.AccessChecker.fyk()
+                    ao.ScanCues.PlayFailure()
                     Dim invalidDialog As New App.Dialogs.DraggableForm(ResourceStrings.zuo(29934), ResourceStrings.zuo(3560))
                     invalidDialog.ShowDialog()
                     Me.TextBox3.Text = ""
@@ -112,7 +112,7 @@ Friend Class ReportEntryForm
                 ' Mended: the check asks the problem reports themselves (ReceiptDataAccess holds the
                 ' sign-off receipts, and its SQL is blank).
                 If App.Reports.ReportDataAccess.CheckExists(number, connector.GetMySqlConnection()) Then
-                    ao.AccessChecker.fyk()
+                    ao.ScanCues.PlayFailure()
                     Dim existsDialog As New App.Dialogs.DraggableForm(ResourceStrings.zuo(51890), ResourceStrings.zuo(3560))
                     existsDialog.ShowDialog()
                     Me.TextBox3.Text = ""
@@ -130,7 +130,7 @@ Friend Class ReportEntryForm
                 ' An empty WaybillNumber means no shipment was found for this number under the
                 ' operating outlet code.
                 If source.WaybillNumber = "" Then
-                    ao.AccessChecker.fyk()
+                    ao.ScanCues.PlayFailure()
                     Dim missingDialog As New App.Dialogs.DraggableForm(ResourceStrings.zuo(52542), ResourceStrings.zuo(3560))
                     missingDialog.ShowDialog()
                     Me.TextBox3.Text = ""
@@ -177,10 +177,10 @@ Friend Class ReportEntryForm
                 ' insert leaves no log entry.
                 If App.Reports.ReportDataAccess.InsertWithParameters(record, connector.GetMySqlConnection()) Then
                     DeliveryRecords.OrderDataAccess.BindSearchParameters(scan, connector.GetMySqlConnection())
-                    ao.AccessChecker.fyj()
+                    ao.ScanCues.PlaySuccess()
                     saa(record)
                 Else
-                    ao.AccessChecker.fyk()
+                    ao.ScanCues.PlayFailure()
                     Dim failDialog As New App.Dialogs.DraggableForm(ResourceStrings.zuo(52570), ResourceStrings.zuo(3560))
                     failDialog.ShowDialog()
                 End If
@@ -282,14 +282,14 @@ Friend Class ReportEntryForm
                 If App.Reports.ReportDataAccess.InsertRecordLog(record.OrderNumber, LocalStorage.Options.WangDianDaiMa, record.ShangBaoRiQi, connector.GetMySqlConnection()) Then
                     Me.DataGridView1.Rows.RemoveAt(rowIndex)
                 Else
-                    ao.AccessChecker.fyk()
+                    ao.ScanCues.PlayFailure()
                 End If
                 connector.TryClose()
             End If
         Catch ex As Exception
             If connector IsNot Nothing Then
                 connector.TryClose()
-                ao.AccessChecker.fyk()
+                ao.ScanCues.PlayFailure()
             End If
         End Try
     End Sub

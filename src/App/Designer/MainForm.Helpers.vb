@@ -893,11 +893,11 @@ Namespace App.Designer
         End Sub
 
         Friend Shared Sub CheckSessionActive()
-            ao.AccessChecker.fyj()
+            ao.ScanCues.PlaySuccess()
         End Sub
 
         Friend Shared Sub CheckSessionLocked()
-            ao.AccessChecker.fyk()
+            ao.ScanCues.PlayFailure()
         End Sub
 #End Region
 

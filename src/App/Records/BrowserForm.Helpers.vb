@@ -46,11 +46,11 @@ Namespace App.Records
         End Sub
 
         Friend Shared Sub IsSessionValid()
-            Global.ao.AccessChecker.fyk()
+            Global.ao.ScanCues.PlayFailure()
         End Sub
 
         Friend Shared Sub IsUserAuthorized()
-            Global.ao.AccessChecker.fyj()
+            Global.ao.ScanCues.PlaySuccess()
         End Sub
 
         Friend Shared Function GetRecordId(ByVal form As BrowserForm, ByVal code As String) As Long

@@ -58,7 +58,7 @@ Friend Class OrderSubmissionForm
                     ' A record from another outlet stops here, before any amount is reset or
                     ' written.
                     If record.CaoZuoWangDianDaiMa <> LocalStorage.Options.WangDianDaiMa Then
-                        AccessChecker.IsActionAuthorized()
+                        ScanCues.PlayFailure()
                         Dim storeDialog As New DraggableForm(ResourceStrings.GetString(12176), ResourceStrings.GetString(3560))
                         storeDialog.ShowDialog()
                         connector.TryClose()
@@ -99,9 +99,9 @@ Friend Class OrderSubmissionForm
 
                     If Not CheckBox4.Checked Then
                         If DeliveryData2.InsertPaymentRecord(record.DanHao, remark, CDbl(record.TiJiaoDaiShouJinE), CDbl(record.TiJiaoDaoFuJinE), connector.GetMySqlConnection()) Then
-                            AccessChecker.IsExportAllowed()
+                            ScanCues.PlaySuccess()
                         Else
-                            AccessChecker.IsActionAuthorized()
+                            ScanCues.PlayFailure()
                             Dim failDialog As New DraggableForm(ResourceStrings.GetString(12250), ResourceStrings.GetString(3560))
                             failDialog.ShowDialog()
                         End If
@@ -119,7 +119,7 @@ Friend Class OrderSubmissionForm
                     TextBox3.Text = ""
                     e.Handled = True
                 Else
-                    AccessChecker.IsActionAuthorized()
+                    ScanCues.PlayFailure()
                     Dim notFoundDialog As New DraggableForm(ResourceStrings.GetString(12264), ResourceStrings.GetString(3560))
                     notFoundDialog.ShowDialog()
                     TextBox3.Text = ""

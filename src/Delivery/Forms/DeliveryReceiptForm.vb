@@ -105,7 +105,7 @@ Partial Friend Class DeliveryReceiptForm
                     ' An empty waybill number on the mapped record means the shipment was not
                     ' found.
                     If his_kdhm.WaybillNumber = "" Then
-                        AccessChecker.IsOperationOk()
+                        ScanCues.PlayFailure()
                         Dim kd As New DraggableForm("查询不到单号", "提示")
                         kd.ShowDialog()
                     Else
@@ -117,7 +117,7 @@ Partial Friend Class DeliveryReceiptForm
                         If Global.DeliveryData.DataAccess7.ExecuteCheck(st, hisWt.GetMySqlConnection()) Then
                             hisList = CType(Global.DeliveryData.DataAccess7.MapRecord(st, hisWt.GetMySqlConnection()), Waybill2)
                             Me.ChongIn(hisList)
-                            AccessChecker.IsOperationOk()
+                            ScanCues.PlayFailure()
                             Dim kda As New DraggableForm("新单已记录!", "提示")
                             kda.ShowDialog()
                             Me.TextBox3.Text = ""
@@ -144,17 +144,17 @@ Partial Friend Class DeliveryReceiptForm
                         ' The log call's result is not checked.
                         If Global.DeliveryData.DataAccess7.BindAndExecute(hisList, hisWt.GetMySqlConnection()) Then
                             OrderDataAccess.BindSearchParameters(hisList2, hisWt.GetMySqlConnection())
-                            AccessChecker.IsOperationDone()
+                            ScanCues.PlaySuccess()
                             Me.ChongIn(hisList)
                         Else
-                            AccessChecker.IsOperationOk()
+                            ScanCues.PlayFailure()
                             Dim kdb As New DraggableForm("提交失败，刷新状态！", "提示")
                             kdb.ShowDialog()
                         End If
                     End If
                     hisWt.TryClose()
                 Else
-                    AccessChecker.IsOperationOk()
+                    ScanCues.PlayFailure()
                     Dim kdc As New DraggableForm("单号长度不正确！", "提示")
                     kdc.ShowDialog()
                 End If

@@ -57,7 +57,7 @@ Namespace Desktop.Main
                 LocalStorage.IsReady = aj.AudioFormatHelper.fno(44100, 32, CType(0, aj.AudioFormatHelper.ChannelLayout)) <> 0
                 ready = LocalStorage.IsReady
                 If ready Then
-                    ao.AccessChecker.fyi()
+                    ao.ScanCues.LoadCues()
                 Else
                     msg = New DraggableForm(ResourceStrings.zuo(16670), ResourceStrings.zuo(3560))
                     msg.ShowDialog()
