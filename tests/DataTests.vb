@@ -79,8 +79,8 @@ Public Class DataTests
         Dim secret As String = AppStorage.LocalStorage.Encrypt("密码 pw1", Key)
         Assert.NotEqual("密码 pw1", secret)
         Assert.Equal("密码 pw1", AppStorage.LocalStorage.Decrypt(secret, Key))
-        Assert.Equal("密码 pw1", AppStorage.LocalStorage.fga(secret, Key))
-        Assert.Equal("", AppStorage.LocalStorage.fga("", Key))
+        Assert.Equal("密码 pw1", AppStorage.LocalStorage.Decrypt(secret, Key))
+        Assert.Equal("", AppStorage.LocalStorage.Decrypt("", Key))
     End Sub
 
     <Fact>

@@ -101,7 +101,7 @@ Public Class ScaleTests
         Next
         AppStorage.LocalStorage.Options = New StoreManagement.UserAccount()
         AppStorage.LocalStorage.DefaultSetting = "0"
-        Using main As Form = d.AppContext.aaaa.BSForm
+        Using main As Form = d.AppContext.Current.BSForm
             main.Show()
             PumpUntil(Function()
                           Send("=00.5210=00.5210")

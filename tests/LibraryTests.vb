@@ -185,9 +185,9 @@ Public Class LibraryTests
         Dim cells() As bm.SortItem = {"10", "9", "100"}.Select(Function(v) New bm.SortItem With {.Value = v}).ToArray()
 
         Array.Sort(cells, New ValueComparers.MixedValueComparer(2, ListSortDirection.Ascending))
-        Assert.Equal({"9", "10", "100"}, cells.Select(Function(c) c.hvu()).ToArray())
+        Assert.Equal({"9", "10", "100"}, cells.Select(Function(c) c.ValueText()).ToArray())
         Array.Sort(cells, New ValueComparers.MixedValueComparer(1, ListSortDirection.Descending))
-        Assert.Equal({"9", "100", "10"}, cells.Select(Function(c) c.hvu()).ToArray())
+        Assert.Equal({"9", "100", "10"}, cells.Select(Function(c) c.ValueText()).ToArray())
         cells(0).Value = "n/a"
         Assert.Throws(Of InvalidOperationException)(Sub() Array.Sort(cells, New ValueComparers.MixedValueComparer(2, ListSortDirection.Ascending)))
     End Sub

@@ -50,7 +50,7 @@ Public Class MainWindowTests
         UseTable(table)
         AppStorage.LocalStorage.DefaultSetting = "0"
         AppStorage.LocalStorage.Options = New StoreManagement.UserAccount With {.QuanXian = "p1,p2"}
-        Dim main As Form = d.AppContext.aaaa.BSForm
+        Dim main As Form = d.AppContext.Current.BSForm
         Dim tabs As i.BsTabControl = main.Controls.OfType(Of i.BsTabControl)().Single()
         Dim dialogs As New List(Of String)
         Dim closer As New Timer With {.Interval = 100}

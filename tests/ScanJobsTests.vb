@@ -335,7 +335,7 @@ Public Class ScanJobsTests
 
     <Fact>
     Public Sub ClosingAScanTabFreesItsSlotInTheMainWindow()
-        Dim main As App.Courier.MainForm = d.AppContext.aaaa.BSForm
+        Dim main As App.Courier.MainForm = d.AppContext.Current.BSForm
         main.ChartBound = True : main.FirstDone = True : main.GridBound = True
         For Each form As Form In New Form() {New App.Designer.MainForm(), New App.ConfigForm(), New App.Records.BrowserForm()}
             Shown(form).Close()

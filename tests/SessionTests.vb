@@ -142,7 +142,7 @@ Public Class SessionTests
         Prepare("W1")
         AppStorage.LocalStorage.Options = New StoreManagement.UserAccount With {.GongHao = "T01", .XingMing = "王五", .WangDianDaiMa = "W1", .QuanXian = rights}
         AppStorage.LocalStorage.FirstRunTime = #2020-01-01#
-        Dim main As App.Courier.MainForm = d.AppContext.aaaa.BSForm
+        Dim main As App.Courier.MainForm = d.AppContext.Current.BSForm
         main.Show()
         Pump(Function() App.Courier.MainForm.GetStatusLabel2(main).Text = "online")
         Return main
@@ -217,7 +217,7 @@ Public Class SessionTests
         refused.Dispose()
         Assert.Equal(1, refused.Tag)
         Assert.True(login.IsDisposed)
-        Assert.True(d.AppContext.aaaa.BSForm.Visible)
+        Assert.True(d.AppContext.Current.BSForm.Visible)
         Assert.Equal("本站", AppStorage.LocalStorage.Options.Memo)
         Assert.Equal(New Object() {#2024-05-06 10:00:30#, AppStorage.LocalStorage.UserNameText},
                      New Object() {Run("select 电脑端有效日期 from session_staff"), Run("select DianNaoDuanID from session_staff")})

@@ -205,7 +205,7 @@ Partial Friend Class ConfigForm
     End Function
 
     Friend Shared Function GetSharedBindingSource() As Object
-        Return Global.d.AppContext.aaaa
+        Return Global.d.AppContext.Current
     End Function
 
     Friend Shared Function GetBSForm(ByVal context As Object) As Object

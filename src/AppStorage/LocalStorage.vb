@@ -468,10 +468,6 @@ Module LocalStorage
         Return New App.Crypto.PasswordCipher(CStr(key)).DecryptFromHex(CStr(value), CStr(key))
     End Function
 
-    Public Function fga(ByVal value As Object, ByVal key As Object) As String
-        Return Decrypt(value, key)
-    End Function
-
 #End Region
 
 End Module

@@ -1,7 +1,7 @@
 Namespace Config
     Friend Class ResourceLoader
         ''' <summary>
-        ''' Typed Object, so each field holds whatever fga returns.
+        ''' Typed Object, so each field holds whatever Decrypt returns.
         ''' </summary>
         Public TitleText As Object = ""
         Public PromptText As Object = ""
@@ -12,11 +12,11 @@ Namespace Config
         Public Sub New()
             ' Values are read once here, so later storage changes need a new instance; all five
             ' reads share the same second argument.
-            TitleText = AppStorage.LocalStorage.fga(Resources2.ResourceStrings.zuo(30172), Resources2.ResourceStrings.zuo(30592))
-            PromptText = AppStorage.LocalStorage.fga(Resources2.ResourceStrings.zuo(30626), Resources2.ResourceStrings.zuo(30592))
-            HeaderText = AppStorage.LocalStorage.fga(Resources2.ResourceStrings.zuo(30758), Resources2.ResourceStrings.zuo(30592))
-            FooterText = AppStorage.LocalStorage.fga(Resources2.ResourceStrings.zuo(30890), Resources2.ResourceStrings.zuo(30592))
-            StatusText = AppStorage.LocalStorage.fga(Resources2.ResourceStrings.zuo(31054), Resources2.ResourceStrings.zuo(30592))
+            TitleText = AppStorage.LocalStorage.Decrypt(Resources2.ResourceStrings.zuo(30172), Resources2.ResourceStrings.zuo(30592))
+            PromptText = AppStorage.LocalStorage.Decrypt(Resources2.ResourceStrings.zuo(30626), Resources2.ResourceStrings.zuo(30592))
+            HeaderText = AppStorage.LocalStorage.Decrypt(Resources2.ResourceStrings.zuo(30758), Resources2.ResourceStrings.zuo(30592))
+            FooterText = AppStorage.LocalStorage.Decrypt(Resources2.ResourceStrings.zuo(30890), Resources2.ResourceStrings.zuo(30592))
+            StatusText = AppStorage.LocalStorage.Decrypt(Resources2.ResourceStrings.zuo(31054), Resources2.ResourceStrings.zuo(30592))
         End Sub
     End Class
 End Namespace

@@ -193,7 +193,7 @@ Partial Friend Class DatabaseWriter
     End Function
 
     Friend Shared Function ResolveValue(ByVal value As Object, ByVal key As Object) As Object
-        Return AppStorage.LocalStorage.fga(value, key)
+        Return AppStorage.LocalStorage.Decrypt(value, key)
     End Function
 
     Friend Shared Function JoinLines(ByVal parts As Object) As Object

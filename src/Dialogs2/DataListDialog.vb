@@ -29,7 +29,7 @@ Class DataListDialog
     ''' BSForm is not a MainForm.
     ''' </summary>
     Private Sub DataListDialog_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
-        CType(d.AppContext.aaaa.BSForm, MainForm).SeventhDone = False
+        CType(d.AppContext.Current.BSForm, MainForm).SeventhDone = False
     End Sub
 
     Private Sub DataListDialog_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load

@@ -26,7 +26,7 @@ Partial Class OrderListForm
     Private objSettings As Config.ResourceLoader = New Config.ResourceLoader()
 
     Private Sub OrderListForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        CType(d.AppContext.aaaa.BSForm, MainForm).NinthDone = False
+        CType(d.AppContext.Current.BSForm, MainForm).NinthDone = False
     End Sub
 
     Private Sub OrderListForm_Load(sender As Object, e As System.EventArgs) Handles Me.Load

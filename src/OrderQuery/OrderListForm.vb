@@ -33,7 +33,7 @@ Namespace OrderQuery
         End Sub
 
         Private Sub OrderListForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-            CType(d.AppContext.aaaa.BSForm, App.Courier.MainForm).EleventhDone = False
+            CType(d.AppContext.Current.BSForm, App.Courier.MainForm).EleventhDone = False
 
         End Sub
 

@@ -22,7 +22,7 @@ Friend Class RecordForm
 
     Private Sub RecordForm_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' This flag on the main form is reset on every close, whatever the reason.
-        CType(d.AppContext.aaaa.SelveDor, App.Courier.MainForm).FifteenthDone = False
+        CType(d.AppContext.Current.SelveDor, App.Courier.MainForm).FifteenthDone = False
     End Sub
 
     Private Sub RecordForm_Load(sender As Object, e As System.EventArgs) Handles Me.Load

@@ -15,8 +15,8 @@ Friend Class ReportEntryForm
         InitializeComponent()
         ' These handlers are wired after InitializeComponent because the grid and menu item exist
         ' only after that call.
-        AddHandler DataGridView1.CellMouseDown, AddressOf sae
-        AddHandler 删除ToolStripMenuItem.Click, AddressOf sad
+        AddHandler DataGridView1.CellMouseDown, AddressOf SelectRowOnRightMouse
+        AddHandler 删除ToolStripMenuItem.Click, AddressOf DeleteSelectedReport
     End Sub
 
     Private Sub ReportEntryForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing '窗体关闭的时候
@@ -178,7 +178,7 @@ Friend Class ReportEntryForm
                 If App.Reports.ReportDataAccess.InsertWithParameters(record, connector.GetMySqlConnection()) Then
                     DeliveryRecords.OrderDataAccess.BindSearchParameters(scan, connector.GetMySqlConnection())
                     ao.ScanCues.PlaySuccess()
-                    saa(record)
+                    AddReportRow(record)
                 Else
                     ao.ScanCues.PlayFailure()
                     Dim failDialog As New App.Dialogs.DraggableForm(ResourceStrings.zuo(52570), ResourceStrings.zuo(3560))
@@ -257,19 +257,19 @@ Friend Class ReportEntryForm
     Private Shared Sub san(ByVal instance As Object)
     End Sub
 
-    Private Sub saa(ByVal record As Delivery.ShipmentRecord)
+    Private Sub AddReportRow(ByVal record As Delivery.ShipmentRecord)
         Me.DataGridView1.Rows.Add(record.OrderNumber, record.ShangBaoRiQi, record.ZhongLiang, record.DaiShouJinE, record.ArrivalPayAmount, record.WenTiMiaoShu, record.ShangYiWangDianDaiMa, record.ShangYiWangDianMingCheng, record.CaoZuoWangDianDaiMa, record.CaoZuoWangDianMingCheng, record.YeWuYuanGongHao, record.YeWuYuanXingMing, record.YeWuYuanDianHua, record.CaoZuoYuanGongHao, record.CaoZuoYuanXingMing, record.CaoZuoDianNaoIP)
         entryCount += 1
         Me.Label2.Text = CStr(entryCount)
     End Sub
 
-    Private Sub sae(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs)
+    Private Sub SelectRowOnRightMouse(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs)
         If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
             Me.DataGridView1.CurrentCell = Me.DataGridView1.Rows(e.RowIndex).Cells(Math.Max(e.ColumnIndex, 0))
         End If
     End Sub
 
-    Private Sub sad(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub DeleteSelectedReport(ByVal sender As Object, ByVal e As EventArgs)
         Dim connector As App.Sales.Connections.DatabaseConnector = Nothing
         Try
             Dim rowIndex As Integer = Me.DataGridView1.CurrentCell.RowIndex

@@ -18,13 +18,13 @@ Class MixedValueComparer
 		Dim a As Integer
 		Dim dataGridViewTextBoxCell0 = DirectCast(e, bm.SortItem)
 		Dim dataGridViewTextBoxCell1 = DirectCast(o, bm.SortItem)
-		' Column 1 compares as text. Every other column converts hvs() to Double, so a non-numeric
+		' Column 1 compares as text. Every other column converts ValueText() to Double, so a non-numeric
 		' value throws InvalidCastException.
 		Select Case columnIndex
 			Case 1
-				a = CompareText(CStr(dataGridViewTextBoxCell0.hvu()), CStr(dataGridViewTextBoxCell1.hvu()))
+				a = CompareText(CStr(dataGridViewTextBoxCell0.ValueText()), CStr(dataGridViewTextBoxCell1.ValueText()))
 			Case Else
-				a = CompareNumbers(CDbl(CStr(dataGridViewTextBoxCell0.hvs())), CDbl(CStr(dataGridViewTextBoxCell1.hvs())))
+				a = CompareNumbers(CDbl(CStr(dataGridViewTextBoxCell0.ValueText())), CDbl(CStr(dataGridViewTextBoxCell1.ValueText())))
 		End Select
 		Return a
 	End Function 'Compare

@@ -43,12 +43,12 @@ Partial Class ValidationForm
         '
         Me.CommandLink2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.CommandLink2.BackColor = System.Drawing.Color.Transparent
-        Me.CommandLink2.aagi = True
-        Me.CommandLink2.aagj = ""
+        Me.CommandLink2.Active = True
+        Me.CommandLink2.Note = ""
         Me.CommandLink2.Font = New System.Drawing.Font(Resources2.ResourceStrings.zuo(10446), 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.CommandLink2.aagh = Resources2.ResourceStrings.zuo(16286)
-        Me.CommandLink2.aagk = Nothing
-        Me.CommandLink2.aagl = New System.Drawing.Size(16, 16)
+        Me.CommandLink2.Title = Resources2.ResourceStrings.zuo(16286)
+        Me.CommandLink2.IconImage = Nothing
+        Me.CommandLink2.IconSize = New System.Drawing.Size(16, 16)
         Me.CommandLink2.Location = New System.Drawing.Point(217, 91)
         Me.CommandLink2.Name = Resources2.ResourceStrings.zuo(16294)
         Me.CommandLink2.Size = New System.Drawing.Size(81, 29)
@@ -58,12 +58,12 @@ Partial Class ValidationForm
         '
         Me.CommandLink1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.CommandLink1.BackColor = System.Drawing.Color.Transparent
-        Me.CommandLink1.aagi = True
-        Me.CommandLink1.aagj = ""
+        Me.CommandLink1.Active = True
+        Me.CommandLink1.Note = ""
         Me.CommandLink1.Font = New System.Drawing.Font(Resources2.ResourceStrings.zuo(10446), 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.CommandLink1.aagh = Resources2.ResourceStrings.zuo(17736)
-        Me.CommandLink1.aagk = Nothing
-        Me.CommandLink1.aagl = New System.Drawing.Size(16, 16)
+        Me.CommandLink1.Title = Resources2.ResourceStrings.zuo(17736)
+        Me.CommandLink1.IconImage = Nothing
+        Me.CommandLink1.IconSize = New System.Drawing.Size(16, 16)
         Me.CommandLink1.Location = New System.Drawing.Point(130, 91)
         Me.CommandLink1.Name = Resources2.ResourceStrings.zuo(16258)
         Me.CommandLink1.Size = New System.Drawing.Size(81, 29)
@@ -92,7 +92,7 @@ Partial Class ValidationForm
         Me.Controls.Add(Me.CommandLink2)
         Me.Controls.Add(Me.CommandLink1)
         Me.Name = Resources2.ResourceStrings.zuo(16604)
-        Me.aadv = False
+        Me.AllowMaximize = False
         Me.Text = Resources2.ResourceStrings.zuo(16604)
         Me.Controls.SetChildIndex(Me.CommandLink1, 0)
         Me.Controls.SetChildIndex(Me.CommandLink2, 0)

@@ -8,7 +8,7 @@ Partial Friend Class ValidationForm
 
     Private Sub 加密码_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
 
-        Me.aadu = System.Windows.Forms.FormBorderStyle.FixedSingle
+        Me.BorderMode = System.Windows.Forms.FormBorderStyle.FixedSingle
         MyTextBox2.Text = LocalStorage.NormalizeText(IniFile.fcq(Application.StartupPath & ResourceStrings.zuo(17020), ResourceStrings.zuo(13074), ResourceStrings.zuo(17046), ""))
     End Sub
     Private Sub CommandLink2_Click(sender As Object, e As EventArgs) Handles CommandLink2.Click

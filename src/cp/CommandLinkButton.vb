@@ -24,15 +24,6 @@ Namespace cp
             End Set
         End Property
 
-        Public Property aagi() As Boolean
-            Get
-                Return Active
-            End Get
-            Set(ByVal value As Boolean)
-                Active = value
-            End Set
-        End Property
-
         Public Property Title() As String
             Get
                 Return _title
@@ -44,15 +35,6 @@ Namespace cp
         End Property
 
         Public Property Description() As String
-            Get
-                Return Title
-            End Get
-            Set(ByVal value As String)
-                Title = value
-            End Set
-        End Property
-
-        Public Property aagh() As String
             Get
                 Return Title
             End Get
@@ -80,16 +62,7 @@ Namespace cp
             End Set
         End Property
 
-        Public Property aagj() As String
-            Get
-                Return Note
-            End Get
-            Set(ByVal value As String)
-                Note = value
-            End Set
-        End Property
-
-        Public Property aagk() As Image
+        Public Property IconImage() As Image
             Get
                 Return _image
             End Get
@@ -110,15 +83,6 @@ Namespace cp
         End Property
 
         Public Property ImageSize() As Size
-            Get
-                Return IconSize
-            End Get
-            Set(ByVal value As Size)
-                IconSize = value
-            End Set
-        End Property
-
-        Public Property aagl() As Size
             Get
                 Return IconSize
             End Get

@@ -1,17 +1,11 @@
 Namespace d
     ''' <summary>
-    ''' The running application: one shared instance, reached as aaaa, Current, Instance or
+    ''' The running application: one shared instance, reached as Current, Instance or
     ''' FormHost, holding the single main window as BSForm or SelveDor. The window is the
     ''' default instance, so My.Forms.MainForm and App.Courier.MainForm.X reach the same one.
     ''' </summary>
     Friend NotInheritable Class AppContext
         Private Shared ReadOnly _context As New AppContext()
-
-        Public Shared ReadOnly Property aaaa As AppContext
-            Get
-                Return _context
-            End Get
-        End Property
 
         Public Shared ReadOnly Property Current As AppContext
             Get

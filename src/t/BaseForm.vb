@@ -19,30 +19,12 @@ Namespace t
             End Set
         End Property
 
-        Public Property aadv() As Boolean
-            Get
-                Return AllowMaximize
-            End Get
-            Set(ByVal value As Boolean)
-                AllowMaximize = value
-            End Set
-        End Property
-
         Public Property BorderMode() As System.Windows.Forms.FormBorderStyle
             Get
                 Return MyBase.FormBorderStyle
             End Get
             Set(ByVal value As System.Windows.Forms.FormBorderStyle)
                 MyBase.FormBorderStyle = value
-            End Set
-        End Property
-
-        Public Property aadu() As System.Windows.Forms.FormBorderStyle
-            Get
-                Return BorderMode
-            End Get
-            Set(ByVal value As System.Windows.Forms.FormBorderStyle)
-                BorderMode = value
             End Set
         End Property
 

@@ -48,7 +48,7 @@ Namespace Desktop.Main
             Dim ready As Boolean
 
             my3.MySqlLink.ApplySettings(LocalStorage.Tracker)
-            Me.aadv = False
+            Me.AllowMaximize = False
             BsProgressBar1.Start()
             StatusText = GenerateCode(4)
             RenderCodeImage(StatusText)
@@ -281,7 +281,7 @@ Namespace Desktop.Main
                         ' check on the next attempt.
                         StaffDataAccess.SaveWithTimestamp(LocalStorage.Options.GongHao, LocalStorage.FirstRunTime, LocalStorage.UserNameText, my3.GetMySqlConnection())
                         my3.TryClose()
-                        d.AppContext.aaaa.BSForm.Show()
+                        d.AppContext.Current.BSForm.Show()
                         Me.Close()
                     End If
                 Else
@@ -334,10 +334,10 @@ Namespace Desktop.Main
 
             my3.TryClose()
             If shiwang Then
-                gkw()
+                LoadStaffList()
                 ShowLoginControls()
                 Me.Focus()
-                Me.aadv = True
+                Me.AllowMaximize = True
                 Me.TopMost = True
             Else
                 Me.Focus()
@@ -408,7 +408,7 @@ Namespace Desktop.Main
             form.ShowDialog()
             ' The settings value is read again after the validation form closes.
             LocalStorage.VersionText = LocalStorage.NormalizeText(IniFile.fcq(Application.StartupPath & ResourceStrings.zuo(17020), ResourceStrings.zuo(13074), ResourceStrings.zuo(17046), ""))
-            gkw()
+            LoadStaffList()
         End Sub
 
         Private Function ReadServerTime(ByRef serverTime As DateTime, ByVal conn As MySqlConnection) As Boolean
@@ -448,7 +448,7 @@ Namespace Desktop.Main
         ''' <summary>
         ''' Fills the user list with the staff of the outlet whose code the INI file holds.
         ''' </summary>
-        Private Sub gkw()
+        Private Sub LoadStaffList()
             Dim names As String() = {}
             ImagedComboBox1.ItemSource.RemoveAll()
             If my3.TryOpen() AndAlso StaffDataAccess.ReadRowsToArray(names, LocalStorage.VersionText, my3.GetMySqlConnection()) Then

@@ -188,7 +188,7 @@ Namespace App.Sales.Connections
         End Sub
 
         Friend Shared Function Combine(ByVal value As Object, ByVal key As Object) As Object
-            Return AppStorage.LocalStorage.fga(value, key)
+            Return AppStorage.LocalStorage.Decrypt(value, key)
         End Function
 
         ''' <summary>
