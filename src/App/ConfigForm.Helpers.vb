@@ -212,11 +212,11 @@ Partial Friend Class ConfigForm
         Return context.BSForm
     End Function
 
-    Friend Shared Sub CheckAoFlagFirst()
+    Friend Shared Sub PlayFailureCue()
         Global.ao.ScanCues.PlayFailure()
     End Sub
 
-    Friend Shared Sub CheckAoFlagSecond()
+    Friend Shared Sub PlaySuccessCue()
         Global.ao.ScanCues.PlaySuccess()
     End Sub
 
@@ -455,11 +455,11 @@ Partial Friend Class ConfigForm
     Friend Shared Sub ExecuteQxm(ByVal form As ConfigForm, ByVal number As String, ByVal connection As Object)
         Dim name As String = ComputeTbj(number, connection).XingMing
         If name <> "" Then
-            CheckAoFlagSecond()
+            PlaySuccessCue()
             form._typeComboBox.Text = name
             form._nameTextBox.Text = number
         Else
-            CheckAoFlagFirst()
+            PlayFailureCue()
             Dim dialog As New App.Dialogs.DraggableForm(Resources2.ResourceStrings.GetString(29878), Resources2.ResourceStrings.GetString(3560))
             dialog.ShowDialog()
         End If
@@ -468,11 +468,11 @@ Partial Friend Class ConfigForm
     Friend Shared Sub ExecuteQxn(ByVal form As ConfigForm, ByVal code As String, ByVal connection As Object)
         Dim name As String = ShopQueries.MapShopRecordAlt(code, connection).WangDianMingCheng
         If name <> "" Then
-            CheckAoFlagSecond()
+            PlaySuccessCue()
             form.ComboBox2.Text = name
             form.TextBox4.Text = code
         Else
-            CheckAoFlagFirst()
+            PlayFailureCue()
             Dim dialog As New App.Dialogs.DraggableForm(Resources2.ResourceStrings.GetString(29898), Resources2.ResourceStrings.GetString(3560))
             dialog.ShowDialog()
         End If

@@ -151,21 +151,21 @@ Partial Friend Class ConfigForm
             ' An exception returns False without any dialog.
             Dim isEmpty As Boolean = Trim(GetOrderNumber(record)) = ""
             If isEmpty Then
-                CheckAoFlagFirst()
+                PlayFailureCue()
                 orderDialog = New DraggableForm(ResourceStrings.GetString(29948), ResourceStrings.GetString(3560))
                 orderDialog.ShowDialog()
                 TryImportRecord = False
             Else
                 isEmpty = Trim(GetOperatorNumber(record)) = ""
                 If isEmpty Then
-                    CheckAoFlagFirst()
+                    PlayFailureCue()
                     operatorDialog = New DraggableForm(ResourceStrings.GetString(29966), ResourceStrings.GetString(3560))
                     operatorDialog.ShowDialog()
                     TryImportRecord = False
                 Else
                     isEmpty = Trim(GetPreviousStoreName(record)) = ""
                     If isEmpty Then
-                        CheckAoFlagFirst()
+                        PlayFailureCue()
                         storeDialog = New DraggableForm(ResourceStrings.GetString(51868), ResourceStrings.GetString(3560))
                         storeDialog.ShowDialog()
                         TryImportRecord = False
@@ -201,7 +201,7 @@ Partial Friend Class ConfigForm
                 ' When RunPjuCheck reports the code, the box is cleared and CloseConnector still
                 ' runs before the early exit, matching the normal path below.
                 If isEnter Then
-                    CheckAoFlagFirst()
+                    PlayFailureCue()
                     existsDialog = New DraggableForm(ResourceStrings.GetString(51890), ResourceStrings.GetString(3560))
                     existsDialog.ShowDialog()
                     TextBox3.Text = ""
@@ -214,7 +214,7 @@ Partial Friend Class ConfigForm
 
                 Select Case code
                     Case 0
-                        CheckAoFlagFirst()
+                        PlayFailureCue()
                         unknownDialog = New DraggableForm(ResourceStrings.GetString(29934), ResourceStrings.GetString(3560))
                         unknownDialog.ShowDialog()
                     Case 1
@@ -263,7 +263,7 @@ Partial Friend Class ConfigForm
                 ' When registered, OK on this confirmation ends the sync without saving. Any other
                 ' result falls through to the RunPdbCheck gate.
                 If proceed Then
-                    CheckAoFlagFirst()
+                    PlayFailureCue()
                     confirm = New ConfirmationDialog(ResourceStrings.GetString(51934) & code & ResourceStrings.GetString(51944), ResourceStrings.GetString(11628))
                     proceed = confirm.ShowDialog() = DialogResult.OK
                     If proceed Then
@@ -272,16 +272,16 @@ Partial Friend Class ConfigForm
                 End If
 
                 proceed = RunPdbCheck(record, GetOrderNumber(record), GetStoreCode(LocalStorage.Options), connection)
-                ' The save steps run in this order: RunQdhCheck, CheckAoFlagSecond, ApplyQwv,
+                ' The save steps run in this order: RunQdhCheck, PlaySuccessCue, ApplyQwv,
                 ' ProcessOrderWithConnection. The else branch repeats them, so change both
                 ' together.
                 If proceed Then
                     isValid = RunQdhCheck(scan, connection)
-                    CheckAoFlagSecond()
+                    PlaySuccessCue()
                     ApplyQwv(Me, record)
                     ProcessOrderWithConnection(Me, record, connection)
                 Else
-                    CheckAoFlagFirst()
+                    PlayFailureCue()
                     failDialog = New DraggableForm(ResourceStrings.GetString(51982), ResourceStrings.GetString(3560))
                     failDialog.ShowDialog()
                 End If
@@ -291,11 +291,11 @@ Partial Friend Class ConfigForm
                 proceed = CompareValues(record, connection)
                 If proceed Then
                     isValid = RunQdhCheck(scan, connection)
-                    CheckAoFlagSecond()
+                    PlaySuccessCue()
                     ApplyQwv(Me, record)
                     ProcessOrderWithConnection(Me, record, connection)
                 Else
-                    CheckAoFlagFirst()
+                    PlayFailureCue()
                     mismatchDialog = New DraggableForm(ResourceStrings.GetString(51982), ResourceStrings.GetString(3560))
                     mismatchDialog.ShowDialog()
                 End If

@@ -892,11 +892,11 @@ Namespace App.Designer
             connector.TryClose()
         End Sub
 
-        Friend Shared Sub CheckSessionActive()
+        Friend Shared Sub PlaySuccessCue()
             ao.ScanCues.PlaySuccess()
         End Sub
 
-        Friend Shared Sub CheckSessionLocked()
+        Friend Shared Sub PlayFailureCue()
             ao.ScanCues.PlayFailure()
         End Sub
 #End Region

@@ -26,28 +26,28 @@ Namespace App.Designer
             Try
                 ' Trimming first means a field holding only spaces counts as empty.
                 If Me.TrimText(Me.GetBillNumber(record)) = "" Then
-                    Me.CheckSessionLocked()
+                    Me.PlayFailureCue()
                     billDialog = New DraggableForm(ResourceStrings.zuo(29948), ResourceStrings.zuo(3560))
                     Me.ShowFormDialog(billDialog)
                     Return False
                 End If
 
                 If Me.TrimText(Me.GetBusinessEmployeeNumber(record)) = "" Then
-                    Me.CheckSessionLocked()
+                    Me.PlayFailureCue()
                     employeeDialog = New DraggableForm(ResourceStrings.zuo(29966), ResourceStrings.zuo(3560))
                     Me.ShowFormDialog(employeeDialog)
                     Return False
                 End If
 
                 If Me.TrimText(Me.GetNextStoreName(record)) = "" Then
-                    Me.CheckSessionLocked()
+                    Me.PlayFailureCue()
                     storeDialog = New DraggableForm(ResourceStrings.zuo(29986), ResourceStrings.zuo(3560))
                     Me.ShowFormDialog(storeDialog)
                     Return False
                 End If
 
                 If Me.TrimText(Me.GetOriginProvince(record)) = "" Then
-                    Me.CheckSessionLocked()
+                    Me.PlayFailureCue()
                     provinceDialog = New DraggableForm(ResourceStrings.zuo(30008), ResourceStrings.zuo(3560))
                     Me.ShowFormDialog(provinceDialog)
                     Return False
@@ -86,7 +86,7 @@ Namespace App.Designer
             found = Me.MatchRecordFields(billNo, Me.ConnectionOf(connector))
 
             If found Then
-                Me.CheckSessionLocked()
+                Me.PlayFailureCue()
                 existsDialog = New DraggableForm(ResourceStrings.zuo(30030), ResourceStrings.zuo(3560))
                 Me.ShowFormDialog(existsDialog)
                 existing = New SalesSlip()
@@ -116,10 +116,10 @@ Namespace App.Designer
                     ' The scan is logged only after CompareRecordsStrict succeeds. A failed insert
                     ' leaves no scan entry.
                     Me.MatchWaybillRecord(scan, Me.ConnectionOf(connector))
-                    Me.CheckSessionActive()
+                    Me.PlaySuccessCue()
                     Me.ApplyConsignment(Me, slip)
                 Else
-                    Me.CheckSessionLocked()
+                    Me.PlayFailureCue()
                     failDialog = New DraggableForm(ResourceStrings.zuo(30052), ResourceStrings.zuo(3560))
                     Me.ShowFormDialog(failDialog)
                 End If
@@ -341,7 +341,7 @@ Namespace App.Designer
             ' Continues only when MeasureInputLength returns exactly 5 for the trimmed input.
             result = Me.MeasureInputLength(Me, billNo) <> 5
             If result Then
-                Me.CheckSessionLocked()
+                Me.PlayFailureCue()
                 lengthDialog = New DraggableForm(ResourceStrings.zuo(30082), ResourceStrings.zuo(3560))
                 Me.ShowFormDialog(lengthDialog)
                 Return
@@ -357,7 +357,7 @@ Namespace App.Designer
             ' the save stops with a not-found message.
             result = Not Me.CompareRecordsByKey(billNo, Me.GetStoreCode(LocalStorage.Options), Me.ConnectionOf(connector))
             If result Then
-                Me.CheckSessionLocked()
+                Me.PlayFailureCue()
                 notFoundDialog = New DraggableForm(ResourceStrings.zuo(30104), ResourceStrings.zuo(3560))
                 Me.ShowFormDialog(notFoundDialog)
                 Me.CloseConnector(connector)
@@ -374,13 +374,13 @@ Namespace App.Designer
                 If exists Then
                     matched = Me.CompareRecordsByValue(slip, Me.GetStoreCode(LocalStorage.Options), Me.ConnectionOf(connector))
                     If matched Then
-                        Me.CheckSessionActive()
+                        Me.PlaySuccessCue()
                         Me.ApplyConsignment(Me, slip)
                         Me.SetTextBoxText(Me.GetTextBox3(Me), "")
                         savedDialog = New DraggableForm(ResourceStrings.zuo(30144), ResourceStrings.zuo(3560))
                         Me.ShowFormDialog(savedDialog)
                     Else
-                        Me.CheckSessionLocked()
+                        Me.PlayFailureCue()
                         failDialog = New DraggableForm(ResourceStrings.zuo(30158), ResourceStrings.zuo(3560))
                         Me.ShowFormDialog(failDialog)
                     End If

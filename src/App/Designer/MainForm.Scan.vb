@@ -171,14 +171,14 @@ Partial Class MainForm
         personName = CStr(GetPersonName(LookupOperatorText(value, ConnectionOf(connector))))
         found = Not (CompareStrings(personName, "", False) = 0)
         If found Then
-            CheckSessionActive()
+            PlaySuccessCue()
             SetComboText(GetComboBox1(Me), personName)
             SetTextBoxText(GetTextBox1(Me), value)
             ' This second lookup reads ConnectionOf(connector) again, so CloseConnector must stay
             ' after it, at the end of the method.
             _dataSource = LookupOperatorText(personName, ConnectionOf(connector))
         Else
-            CheckSessionLocked()
+            PlayFailureCue()
             dialog = New DraggableForm(ResourceStrings.GetString(29878), ResourceStrings.GetString(3560))
             ShowFormDialog(dialog)
         End If
@@ -209,11 +209,11 @@ Partial Class MainForm
         End Try
         found = Not (CompareStrings(outletName, "", False) = 0)
         If found Then
-            CheckSessionActive()
+            PlaySuccessCue()
             SetComboText(GetComboBox2(Me), outletName)
             SetTextBoxText(GetTextBox5(Me), value)
         Else
-            CheckSessionLocked()
+            PlayFailureCue()
             dialog = New DraggableForm(ResourceStrings.GetString(29898), ResourceStrings.GetString(3560))
             ShowFormDialog(dialog)
         End If
@@ -239,10 +239,10 @@ Partial Class MainForm
         End Try
         found = Not (CompareStrings(provinceName, "", False) = 0)
         If found Then
-            CheckSessionActive()
+            PlaySuccessCue()
             SetComboText(GetTextBox4(Me), provinceName)
         Else
-            CheckSessionLocked()
+            PlayFailureCue()
             dialog = New DraggableForm(ResourceStrings.GetString(29916), ResourceStrings.GetString(3560))
             ShowFormDialog(dialog)
         End If
@@ -287,7 +287,7 @@ Partial Class MainForm
                         kind = CInt(inputLength)
                         Select Case kind
                             Case 0
-                                CheckSessionLocked()
+                                PlayFailureCue()
                                 dialog = New DraggableForm(ResourceStrings.GetString(29934), ResourceStrings.GetString(3560))
                                 ShowFormDialog(dialog)
                             Case 1

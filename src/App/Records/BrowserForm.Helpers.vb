@@ -45,11 +45,11 @@ Namespace App.Records
             connector.TryClose()
         End Sub
 
-        Friend Shared Sub IsSessionValid()
+        Friend Shared Sub PlayFailureCue()
             Global.ao.ScanCues.PlayFailure()
         End Sub
 
-        Friend Shared Sub IsUserAuthorized()
+        Friend Shared Sub PlaySuccessCue()
             Global.ao.ScanCues.PlaySuccess()
         End Sub
 

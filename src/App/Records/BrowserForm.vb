@@ -59,7 +59,7 @@ Namespace App.Records
                     ' below.
                     Select Case recordType
                         Case 0
-                            IsSessionValid()
+                            PlayFailureCue()
                             Dim dialog As New DraggableForm(Resources2.ResourceStrings.GetString(29934), Resources2.ResourceStrings.GetString(3560))
                             dialog.ShowDialog()
                         Case 1
@@ -87,7 +87,7 @@ Namespace App.Records
             ' using the existing record, and the new-order path is skipped.
             Dim matched As Boolean = CheckValueMatch(orderNumber, GetOperatorStoreCode(LocalStorage.Options), connection)
             If matched Then
-                IsSessionValid()
+                PlayFailureCue()
                 Dim warning As New DraggableForm(Resources2.ResourceStrings.GetString(51546), Resources2.ResourceStrings.GetString(3560))
                 warning.ShowDialog()
                 Dim record As New WaybillRecord
@@ -116,10 +116,10 @@ Namespace App.Records
                 ' dialog is shown.
                 If IsSameValue(order, connection) Then
                     MatchesCriteria(scan, connection)
-                    IsUserAuthorized()
+                    PlaySuccessCue()
                     AddOrderRecord(Me, order)
                 Else
-                    IsSessionValid()
+                    PlayFailureCue()
                     Dim errorDialog As New DraggableForm(Resources2.ResourceStrings.GetString(12452), Resources2.ResourceStrings.GetString(3560))
                     errorDialog.ShowDialog()
                 End If
@@ -131,12 +131,12 @@ Namespace App.Records
                 ' The order number is checked before the previous store, so only one dialog is
                 ' shown. An exception returns False with no dialog.
                 If Trim(GetOrderNumber(record)) = "" Then
-                    IsSessionValid()
+                    PlayFailureCue()
                     Dim dialog As New DraggableForm(Resources2.ResourceStrings.GetString(29948), Resources2.ResourceStrings.GetString(3560))
                     dialog.ShowDialog()
                     IsRecordValid = False
                 ElseIf Trim(GetPreviousStoreCode(record)) = "" Then
-                    IsSessionValid()
+                    PlayFailureCue()
                     Dim storeDialog As New DraggableForm(Resources2.ResourceStrings.GetString(51568), Resources2.ResourceStrings.GetString(3560))
                     storeDialog.ShowDialog()
                     IsRecordValid = False
@@ -200,11 +200,11 @@ Namespace App.Records
             ' An empty name means no station was found. The name and code boxes are then left
             ' unchanged.
             If storeName <> "" Then
-                IsUserAuthorized()
+                PlaySuccessCue()
                 Me.ComboBox1.Text = storeName
                 Me.TextBox1.Text = storeCode
             Else
-                IsSessionValid()
+                PlayFailureCue()
                 Dim dialog As New DraggableForm(Resources2.ResourceStrings.GetString(29898), Resources2.ResourceStrings.GetString(3560))
                 dialog.ShowDialog()
             End If
