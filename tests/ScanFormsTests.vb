@@ -5,7 +5,7 @@ Public Class ScanFormsTests
             For Each c As Control In New Control() {App.ConfigForm.GetComboBox1(form), App.ConfigForm.GetTextBox1(form), form.ComboBox2, form.TextBox4, form.TextBox2, form.TextBox3, form.CheckBox2, form.CheckBox3, form.CheckBox4, form.CheckBox5, form.Label2, form.DataGridView1}
                 Assert.Same(form, c.FindForm())
             Next
-            App.ConfigForm.ApplyPendingChanges(form)
+            App.ConfigForm.ResetGridColumns(form)
             Assert.Equal(16, form.DataGridView1.Columns.Count)
         End Using
     End Sub

@@ -100,11 +100,11 @@ Partial Friend Class ConfigForm
         Return form.CheckBox5
     End Function
 
-    Friend Shared Function GetBindingHolder(ByVal form As ConfigForm) As BackgroundWorker
+    Friend Shared Function GetBackgroundLoader(ByVal form As ConfigForm) As BackgroundWorker
         Return form._backgroundLoader
     End Function
 
-    Friend Shared Function GetLayoutCache(ByVal form As ConfigForm) As BackgroundWorker
+    Friend Shared Function GetRefreshWorker(ByVal form As ConfigForm) As BackgroundWorker
         Return form._refreshWorker
     End Function
 
@@ -124,7 +124,7 @@ Partial Friend Class ConfigForm
         worker.RunWorkerAsync()
     End Sub
 
-    Friend Shared Sub ApplyPendingChanges(ByVal form As ConfigForm)
+    Friend Shared Sub ResetGridColumns(ByVal form As ConfigForm)
         form.ConfigureLayout()
     End Sub
 
@@ -300,11 +300,11 @@ Partial Friend Class ConfigForm
         record.DaiShouJinE = value
     End Sub
 
-    Friend Shared Function GetRefundAmount(ByVal record As DeliveryRecord) As Decimal
+    Friend Shared Function GetFreightCollectAmount(ByVal record As DeliveryRecord) As Decimal
         Return record.FreightCollectAmount
     End Function
 
-    Friend Shared Sub SetRefundAmount(ByVal record As DeliveryRecord, ByVal value As Decimal)
+    Friend Shared Sub SetFreightCollectAmount(ByVal record As DeliveryRecord, ByVal value As Decimal)
         record.FreightCollectAmount = value
     End Sub
 
@@ -380,7 +380,7 @@ Partial Friend Class ConfigForm
         Return waybill.DaiShouJinE
     End Function
 
-    Friend Shared Function GetRefundAmountOfMf(ByVal waybill As WaybillRecord) As Decimal
+    Friend Shared Function GetCashOnArrivalAmountOfMf(ByVal waybill As WaybillRecord) As Decimal
         Return waybill.CashOnArrivalAmount
     End Function
 
@@ -420,7 +420,7 @@ Partial Friend Class ConfigForm
         Return Global.DeliveryData.DataAccess7.ExecuteCheck(orderNo, connection)
     End Function
 
-    Friend Shared Function RunPczCheck(ByVal orderNo As String, ByVal storeCode As String, ByVal connection As Object) As DeliveryRecord
+    Friend Shared Function LoadDeliveryRecord(ByVal orderNo As String, ByVal storeCode As String, ByVal connection As Object) As DeliveryRecord
         Return ShipmentDataAccess.MapRecord(orderNo, storeCode, connection)
     End Function
 
@@ -432,15 +432,15 @@ Partial Friend Class ConfigForm
         Return ShipmentDataAccess.ExistsWithParameters(orderNo, storeCode, connection)
     End Function
 
-    Friend Shared Function RunPdbCheck(ByVal record As DeliveryRecord, ByVal orderNo As String, ByVal storeCode As String, ByVal connection As Object) As Boolean
+    Friend Shared Function UpdateDeliveryRecord(ByVal record As DeliveryRecord, ByVal orderNo As String, ByVal storeCode As String, ByVal connection As Object) As Boolean
         Return ShipmentDataAccess.PrepareCommand(record, orderNo, storeCode, connection)
     End Function
 
-    Friend Shared Function CompareValues(ByVal record As DeliveryRecord, ByVal connection As Object) As Boolean
+    Friend Shared Function InsertDeliveryRecord(ByVal record As DeliveryRecord, ByVal connection As Object) As Boolean
         Return ShipmentDataAccess.BuildParameters(record, connection)
     End Function
 
-    Friend Shared Function RunQdhCheck(ByVal scan As ParcelScanRecord, ByVal connection As Object) As Boolean
+    Friend Shared Function InsertScanRecord(ByVal scan As ParcelScanRecord, ByVal connection As Object) As Boolean
         Return OrderDataAccess.BindSearchParameters(scan, connection)
     End Function
 
@@ -478,7 +478,7 @@ Partial Friend Class ConfigForm
         End If
     End Sub
 
-    Friend Shared Function LoadRecordByRow(ByVal form As ConfigForm, ByVal record As DeliveryRecord) As ParcelScanRecord
+    Friend Shared Function BuildScanRecord(ByVal form As ConfigForm, ByVal record As DeliveryRecord) As ParcelScanRecord
         Dim scan As New ParcelScanRecord()
         scan.OrderNo = record.WaybillNumber
         scan.OperationDate = record.PaiJianRiQi

@@ -30,19 +30,19 @@ Partial Friend Class ConfigForm
     End Sub
 
     Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
-        SetWorkerReportsProgress(GetBindingHolder(Me), True)
-        SetWorkerSupportsCancellation(GetBindingHolder(Me), True)
+        SetWorkerReportsProgress(GetBackgroundLoader(Me), True)
+        SetWorkerSupportsCancellation(GetBackgroundLoader(Me), True)
         ' Each worker is started only when idle, so reopening or repeated clicks never overlap a
         ' run already in progress.
-        If Not IsWorkerBusy(GetBindingHolder(Me)) Then
-            StartWorker(GetBindingHolder(Me))
+        If Not IsWorkerBusy(GetBackgroundLoader(Me)) Then
+            StartWorker(GetBackgroundLoader(Me))
         End If
-        SetWorkerReportsProgress(GetLayoutCache(Me), True)
-        SetWorkerSupportsCancellation(GetLayoutCache(Me), True)
-        If Not IsWorkerBusy(GetLayoutCache(Me)) Then
-            StartWorker(GetLayoutCache(Me))
+        SetWorkerReportsProgress(GetRefreshWorker(Me), True)
+        SetWorkerSupportsCancellation(GetRefreshWorker(Me), True)
+        If Not IsWorkerBusy(GetRefreshWorker(Me)) Then
+            StartWorker(GetRefreshWorker(Me))
         End If
-        ApplyPendingChanges(Me)
+        ResetGridColumns(Me)
         FocusControl(GetTextBox3(Me))
     End Sub
 
@@ -80,18 +80,18 @@ Partial Friend Class ConfigForm
     End Sub
 
     Private Sub OnSearchRequested(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        SetWorkerReportsProgress(GetBindingHolder(Me), True)
-        SetWorkerSupportsCancellation(GetBindingHolder(Me), True)
-        If Not IsWorkerBusy(GetBindingHolder(Me)) Then
-            StartWorker(GetBindingHolder(Me))
+        SetWorkerReportsProgress(GetBackgroundLoader(Me), True)
+        SetWorkerSupportsCancellation(GetBackgroundLoader(Me), True)
+        If Not IsWorkerBusy(GetBackgroundLoader(Me)) Then
+            StartWorker(GetBackgroundLoader(Me))
         End If
     End Sub
 
     Private Sub OnSaveClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        SetWorkerReportsProgress(GetLayoutCache(Me), True)
-        SetWorkerSupportsCancellation(GetLayoutCache(Me), True)
-        If Not IsWorkerBusy(GetLayoutCache(Me)) Then
-            StartWorker(GetLayoutCache(Me))
+        SetWorkerReportsProgress(GetRefreshWorker(Me), True)
+        SetWorkerSupportsCancellation(GetRefreshWorker(Me), True)
+        If Not IsWorkerBusy(GetRefreshWorker(Me)) Then
+            StartWorker(GetRefreshWorker(Me))
         End If
     End Sub
 
@@ -130,7 +130,7 @@ Partial Friend Class ConfigForm
         Try
         Dim record As New DeliveryRecord
         Dim existing As New DeliveryRecord
-        existing = CType(RunPczCheck(orderNo, GetStoreCode(LocalStorage.Options), ConnectionOf(conn)), DeliveryRecord)
+        existing = CType(LoadDeliveryRecord(orderNo, GetStoreCode(LocalStorage.Options), ConnectionOf(conn)), DeliveryRecord)
         ' An empty order number on the earlier scan means there is none, so the record starts
         ' blank and takes its weight from the weight box.
         If CompareStringValues(GetOrderNumber(existing), "", False) = 0 Then
@@ -165,8 +165,8 @@ Partial Friend Class ConfigForm
             If CompareDecimals(GetCollectionAmount(record), Decimal.Zero) = 0 And CompareDecimals(GetCollectionAmountOfMf(waybill), Decimal.Zero) <> 0 Then
                 SetCollectionAmount(record, GetCollectionAmountOfMf(waybill))
             End If
-            If CompareDecimals(GetRefundAmount(record), Decimal.Zero) = 0 And CompareDecimals(GetRefundAmountOfMf(waybill), Decimal.Zero) <> 0 Then
-                SetRefundAmount(record, GetRefundAmountOfMf(waybill))
+            If CompareDecimals(GetFreightCollectAmount(record), Decimal.Zero) = 0 And CompareDecimals(GetCashOnArrivalAmountOfMf(waybill), Decimal.Zero) <> 0 Then
+                SetFreightCollectAmount(record, GetCashOnArrivalAmountOfMf(waybill))
             End If
             ' CheckBox2 takes the waybill weight and writes it back to the weight box, so the form
             ' shows the weight actually used.

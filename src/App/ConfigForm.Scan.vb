@@ -255,13 +255,13 @@ Partial Friend Class ConfigForm
 
         If isValid Then
             scan = New ParcelScanRecord()
-            scan = CType(LoadRecordByRow(Me, record), ParcelScanRecord)
+            scan = CType(BuildScanRecord(Me, record), ParcelScanRecord)
 
             isValid = RunPcyCheck(code, GetStoreCode(LocalStorage.Options), connection)
             If isValid Then
                 proceed = LocalStorage.IsRegistered
                 ' When registered, OK on this confirmation ends the sync without saving. Any other
-                ' result falls through to the RunPdbCheck gate.
+                ' result falls through to the UpdateDeliveryRecord gate.
                 If proceed Then
                     PlayFailureCue()
                     confirm = New ConfirmationDialog(ResourceStrings.GetString(51934) & code & ResourceStrings.GetString(51944), ResourceStrings.GetString(11628))
@@ -271,12 +271,12 @@ Partial Friend Class ConfigForm
                     End If
                 End If
 
-                proceed = RunPdbCheck(record, GetOrderNumber(record), GetStoreCode(LocalStorage.Options), connection)
-                ' The save steps run in this order: RunQdhCheck, PlaySuccessCue, ApplyQwv,
+                proceed = UpdateDeliveryRecord(record, GetOrderNumber(record), GetStoreCode(LocalStorage.Options), connection)
+                ' The save steps run in this order: InsertScanRecord, PlaySuccessCue, ApplyQwv,
                 ' ProcessOrderWithConnection. The else branch repeats them, so change both
                 ' together.
                 If proceed Then
-                    isValid = RunQdhCheck(scan, connection)
+                    isValid = InsertScanRecord(scan, connection)
                     PlaySuccessCue()
                     ApplyQwv(Me, record)
                     ProcessOrderWithConnection(Me, record, connection)
@@ -286,11 +286,11 @@ Partial Friend Class ConfigForm
                     failDialog.ShowDialog()
                 End If
             Else
-                ' When RunPcyCheck is false, CompareValues gates the same save sequence as the
+                ' When RunPcyCheck is false, InsertDeliveryRecord gates the same save sequence as the
                 ' branch above, and failure shows the same message.
-                proceed = CompareValues(record, connection)
+                proceed = InsertDeliveryRecord(record, connection)
                 If proceed Then
-                    isValid = RunQdhCheck(scan, connection)
+                    isValid = InsertScanRecord(scan, connection)
                     PlaySuccessCue()
                     ApplyQwv(Me, record)
                     ProcessOrderWithConnection(Me, record, connection)

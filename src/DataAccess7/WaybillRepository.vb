@@ -512,7 +512,7 @@ Friend Class WaybillRepository
         Return saq
     End Function
 
-    Public Shared Function BuildUpdateParameters(ByVal slip As Object, ByVal conn As Object) As Boolean
+    Public Shared Function InsertSlip(ByVal slip As Object, ByVal conn As Object) As Boolean
         Dim mySql As String
         Dim columns As String
         Dim values As String
@@ -581,7 +581,7 @@ Friend Class WaybillRepository
         Return False
     End Function
 
-    Public Shared Function BuildInsertParameters(ByVal slip As Object, ByVal keyValue As Object, ByVal conn As Object) As Boolean
+    Public Shared Function UpdateSlip(ByVal slip As Object, ByVal keyValue As Object, ByVal conn As Object) As Boolean
         Dim mySql As String
         Dim setArgs As String
         Dim i As Integer

@@ -124,15 +124,15 @@ Partial Friend Class DataGridHostControl
         Return control.CancelButton
     End Function
 
-    Friend Shared Function GetCompanionObject(ByVal control As DataGridHostControl) As Timer
+    Friend Shared Function GetStatusTimer(ByVal control As DataGridHostControl) As Timer
         Return control.StatusTimer
     End Function
 
-    Friend Shared Function GetInternalState(ByVal control As DataGridHostControl) As System.ComponentModel.BackgroundWorker
+    Friend Shared Function GetMainWorker(ByVal control As DataGridHostControl) As System.ComponentModel.BackgroundWorker
         Return control.MainWorker
     End Function
 
-    Friend Shared Function GetDesignerState(ByVal control As DataGridHostControl) As System.ComponentModel.BackgroundWorker
+    Friend Shared Function GetDataWorker(ByVal control As DataGridHostControl) As System.ComponentModel.BackgroundWorker
         Return control.DataWorker
     End Function
 

@@ -151,7 +151,7 @@ Partial Friend Class DataGridHostControl
             InvokeCallback(callback)
         End If
 
-        SetTimerEnabled(GetCompanionObject(Me), True)
+        SetTimerEnabled(GetStatusTimer(Me), True)
         Try
             CloseMySqlConnection(_connection)
         Catch ex As Exception

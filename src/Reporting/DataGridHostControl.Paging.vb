@@ -56,28 +56,28 @@ Namespace Reporting
             ' The stored flag picks which worker runs. Only this branch resets the page counters;
             ' the other branch keeps the current page.
             If notBusy Then
-                SetWorkerReportsProgress(GetInternalState(Me), True)
-                SetWorkerSupportsCancellation(GetInternalState(Me), True)
+                SetWorkerReportsProgress(GetMainWorker(Me), True)
+                SetWorkerSupportsCancellation(GetMainWorker(Me), True)
                 ' If the worker is already busy, the call does nothing and no reload is queued.
-                notBusy = Not IsWorkerBusy(GetInternalState(Me))
+                notBusy = Not IsWorkerBusy(GetMainWorker(Me))
                 If notBusy Then
-                    SetTimerEnabled(GetCompanionObject(Me), False)
+                    SetTimerEnabled(GetStatusTimer(Me), False)
                     StartProgressIndicator(GetLoadingIndicator(Me))
                     SetVisible(GetProgressPanel(Me), True)
                     _currentPage = 0
                     _currentPage2 = 1
                     _processedCount = 0
-                    StartWorkerAsync(GetInternalState(Me))
+                    StartWorkerAsync(GetMainWorker(Me))
                 End If
             Else
-                SetWorkerReportsProgress(GetDesignerState(Me), True)
-                SetWorkerSupportsCancellation(GetDesignerState(Me), True)
-                notBusy = Not IsWorkerBusy(GetDesignerState(Me))
+                SetWorkerReportsProgress(GetDataWorker(Me), True)
+                SetWorkerSupportsCancellation(GetDataWorker(Me), True)
+                notBusy = Not IsWorkerBusy(GetDataWorker(Me))
                 If notBusy Then
-                    SetTimerEnabled(GetCompanionObject(Me), False)
+                    SetTimerEnabled(GetStatusTimer(Me), False)
                     StartProgressIndicator(GetLoadingIndicator(Me))
                     SetVisible(GetProgressPanel(Me), True)
-                    StartWorkerAsync(GetDesignerState(Me))
+                    StartWorkerAsync(GetDataWorker(Me))
                 End If
             End If
         End Sub
@@ -91,27 +91,27 @@ Namespace Reporting
             End Try
             notBusy = GetStoredFlag(Me)
             If notBusy Then
-                SetWorkerReportsProgress(GetInternalState(Me), True)
-                SetWorkerSupportsCancellation(GetInternalState(Me), True)
-                notBusy = Not IsWorkerBusy(GetInternalState(Me))
+                SetWorkerReportsProgress(GetMainWorker(Me), True)
+                SetWorkerSupportsCancellation(GetMainWorker(Me), True)
+                notBusy = Not IsWorkerBusy(GetMainWorker(Me))
                 If notBusy Then
-                    SetTimerEnabled(GetCompanionObject(Me), False)
+                    SetTimerEnabled(GetStatusTimer(Me), False)
                     StartProgressIndicator(GetLoadingIndicator(Me))
                     SetVisible(GetProgressPanel(Me), True)
                     _currentPage = 0
                     _currentPage2 = 1
                     _processedCount = 0
-                    StartWorkerAsync(GetInternalState(Me))
+                    StartWorkerAsync(GetMainWorker(Me))
                 End If
             Else
-                SetWorkerReportsProgress(GetDesignerState(Me), True)
-                SetWorkerSupportsCancellation(GetDesignerState(Me), True)
-                notBusy = Not IsWorkerBusy(GetDesignerState(Me))
+                SetWorkerReportsProgress(GetDataWorker(Me), True)
+                SetWorkerSupportsCancellation(GetDataWorker(Me), True)
+                notBusy = Not IsWorkerBusy(GetDataWorker(Me))
                 If notBusy Then
-                    SetTimerEnabled(GetCompanionObject(Me), False)
+                    SetTimerEnabled(GetStatusTimer(Me), False)
                     StartProgressIndicator(GetLoadingIndicator(Me))
                     SetVisible(GetProgressPanel(Me), True)
-                    StartWorkerAsync(GetDesignerState(Me))
+                    StartWorkerAsync(GetDataWorker(Me))
                 End If
             End If
         End Sub
@@ -126,7 +126,7 @@ Namespace Reporting
         End Sub
 
         Public Sub RefreshView()
-            SetTimerEnabled(GetCompanionObject(Me), True)
+            SetTimerEnabled(GetStatusTimer(Me), True)
         End Sub
 
         Private Sub OnLayoutChanged(ByVal sender As Object, ByVal e As EventArgs) Handles LoadButton.Click
@@ -134,14 +134,14 @@ Namespace Reporting
             ' Next page. There is no upper bound here, and the counter moves even when the worker
             ' is busy and no reload starts.
             _currentPage2 = _currentPage2 + 1
-            SetWorkerReportsProgress(GetInternalState(Me), True)
-            SetWorkerSupportsCancellation(GetInternalState(Me), True)
-            notBusy = Not IsWorkerBusy(GetInternalState(Me))
+            SetWorkerReportsProgress(GetMainWorker(Me), True)
+            SetWorkerSupportsCancellation(GetMainWorker(Me), True)
+            notBusy = Not IsWorkerBusy(GetMainWorker(Me))
             If notBusy Then
-                SetTimerEnabled(GetCompanionObject(Me), False)
+                SetTimerEnabled(GetStatusTimer(Me), False)
                 StartProgressIndicator(GetLoadingIndicator(Me))
                 SetVisible(GetProgressPanel(Me), True)
-                StartWorkerAsync(GetInternalState(Me))
+                StartWorkerAsync(GetMainWorker(Me))
             End If
         End Sub
 
@@ -149,28 +149,28 @@ Namespace Reporting
             Dim notBusy As Boolean
             ' Previous page. There is no lower bound here, unlike the jump-back handler.
             _currentPage2 = _currentPage2 - 1
-            SetWorkerReportsProgress(GetInternalState(Me), True)
-            SetWorkerSupportsCancellation(GetInternalState(Me), True)
-            notBusy = Not IsWorkerBusy(GetInternalState(Me))
+            SetWorkerReportsProgress(GetMainWorker(Me), True)
+            SetWorkerSupportsCancellation(GetMainWorker(Me), True)
+            notBusy = Not IsWorkerBusy(GetMainWorker(Me))
             If notBusy Then
-                SetTimerEnabled(GetCompanionObject(Me), False)
+                SetTimerEnabled(GetStatusTimer(Me), False)
                 StartProgressIndicator(GetLoadingIndicator(Me))
                 SetVisible(GetProgressPanel(Me), True)
-                StartWorkerAsync(GetInternalState(Me))
+                StartWorkerAsync(GetMainWorker(Me))
             End If
         End Sub
 
         Private Sub OnDataBound(ByVal sender As Object, ByVal e As EventArgs) Handles RefreshButton.Click
             Dim notBusy As Boolean
             _currentPage2 = 1
-            SetWorkerReportsProgress(GetInternalState(Me), True)
-            SetWorkerSupportsCancellation(GetInternalState(Me), True)
-            notBusy = Not IsWorkerBusy(GetInternalState(Me))
+            SetWorkerReportsProgress(GetMainWorker(Me), True)
+            SetWorkerSupportsCancellation(GetMainWorker(Me), True)
+            notBusy = Not IsWorkerBusy(GetMainWorker(Me))
             If notBusy Then
-                SetTimerEnabled(GetCompanionObject(Me), False)
+                SetTimerEnabled(GetStatusTimer(Me), False)
                 StartProgressIndicator(GetLoadingIndicator(Me))
                 SetVisible(GetProgressPanel(Me), True)
-                StartWorkerAsync(GetInternalState(Me))
+                StartWorkerAsync(GetMainWorker(Me))
             End If
         End Sub
 
@@ -179,14 +179,14 @@ Namespace Reporting
             ' Last page. _processedCount is used as the final page number here and as the upper
             ' bound when jumping forward.
             _currentPage2 = _processedCount
-            SetWorkerReportsProgress(GetInternalState(Me), True)
-            SetWorkerSupportsCancellation(GetInternalState(Me), True)
-            notBusy = Not IsWorkerBusy(GetInternalState(Me))
+            SetWorkerReportsProgress(GetMainWorker(Me), True)
+            SetWorkerSupportsCancellation(GetMainWorker(Me), True)
+            notBusy = Not IsWorkerBusy(GetMainWorker(Me))
             If notBusy Then
-                SetTimerEnabled(GetCompanionObject(Me), False)
+                SetTimerEnabled(GetStatusTimer(Me), False)
                 StartProgressIndicator(GetLoadingIndicator(Me))
                 SetVisible(GetProgressPanel(Me), True)
-                StartWorkerAsync(GetInternalState(Me))
+                StartWorkerAsync(GetMainWorker(Me))
             End If
         End Sub
 
@@ -194,14 +194,14 @@ Namespace Reporting
             Dim notBusy As Boolean
             ' Jump back three, never below 1: page 7 goes to 4, and page 2 goes to 1.
             _currentPage2 = CInt(IIf(_currentPage2 - 3 >= 1, _currentPage2 - 3, 1))
-            SetWorkerReportsProgress(GetInternalState(Me), True)
-            SetWorkerSupportsCancellation(GetInternalState(Me), True)
-            notBusy = Not IsWorkerBusy(GetInternalState(Me))
+            SetWorkerReportsProgress(GetMainWorker(Me), True)
+            SetWorkerSupportsCancellation(GetMainWorker(Me), True)
+            notBusy = Not IsWorkerBusy(GetMainWorker(Me))
             If notBusy Then
-                SetTimerEnabled(GetCompanionObject(Me), False)
+                SetTimerEnabled(GetStatusTimer(Me), False)
                 StartProgressIndicator(GetLoadingIndicator(Me))
                 SetVisible(GetProgressPanel(Me), True)
-                StartWorkerAsync(GetInternalState(Me))
+                StartWorkerAsync(GetMainWorker(Me))
             End If
         End Sub
 
@@ -210,21 +210,21 @@ Namespace Reporting
             ' Jump forward three, capped at _processedCount: page 8 of 10 goes to 10. Right after
             ' a reset _processedCount is 0, so this sets the page to 0.
             _currentPage2 = CInt(IIf(_currentPage2 + 3 > _processedCount, _processedCount, _currentPage2 + 3))
-            SetWorkerReportsProgress(GetInternalState(Me), True)
-            SetWorkerSupportsCancellation(GetInternalState(Me), True)
-            notBusy = Not IsWorkerBusy(GetInternalState(Me))
+            SetWorkerReportsProgress(GetMainWorker(Me), True)
+            SetWorkerSupportsCancellation(GetMainWorker(Me), True)
+            notBusy = Not IsWorkerBusy(GetMainWorker(Me))
             If notBusy Then
-                SetTimerEnabled(GetCompanionObject(Me), False)
+                SetTimerEnabled(GetStatusTimer(Me), False)
                 StartProgressIndicator(GetLoadingIndicator(Me))
                 SetVisible(GetProgressPanel(Me), True)
-                StartWorkerAsync(GetInternalState(Me))
+                StartWorkerAsync(GetMainWorker(Me))
             End If
         End Sub
 
         Private Sub OnToolbarClick(ByVal sender As Object, ByVal e As EventArgs) Handles StatusTimer.Tick
             ' Hides the progress display and disables the timer, but does not cancel a running
             ' worker.
-            SetTimerEnabled(GetCompanionObject(Me), False)
+            SetTimerEnabled(GetStatusTimer(Me), False)
             StopProgressIndicator(GetLoadingIndicator(Me))
             SetVisible(GetProgressPanel(Me), False)
         End Sub

@@ -442,7 +442,7 @@ Partial Friend Class MainForm
         form._timer2 = value
     End Sub
 
-    Friend Shared Function GetFormValue(ByVal form As MainForm) As System.ComponentModel.BackgroundWorker
+    Friend Shared Function GetBackgroundWorker2(ByVal form As MainForm) As System.ComponentModel.BackgroundWorker
         Return form._backgroundWorker2
     End Function
 
@@ -811,7 +811,7 @@ Partial Friend Class MainForm
         DirectCast(tab, i.BsTabControl).TextAntialias = antialias
     End Sub
 
-    Friend Shared Sub SetChartEnableLegend(ByVal tab As Object, ByVal multiline As Boolean)
+    Friend Shared Sub SetTabMultiline(ByVal tab As Object, ByVal multiline As Boolean)
         DirectCast(tab, TabControl).Multiline = multiline
     End Sub
 
@@ -819,7 +819,7 @@ Partial Friend Class MainForm
         DirectCast(tab, TabControl).ShowToolTips = showToolTips
     End Sub
 
-    Friend Shared Sub SetChartRenderer(ByVal tab As Object, ByVal imageList As ImageList)
+    Friend Shared Sub SetTabImageList(ByVal tab As Object, ByVal imageList As ImageList)
         DirectCast(tab, TabControl).ImageList = imageList
     End Sub
 
@@ -843,7 +843,7 @@ Partial Friend Class MainForm
         DirectCast(tab, i.BsTabControl).HotTabColor = color
     End Sub
 
-    Friend Shared Sub SetChartEnableZoom(ByVal tab As Object, ByVal hotTrack As Boolean)
+    Friend Shared Sub SetTabHotTrack(ByVal tab As Object, ByVal hotTrack As Boolean)
         DirectCast(tab, TabControl).HotTrack = hotTrack
     End Sub
 
@@ -851,27 +851,27 @@ Partial Friend Class MainForm
         DirectCast(tab, Control).BackgroundImage = image
     End Sub
 
-    Friend Shared Sub SetChartWatermark(ByVal tab As Object, ByVal image As Image)
+    Friend Shared Sub SetTabCloseButtonImage(ByVal tab As Object, ByVal image As Image)
         DirectCast(tab, i.BsTabControl).CloseButtonImage = image
     End Sub
 
-    Friend Shared Sub SetChartLogo(ByVal tab As Object, ByVal menu As ContextMenuStrip)
+    Friend Shared Sub SetTabContextMenu(ByVal tab As Object, ByVal menu As ContextMenuStrip)
         DirectCast(tab, Control).ContextMenuStrip = menu
     End Sub
 
-    Friend Shared Sub SetChartSize(ByVal tab As Object, ByVal size As Size)
+    Friend Shared Sub SetTabCloseButtonSize(ByVal tab As Object, ByVal size As Size)
         DirectCast(tab, i.BsTabControl).CloseButtonSize = size
     End Sub
 
-    Friend Shared Sub SetChartEnablePan(ByVal tab As Object, ByVal rightToLeftLayout As Boolean)
+    Friend Shared Sub SetTabRightToLeftLayout(ByVal tab As Object, ByVal rightToLeftLayout As Boolean)
         DirectCast(tab, TabControl).RightToLeftLayout = rightToLeftLayout
     End Sub
 
-    Friend Shared Sub SetChartEnableAnimation(ByVal tab As Object, ByVal showCloseButton As Boolean)
+    Friend Shared Sub SetTabShowCloseButton(ByVal tab As Object, ByVal showCloseButton As Boolean)
         DirectCast(tab, i.BsTabControl).ShowCloseButton = showCloseButton
     End Sub
 
-    Friend Shared Sub SetChartLineWidth(ByVal tab As Object, ByVal height As Integer)
+    Friend Shared Sub SetTabHeight(ByVal tab As Object, ByVal height As Integer)
         DirectCast(tab, i.BsTabControl).TabHeight = height
     End Sub
 
@@ -879,15 +879,15 @@ Partial Friend Class MainForm
         DirectCast(tab, Control).MinimumSize = size
     End Sub
 
-    Friend Shared Sub SetChartPointSize(ByVal tab As Object, ByVal width As Integer)
+    Friend Shared Sub SetTabBorderWidth(ByVal tab As Object, ByVal width As Integer)
         DirectCast(tab, i.BsTabControl).BorderWidth = width
     End Sub
 
-    Friend Shared Sub SetChartMaxValue(ByVal tab As Object, ByVal alpha As Integer)
+    Friend Shared Sub SetTabCloseButtonAlpha(ByVal tab As Object, ByVal alpha As Integer)
         DirectCast(tab, i.BsTabControl).CloseButtonAlpha = alpha
     End Sub
 
-    Friend Shared Sub SetChartMinValue(ByVal tab As Object, ByVal offset As Integer)
+    Friend Shared Sub SetTabCloseButtonOffset(ByVal tab As Object, ByVal offset As Integer)
         DirectCast(tab, i.BsTabControl).CloseButtonOffset = offset
     End Sub
 
@@ -899,19 +899,19 @@ Partial Friend Class MainForm
         DirectCast(tab, i.BsTabControl).TabSpacing = spacing
     End Sub
 
-    Friend Shared Sub SetChartEnableSnap(ByVal tab As Object, ByVal allowDrop As Boolean)
+    Friend Shared Sub SetTabAllowDrop(ByVal tab As Object, ByVal allowDrop As Boolean)
         DirectCast(tab, Control).AllowDrop = allowDrop
     End Sub
 
-    Friend Shared Function GetChartDataSource(ByVal tab As Object) As TabControl.TabPageCollection
+    Friend Shared Function GetTabPages(ByVal tab As Object) As TabControl.TabPageCollection
         Return DirectCast(tab, TabControl).TabPages
     End Function
 
-    Friend Shared Function CreateChartHost(ByVal pages As Object, ByVal form As Object) As k.BindingTarget
+    Friend Shared Function HostFormInTab(ByVal pages As Object, ByVal form As Object) As k.BindingTarget
         Return k.BindingTarget.Host(DirectCast(pages, TabControl.TabPageCollection), DirectCast(form, Form))
     End Function
 
-    Friend Shared Sub BindChartHostRecords(ByVal pages As Object, ByVal page As k.BindingTarget)
+    Friend Shared Sub ActivateHostedTab(ByVal pages As Object, ByVal page As k.BindingTarget)
         page.Activate(DirectCast(pages, TabControl.TabPageCollection))
     End Sub
 
@@ -983,23 +983,23 @@ Partial Friend Class MainForm
         DirectCast(control, Control).Invoke(method)
     End Sub
 
-    Friend Shared Sub InvokeLoadData(ByVal form As MainForm)
+    Friend Shared Sub ApplyMenuPermissions(ByVal form As MainForm)
         form.RefreshAllCounts()
     End Sub
 
-    Friend Shared Sub InvokeRefreshData(ByVal form As MainForm)
+    Friend Shared Sub LoadPortSettings(ByVal form As MainForm)
         form.ReadSettings()
     End Sub
 
-    Friend Shared Sub InvokeSaveData(ByVal form As MainForm)
+    Friend Shared Sub ApplySerialPortSettings(ByVal form As MainForm)
         form.ApplyPortSettings()
     End Sub
 
-    Friend Shared Sub InvokeCloseView(ByVal form As MainForm)
-        form.OpenPort()
+    Friend Shared Sub CloseScalePort(ByVal form As MainForm)
+        form.CloseScale()
     End Sub
 
-    Friend Shared Sub InvokeResetView(ByVal form As MainForm)
+    Friend Shared Sub ReopenScalePort(ByVal form As MainForm)
         form.StartListening()
     End Sub
 
@@ -1096,23 +1096,23 @@ Partial Friend Class MainForm
         Return App.Ini.IniFile.fcq(path, section, key, defaultValue)
     End Function
 
-    Friend Shared Sub PresentTaskItem(ByVal link As Object, ByVal settings As Object)
+    Friend Shared Sub ApplyLinkSettings(ByVal link As Object, ByVal settings As Object)
         DirectCast(link, App.Data.MySql.MySqlDatabase).ApplySettings(DirectCast(settings, Config.ResourceLoader))
     End Sub
 
-    Friend Shared Function LoadRepositoryNames(ByVal connection As Object) As Boolean
+    Friend Shared Function TryOpenConnector(ByVal connection As Object) As Boolean
         Return DirectCast(connection, App.Sales.Connections.DatabaseConnector).TryOpen()
     End Function
 
-    Friend Shared Function LoadRepositoryRecords(ByVal connection As Object) As Object
+    Friend Shared Function ConnectionOf(ByVal connection As Object) As Object
         Return DirectCast(connection, App.Sales.Connections.DatabaseConnector).GetMySqlConnection()
     End Function
 
-    Friend Shared Sub ValidateSessionDate(ByVal employeeNumber As Object, ByVal time As DateTime, ByVal connection As Object)
+    Friend Shared Sub UpdateStaffTimestamp(ByVal employeeNumber As Object, ByVal time As DateTime, ByVal connection As Object)
         StaffManagement.StaffDataAccess.UpdateWithTimestamp(employeeNumber, time, connection)
     End Sub
 
-    Friend Shared Function ForwardToSettingsHelper(ByVal employeeNumber As Object, ByVal connection As Object) As Object
+    Friend Shared Function LoadStaffAccount(ByVal employeeNumber As Object, ByVal connection As Object) As Object
         Return StaffManagement.StaffDataAccess.LoadStaffRecord(employeeNumber, connection)
     End Function
 

@@ -9,24 +9,24 @@ Partial Friend Class MainForm
     Private Sub HandleFirstStep(sender As Object, e As EventArgs) Handles _imageButton2.Activated
         If Not FirstDone Then
             FirstService = New App.ConfigForm
-            FirstServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), FirstService)
-            ' The flag is set only after CreateChartHost returns. If that call throws, the flag
+            FirstServiceBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), FirstService)
+            ' The flag is set only after HostFormInTab returns. If that call throws, the flag
             ' stays False and the next click builds a fresh form.
             FirstDone = True
         Else
-            ' The stored binding must be the value CreateChartHost returned. CType raises
+            ' The stored binding must be the value HostFormInTab returned. CType raises
             ' InvalidCastException if it is not a k.BindingTarget.
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(FirstServiceBinding, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(FirstServiceBinding, k.BindingTarget))
         End If
     End Sub
 
     Private Sub HandleSecondStep(sender As Object, e As EventArgs) Handles _imageButton3.Activated
         If Not SecondDone Then
             SecondService = New Delivery.Forms.DeliveryReceiptForm
-            SecondServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), SecondService)
+            SecondServiceBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), SecondService)
             SecondDone = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(SecondServiceBinding, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(SecondServiceBinding, k.BindingTarget))
         End If
     End Sub
 
@@ -34,10 +34,10 @@ Partial Friend Class MainForm
         If Not ChartBound Then
             ' App.Designer.MainForm is a different type from this class despite the shared name.
             ChartSource = New App.Designer.MainForm
-            ChartBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), ChartSource)
+            ChartBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), ChartSource)
             ChartBound = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(ChartBinding, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(ChartBinding, k.BindingTarget))
         End If
     End Sub
 
@@ -53,20 +53,20 @@ Partial Friend Class MainForm
     Private Sub HandleFifthStep(sender As Object, e As EventArgs) Handles _collectOnDeliveryHandoverMenuItem.Click
         If Not FourthDone Then
             FourthService = New App.Submission.OrderSubmissionForm
-            FourthServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), FourthService)
+            FourthServiceBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), FourthService)
             FourthDone = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(FourthServiceBinding, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(FourthServiceBinding, k.BindingTarget))
         End If
     End Sub
 
     Private Sub HandleSixthStep(sender As Object, e As EventArgs) Handles _collectOnDeliveryQueryMenuItem.Click
         If Not FifthDone Then
             FifthService = New App.Orders.OrderForm
-            FifthServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), FifthService)
+            FifthServiceBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), FifthService)
             FifthDone = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(FifthServiceBinding, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(FifthServiceBinding, k.BindingTarget))
         End If
     End Sub
 
@@ -87,10 +87,10 @@ Partial Friend Class MainForm
         If allowed Then
             If Not SixthDone Then
                 SixthService = New SocketSync.SyncForm
-                SixthServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), SixthService)
+                SixthServiceBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), SixthService)
                 SixthDone = True
             Else
-                BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(SixthServiceBinding, k.BindingTarget))
+                ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(SixthServiceBinding, k.BindingTarget))
             End If
         Else
             ' Refusal only shows the notice and leaves SixthDone and the stored form untouched, so
@@ -107,10 +107,10 @@ Partial Friend Class MainForm
     Private Sub HandleNinthStep(sender As Object, e As EventArgs) Handles _innerTerminalMenuItem.Click
         If Not SixthDone Then
             SixthService = New SocketSync.SyncForm
-            SixthServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), SixthService)
+            SixthServiceBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), SixthService)
             SixthDone = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(SixthServiceBinding, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(SixthServiceBinding, k.BindingTarget))
         End If
     End Sub
 
@@ -123,10 +123,10 @@ Partial Friend Class MainForm
         If allowed Then
             If Not SeventhDone Then
                 SeventhService = New Global.Dialogs2.DataListDialog
-                SeventhServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), SeventhService)
+                SeventhServiceBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), SeventhService)
                 SeventhDone = True
             Else
-                BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(SeventhServiceBinding, k.BindingTarget))
+                ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(SeventhServiceBinding, k.BindingTarget))
             End If
         Else
             ' Same notice as the sync module uses. SeventhDone stays unchanged.
@@ -138,10 +138,10 @@ Partial Friend Class MainForm
     Private Sub HandleEleventhStep(sender As Object, e As EventArgs) Handles _getOffRecordMenuItem.Click
         If Not EighthDone Then
             EighthService = New OrderRecords.OrderRecordForm
-            EighthServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), EighthService)
+            EighthServiceBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), EighthService)
             EighthDone = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(EighthServiceBinding, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(EighthServiceBinding, k.BindingTarget))
         End If
     End Sub
 
@@ -153,90 +153,90 @@ Partial Friend Class MainForm
     Private Sub HandleTwelfthStep(sender As Object, e As EventArgs) Handles _deliveryRecordMenuItem.Click
         If Not NinthDone Then
             NinthService = New OrderManagement.OrderListForm
-            NinthServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), NinthService)
+            NinthServiceBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), NinthService)
             NinthDone = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(NinthServiceBinding, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(NinthServiceBinding, k.BindingTarget))
         End If
     End Sub
 
     Private Sub HandleThirteenthStep(sender As Object, e As EventArgs) Handles _signingRecordMenuItem.Click
         If Not Slot15Flag Then
             Slot15Value = New OrderManagement2.OrderListForm
-            Slot15Extra = CreateChartHost(GetChartDataSource(GetTabControl(Me)), Slot15Value)
+            Slot15Extra = HostFormInTab(GetTabPages(GetTabControl(Me)), Slot15Value)
             Slot15Flag = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(Slot15Extra, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(Slot15Extra, k.BindingTarget))
         End If
     End Sub
 
     Private Sub HandleFourteenthStep(sender As Object, e As EventArgs) Handles _unsignedRecordMenuItem.Click
         If Not EleventhDone Then
             EleventhService = New OrderQuery.OrderListForm
-            EleventhServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), EleventhService)
+            EleventhServiceBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), EleventhService)
             EleventhDone = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(EleventhServiceBinding, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(EleventhServiceBinding, k.BindingTarget))
         End If
     End Sub
 
     Private Sub HandleFifteenthStep(sender As Object, e As EventArgs) Handles _pickupRecordMenuItem.Click
         If Not Slot17Flag Then
             Slot17Value = New Database.RecordForm
-            Slot17Extra = CreateChartHost(GetChartDataSource(GetTabControl(Me)), Slot17Value)
+            Slot17Extra = HostFormInTab(GetTabPages(GetTabControl(Me)), Slot17Value)
             Slot17Flag = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(Slot17Extra, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(Slot17Extra, k.BindingTarget))
         End If
     End Sub
 
     Private Sub HandleSixteenthStep(sender As Object, e As EventArgs) Handles _getOffStatisticsMenuItem.Click
         If Not Slot18Flag Then
             Slot18Value = New WaybillQuery.WaybillForm
-            Slot18Extra = CreateChartHost(GetChartDataSource(GetTabControl(Me)), Slot18Value)
+            Slot18Extra = HostFormInTab(GetTabPages(GetTabControl(Me)), Slot18Value)
             Slot18Flag = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(Slot18Extra, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(Slot18Extra, k.BindingTarget))
         End If
     End Sub
 
     Private Sub HandleSeventeenthStep(sender As Object, e As EventArgs) Handles _deliveryStatisticsMenuItem.Click
         If Not FourteenthDone Then
             FourteenthService = New OrderTracking.OrderQueryForm
-            FourteenthServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), FourteenthService)
+            FourteenthServiceBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), FourteenthService)
             FourteenthDone = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(FourteenthServiceBinding, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(FourteenthServiceBinding, k.BindingTarget))
         End If
     End Sub
 
     Private Sub HandleEighteenthStep(sender As Object, e As EventArgs) Handles _signingStatisticsMenuItem.Click
         If Not FifteenthDone Then
             FifteenthService = New ParcelRecords.RecordForm
-            FifteenthServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), FifteenthService)
+            FifteenthServiceBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), FifteenthService)
             FifteenthDone = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(FifteenthServiceBinding, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(FifteenthServiceBinding, k.BindingTarget))
         End If
     End Sub
 
     Private Sub HandleNineteenthStep(sender As Object, e As EventArgs) Handles _pickupStatisticsMenuItem.Click
         If Not SixteenthDone Then
             SixteenthService = New WaybillTracking.WaybillQueryForm
-            SixteenthServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), SixteenthService)
+            SixteenthServiceBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), SixteenthService)
             SixteenthDone = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(SixteenthServiceBinding, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(SixteenthServiceBinding, k.BindingTarget))
         End If
     End Sub
 
     Private Sub HandleTwentiethStep(sender As Object, e As EventArgs) Handles _unsignedStatisticsMenuItem.Click
         If Not SeventeenthDone Then
             SeventeenthService = New Global.Reports.ReportForm
-            SeventeenthServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), SeventeenthService)
+            SeventeenthServiceBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), SeventeenthService)
             SeventeenthDone = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(SeventeenthServiceBinding, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(SeventeenthServiceBinding, k.BindingTarget))
         End If
     End Sub
 End Class

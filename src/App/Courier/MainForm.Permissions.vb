@@ -11,7 +11,7 @@ Partial Class MainForm
         Try
             ' The check is passed the running clock moved back one day. For example, a clock of
             ' 10:00:05 is passed as 10:00:05 on the previous day.
-            ValidateSessionDate(GetEmployeeNumber(LocalStorage.Options), LocalStorage.FirstRunTime.AddDays(-1), LoadRepositoryRecords(Connection))
+            UpdateStaffTimestamp(GetEmployeeNumber(LocalStorage.Options), LocalStorage.FirstRunTime.AddDays(-1), ConnectionOf(Connection))
         Catch ex As Exception
         End Try
         ExitApplication()
@@ -22,10 +22,10 @@ Partial Class MainForm
         ' host from Slot1Extra instead of building a second one.
         If Not Slot1Flag Then
             Slot1Value = New App.Windows.MainForm()
-            Slot1Extra = CreateChartHost(GetChartDataSource(GetTabControl(Me)), Slot1Value)
+            Slot1Extra = HostFormInTab(GetTabPages(GetTabControl(Me)), Slot1Value)
             Slot1Flag = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(Slot1Extra, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(Slot1Extra, k.BindingTarget))
         End If
 
         SetTimerEnabled(GetDesignerItemA(Me), True)
@@ -38,12 +38,12 @@ Partial Class MainForm
         SetToolStripItemText(GetStatusLabel3(Me), ConcatStringArray(New String() {ResourceStrings.GetString(2688), CStr(GetEmployeeName(LocalStorage.Options)), ResourceStrings.GetString(3106), CStr(GetEmployeeNumber(LocalStorage.Options)), ResourceStrings.GetString(3112)}))
         SetToolStripItemText(GetStatusLabel4(Me), ConcatStrings(ResourceStrings.GetString(2746), GetStoreCode(LocalStorage.Options)))
 
-        InvokeLoadData(Me)
+        ApplyMenuPermissions(Me)
         ' Connection is held as Object and cast here. It must already hold a DatabaseConnector, or
         ' this line throws before the worker is started.
-        PresentTaskItem(CType(Connection, App.Sales.Connections.DatabaseConnector).MySqlLink, LocalStorage.Tracker)
+        ApplyLinkSettings(CType(Connection, App.Sales.Connections.DatabaseConnector).MySqlLink, LocalStorage.Tracker)
         ' The shared connection the data classes take (LocalStorage.SecondaryBuffer) is set up and opened with this one.
-        PresentTaskItem(LocalStorage.SecondaryBuffer.MySqlLink, LocalStorage.Tracker)
+        ApplyLinkSettings(LocalStorage.SecondaryBuffer.MySqlLink, LocalStorage.Tracker)
 
         SetTimerEnabled(GetDesignerItemA(Me), True)
 
@@ -57,13 +57,13 @@ Partial Class MainForm
             StartWorkerAsync(GetDesignerItemE(Me))
         End If
 
-        InvokeRefreshData(Me)
+        LoadPortSettings(Me)
 
         ' The scale's serial port is only opened when ConfigPath matches this resource value.
         ' Otherwise IsPortOpen stays as it was and timer C is not touched.
         If CompareStrings(ConfigPath, ResourceStrings.GetString(3118), False) = 0 Then
             Try
-                InvokeSaveData(Me)
+                ApplySerialPortSettings(Me)
                 OpenSerialPort(GetDesignerItemF(Me))
                 IsPortOpen = True
                 SetTimerEnabled(GetDesignerItemC(Me), True)
@@ -310,10 +310,10 @@ Partial Class MainForm
     Private Sub HandleOpenDetail(sender As System.Object, e As System.EventArgs) Handles _electronicScaleMenuItem.Click
         ' The view is closed while the terminal dialog is open. ShowFormDialog returns only when
         ' the dialog closes, and then the view is reset.
-        InvokeCloseView(Me)
+        CloseScalePort(Me)
         Dim terminalForm As New SerialTerminal.TerminalForm()
         ShowFormDialog(terminalForm)
-        InvokeResetView(Me)
+        ReopenScalePort(Me)
     End Sub
 
     ''' <summary>
@@ -357,14 +357,14 @@ Partial Class MainForm
     Private Sub DoBackgroundWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles _backgroundWorker1.DoWork
         Dim ready As Boolean
         Try
-            IsRunning = LoadRepositoryNames(Connection)
-            LoadRepositoryNames(LocalStorage.SecondaryBuffer)
+            IsRunning = TryOpenConnector(Connection)
+            TryOpenConnector(LocalStorage.SecondaryBuffer)
             ready = IsRunning
             If ready Then
                 ' A successful read replaces, on the UI thread, the clock base that
                 ' HandleClockTick keeps advancing. A failed read leaves it unchanged.
                 Dim latest As DateTime
-                If TryReadLatestDate(latest, CType(LoadRepositoryRecords(Connection), MySqlConnection)) Then
+                If TryReadLatestDate(latest, CType(ConnectionOf(Connection), MySqlConnection)) Then
                     Me.Invoke(New System.Windows.Forms.MethodInvoker(Sub() LocalStorage.FirstRunTime = latest))
                 End If
             End If

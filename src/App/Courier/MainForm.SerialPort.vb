@@ -24,10 +24,10 @@ Partial Friend Class MainForm
 
     Private Sub OpenPortSafely(ByVal sender As Object, ByVal e As System.EventArgs) Handles _timer2.Tick
         Try
-            SetWorkerReportsProgress(GetFormValue(Me), True)
-            SetWorkerSupportsCancellation(GetFormValue(Me), True)
-            If Not IsWorkerBusy(GetFormValue(Me)) Then
-                StartWorkerAsync(GetFormValue(Me))
+            SetWorkerReportsProgress(GetBackgroundWorker2(Me), True)
+            SetWorkerSupportsCancellation(GetBackgroundWorker2(Me), True)
+            If Not IsWorkerBusy(GetBackgroundWorker2(Me)) Then
+                StartWorkerAsync(GetBackgroundWorker2(Me))
             End If
         Catch ex As Exception
         End Try
@@ -37,14 +37,14 @@ Partial Friend Class MainForm
         ' This runs on the worker thread. IsConnected and QueryResult are read later by
         ' ValidateCompleted on the form's thread.
         Dim latest As DateTime
-        IsConnected = TryReadLatestDate(latest, CType(LoadRepositoryRecords(Connection), MySqlConnection))
+        IsConnected = TryReadLatestDate(latest, CType(ConnectionOf(Connection), MySqlConnection))
         If IsConnected Then
             Me.Invoke(New System.Windows.Forms.MethodInvoker(Sub() AppStorage.LocalStorage.FirstRunTime = latest))
         End If
-        QueryResult = ForwardToSettingsHelper(GetEmployeeNumber(AppStorage.LocalStorage.Options), LoadRepositoryRecords(Connection))
+        QueryResult = LoadStaffAccount(GetEmployeeNumber(AppStorage.LocalStorage.Options), ConnectionOf(Connection))
         ' The session date is checked only when the latest-date read succeeded.
         If IsConnected Then
-            ValidateSessionDate(GetEmployeeNumber(AppStorage.LocalStorage.Options), AppStorage.LocalStorage.FirstRunTime, LoadRepositoryRecords(Connection))
+            UpdateStaffTimestamp(GetEmployeeNumber(AppStorage.LocalStorage.Options), AppStorage.LocalStorage.FirstRunTime, ConnectionOf(Connection))
         End If
     End Sub
 
@@ -94,7 +94,7 @@ Partial Friend Class MainForm
     End Sub
 #End Region
 
-    Public Sub OpenPort()
+    Public Sub CloseScale()
         Try
             ' The read gate and the timer are cleared before the port is closed, so no queued read
             ' runs against a closing port.
@@ -107,12 +107,12 @@ Partial Friend Class MainForm
     End Sub
 
     Public Sub StartListening()
-        InvokeRefreshData(Me)
+        LoadPortSettings(Me)
         ' The port is opened only when ConfigPath matches this resource value. Otherwise nothing
         ' is opened.
         If CompareStrings(ConfigPath, Resources2.ResourceStrings.zuo(3118), False) = 0 Then
             Try
-                InvokeSaveData(Me)
+                ApplySerialPortSettings(Me)
                 OpenSerialPort(GetDesignerItemF(Me))
                 IsPortOpen = True
                 SetTimerEnabled(GetDesignerItemC(Me), True)
@@ -194,10 +194,10 @@ Partial Friend Class MainForm
         ' leaves it False and the next call tries again.
         If Not ContentBound Then
             ContentSource = New UserManagement.UserManagementForm()
-            ContentBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), ContentSource)
+            ContentBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), ContentSource)
             ContentBound = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(ContentBinding, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(ContentBinding, k.BindingTarget))
         End If
     End Sub
 
@@ -215,60 +215,60 @@ Partial Friend Class MainForm
     Private Sub BindItemSource(ByVal sender As Object, ByVal e As System.EventArgs) Handles _dispatchFeeScriptMenuItem.Click
         If Not ItemBound Then
             ItemSource = New ScriptEditor.ScriptEditorForm()
-            ItemBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), ItemSource)
+            ItemBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), ItemSource)
             ItemBound = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(ItemBinding, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(ItemBinding, k.BindingTarget))
         End If
     End Sub
 
     Private Sub BindGridSource(ByVal sender As Object, ByVal e As System.EventArgs) Handles _getOffScanMenuItem.Click
         If Not GridBound Then
             GridSource = New App.Records.BrowserForm()
-            GridBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), GridSource)
+            GridBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), GridSource)
             GridBound = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(GridBinding, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(GridBinding, k.BindingTarget))
         End If
     End Sub
 
     Private Sub BindListSource(ByVal sender As Object, ByVal e As System.EventArgs) Handles _deliveryScanMenuItem.Click
         If Not FirstDone Then
             FirstService = New App.ConfigForm()
-            FirstServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), FirstService)
+            FirstServiceBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), FirstService)
             FirstDone = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(FirstServiceBinding, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(FirstServiceBinding, k.BindingTarget))
         End If
     End Sub
 
     Private Sub BindTreeSource(ByVal sender As Object, ByVal e As System.EventArgs) Handles _signScanMenuItem.Click
         If Not SecondDone Then
             SecondService = New Delivery.Forms.DeliveryReceiptForm()
-            SecondServiceBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), SecondService)
+            SecondServiceBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), SecondService)
             SecondDone = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(SecondServiceBinding, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(SecondServiceBinding, k.BindingTarget))
         End If
     End Sub
 
     Private Sub BindMenuSource(ByVal sender As Object, ByVal e As System.EventArgs) Handles _problemItemMenuItem.Click
         If Not MenuBound Then
             MenuSource = New Reporting2.ReportEntryForm()
-            MenuBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), MenuSource)
+            MenuBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), MenuSource)
             MenuBound = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(MenuBinding, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(MenuBinding, k.BindingTarget))
         End If
     End Sub
 
     Private Sub BindChartSource(ByVal sender As Object, ByVal e As System.EventArgs) Handles _pickupScanMenuItem.Click
         If Not ChartBound Then
             ChartSource = New App.Designer.MainForm()
-            ChartBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), ChartSource)
+            ChartBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), ChartSource)
             ChartBound = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(ChartBinding, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(ChartBinding, k.BindingTarget))
         End If
     End Sub
 
@@ -282,10 +282,10 @@ Partial Friend Class MainForm
         ' same tab.
         If Not GridBound Then
             GridSource = New App.Records.BrowserForm()
-            GridBinding = CreateChartHost(GetChartDataSource(GetTabControl(Me)), GridSource)
+            GridBinding = HostFormInTab(GetTabPages(GetTabControl(Me)), GridSource)
             GridBound = True
         Else
-            BindChartHostRecords(GetChartDataSource(GetTabControl(Me)), CType(GridBinding, k.BindingTarget))
+            ActivateHostedTab(GetTabPages(GetTabControl(Me)), CType(GridBinding, k.BindingTarget))
         End If
     End Sub
 

@@ -6,12 +6,12 @@ Namespace App.Designer
             Dim dataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle
             _resource = New System.ComponentModel.Container()
             dataGridViewCellStyle1 = New System.Windows.Forms.DataGridViewCellStyle()
-            AttachWorkerEvents(Me, New System.ComponentModel.BackgroundWorker())
-            DetachWorkerEvents(Me, New System.ComponentModel.BackgroundWorker())
+            SetBackgroundWorker1(Me, New System.ComponentModel.BackgroundWorker())
+            SetBackgroundWorker3(Me, New System.ComponentModel.BackgroundWorker())
             SetContextMenuStrip1(Me, New System.Windows.Forms.ContextMenuStrip(_resource))
             SetDeleteToolStripMenuItem(Me, New System.Windows.Forms.ToolStripMenuItem())
             SetContextMenuStrip2(Me, New System.Windows.Forms.ContextMenuStrip(_resource))
-            ConfigureWorker(Me, New System.ComponentModel.BackgroundWorker())
+            SetBackgroundWorker2(Me, New System.ComponentModel.BackgroundWorker())
             ConfigureToolTip(Me, New System.Windows.Forms.ToolTip(_resource))
             SetCheckBox3(Me, New System.Windows.Forms.CheckBox())
             ConfigureTimer(Me, New System.Windows.Forms.Timer(_resource))
@@ -88,7 +88,7 @@ Namespace App.Designer
             SetControlSize(GetCheckBox3(Me), New System.Drawing.Size(72, 16))
             SetControlTabIndex(GetCheckBox3(Me), 5)
             SetButtonText(GetCheckBox3(Me), Resources2.ResourceStrings.GetString(29510))
-            SetToolTipText(GetGeneratedState(Me), GetCheckBox3(Me), Resources2.ResourceStrings.GetString(29522))
+            SetToolTipText(GetToolTip(Me), GetCheckBox3(Me), Resources2.ResourceStrings.GetString(29522))
             SetButtonUseVisualStyle(GetCheckBox3(Me), False)
             '
             'Panel1

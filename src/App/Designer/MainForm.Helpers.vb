@@ -30,19 +30,19 @@ Namespace App.Designer
         End Sub
 
 #Region "controls"
-        Friend Shared Sub AttachWorkerEvents(ByVal form As MainForm, ByVal value As BackgroundWorker)
+        Friend Shared Sub SetBackgroundWorker1(ByVal form As MainForm, ByVal value As BackgroundWorker)
             form._backgroundWorker1 = value
         End Sub
 
-        Friend Shared Sub DetachWorkerEvents(ByVal form As MainForm, ByVal value As BackgroundWorker)
+        Friend Shared Sub SetBackgroundWorker3(ByVal form As MainForm, ByVal value As BackgroundWorker)
             form._backgroundWorker3 = value
         End Sub
 
-        Friend Shared Sub ConfigureWorker(ByVal form As MainForm, ByVal value As BackgroundWorker)
+        Friend Shared Sub SetBackgroundWorker2(ByVal form As MainForm, ByVal value As BackgroundWorker)
             form._backgroundWorker2 = value
         End Sub
 
-        Friend Shared Function ReadGeneratedToken(ByVal form As MainForm) As BackgroundWorker
+        Friend Shared Function GetBackgroundWorker1(ByVal form As MainForm) As BackgroundWorker
             Return form._backgroundWorker1
         End Function
 
@@ -50,7 +50,7 @@ Namespace App.Designer
             form._toolTip = value
         End Sub
 
-        Friend Shared Function GetGeneratedState(ByVal form As MainForm) As ToolTip
+        Friend Shared Function GetToolTip(ByVal form As MainForm) As ToolTip
             Return form._toolTip
         End Function
 
@@ -58,7 +58,7 @@ Namespace App.Designer
             form._refreshTimer = value
         End Sub
 
-        Friend Shared Function ReadGeneratedValue(ByVal form As MainForm) As Timer
+        Friend Shared Function GetRefreshTimer(ByVal form As MainForm) As Timer
             Return form._refreshTimer
         End Function
 
@@ -930,23 +930,23 @@ Namespace App.Designer
             Return Global.DataAccess7.WaybillRepository.MapRecordToWaybill(billNo, connection)
         End Function
 
-        Friend Shared Function CompareRecordsStrict(ByVal slip As Object, ByVal connection As Object) As Boolean
-            Return Global.DataAccess7.WaybillRepository.BuildUpdateParameters(slip, connection)
+        Friend Shared Function InsertWaybill(ByVal slip As Object, ByVal connection As Object) As Boolean
+            Return Global.DataAccess7.WaybillRepository.InsertSlip(slip, connection)
         End Function
 
         Friend Shared Function CompareRecordsByKey(ByVal billNo As Object, ByVal storeCode As Object, ByVal connection As Object) As Boolean
             Return Global.DataAccess7.WaybillRepository.IsRowPresent(billNo, storeCode, connection)
         End Function
 
-        Friend Shared Function CompareRecordsByValue(ByVal slip As Object, ByVal storeCode As Object, ByVal connection As Object) As Boolean
-            Return Global.DataAccess7.WaybillRepository.BuildInsertParameters(slip, storeCode, connection)
+        Friend Shared Function UpdateWaybill(ByVal slip As Object, ByVal storeCode As Object, ByVal connection As Object) As Boolean
+            Return Global.DataAccess7.WaybillRepository.UpdateSlip(slip, storeCode, connection)
         End Function
 
-        Friend Shared Function MatchRecordsWithOptions(ByVal billNo As Object, ByVal storeCode As Object, ByVal connection As Object) As Boolean
+        Friend Shared Function DeleteStoreWaybill(ByVal billNo As Object, ByVal storeCode As Object, ByVal connection As Object) As Boolean
             Return Global.DataAccess7.WaybillRepository.DeleteWaybill(billNo, storeCode, connection)
         End Function
 
-        Friend Shared Sub MatchWaybillRecord(ByVal scan As Object, ByVal connection As Object)
+        Friend Shared Sub InsertScanRecord(ByVal scan As Object, ByVal connection As Object)
             Global.DeliveryRecords.OrderDataAccess.BindSearchParameters(scan, connection)
         End Sub
 #End Region
@@ -996,7 +996,7 @@ Namespace App.Designer
             Return record.ZhongLiang
         End Function
 
-        Friend Shared Function GetOriginProvince(ByVal record As SalesSlip) As String
+        Friend Shared Function GetDestinationProvince(ByVal record As SalesSlip) As String
             Return record.MuDeShengFen
         End Function
 
@@ -1210,7 +1210,7 @@ Namespace App.Designer
             Return form.IsListedValue(value)
         End Function
 
-        Friend Shared Function MeasureInputLength(ByVal form As MainForm, ByVal value As String) As Long
+        Friend Shared Function GetCodeKind(ByVal form As MainForm, ByVal value As String) As Long
             Return form.ResolveNumericValue(value)
         End Function
 

@@ -31,11 +31,11 @@ Partial Friend Class MainForm
         ' Lets the form see F4 before the focused control does.
         Me.KeyPreview = True
         InvokeInitialization(Me)
-        ReadGeneratedToken(Me).WorkerReportsProgress = True
-        ReadGeneratedToken(Me).WorkerSupportsCancellation = True
+        GetBackgroundWorker1(Me).WorkerReportsProgress = True
+        GetBackgroundWorker1(Me).WorkerSupportsCancellation = True
         ' RunWorkerAsync throws if the worker is already running, so a second start is skipped.
-        If Not ReadGeneratedToken(Me).IsBusy Then
-            ReadGeneratedToken(Me).RunWorkerAsync()
+        If Not GetBackgroundWorker1(Me).IsBusy Then
+            GetBackgroundWorker1(Me).RunWorkerAsync()
         End If
     End Sub
 

@@ -46,7 +46,7 @@ Namespace App.Designer
                     Return False
                 End If
 
-                If Me.TrimText(Me.GetOriginProvince(record)) = "" Then
+                If Me.TrimText(Me.GetDestinationProvince(record)) = "" Then
                     Me.PlayFailureCue()
                     provinceDialog = New DraggableForm(ResourceStrings.zuo(30008), ResourceStrings.zuo(3560))
                     Me.ShowFormDialog(provinceDialog)
@@ -111,11 +111,11 @@ Namespace App.Designer
                 ' The scan entry is built from the slip before the insert, so it holds the same
                 ' field values as the inserted row.
                 scan = Me.GetConsignmentValue(Me, slip)
-                found = Me.CompareRecordsStrict(slip, Me.ConnectionOf(connector))
+                found = Me.InsertWaybill(slip, Me.ConnectionOf(connector))
                 If found Then
-                    ' The scan is logged only after CompareRecordsStrict succeeds. A failed insert
+                    ' The scan is logged only after InsertWaybill succeeds. A failed insert
                     ' leaves no scan entry.
-                    Me.MatchWaybillRecord(scan, Me.ConnectionOf(connector))
+                    Me.InsertScanRecord(scan, Me.ConnectionOf(connector))
                     Me.PlaySuccessCue()
                     Me.ApplyConsignment(Me, slip)
                 Else
@@ -206,7 +206,7 @@ Namespace App.Designer
         ''' Refills the form from a record. The bill number and weight controls are not touched.
         ''' </summary>
         Private Sub FillControls(ByVal record As SalesSlip)
-            Me.SetComboText(Me.GetTextBox4(Me), Me.GetOriginProvince(record))
+            Me.SetComboText(Me.GetTextBox4(Me), Me.GetDestinationProvince(record))
             Me.SetTextBoxText(Me.GetTextBox6(Me), Me.DecimalToText(Me.GetFreightAmount(record)))
             Me.SetTextBoxText(Me.GetTextBox7(Me), Me.DecimalToText(Me.GetCollectOnDeliveryAmount(record)))
             Me.SetTextBoxText(Me.GetTextBox8(Me), Me.DecimalToText(Me.GetCashOnArrivalAmount(record)))
@@ -247,9 +247,9 @@ Namespace App.Designer
                     confirmDialog = New ConfirmationDialog(Me.ConcatText(ResourceStrings.zuo(11610), Me.TrimText(billNo)), ResourceStrings.zuo(11628))
                     hasBill = Me.ShowFormDialog(confirmDialog) = DialogResult.OK
                     If hasBill Then
-                        ' MatchRecordsWithOptions does the database delete. It is keyed on the
+                        ' DeleteStoreWaybill does the database delete. It is keyed on the
                         ' trimmed bill number together with the operator's store code.
-                        matched = Me.MatchRecordsWithOptions(Me.TrimText(billNo), Me.GetStoreCode(LocalStorage.Options), Me.ConnectionOf(connector))
+                        matched = Me.DeleteStoreWaybill(Me.TrimText(billNo), Me.GetStoreCode(LocalStorage.Options), Me.ConnectionOf(connector))
                         If matched Then
                             scan = New ParcelScanRecord()
                             slip = New SalesSlip()
@@ -263,7 +263,7 @@ Namespace App.Designer
                             Me.SetRecordOperatorId(scan, Me.GetEmployeeId(LocalStorage.Options))
                             Me.SetRecordOperatorName(scan, Me.GetEmployeeName(LocalStorage.Options))
                             Me.SetRecordOperatorPcIp(scan, LocalStorage.KeyText)
-                            Me.MatchWaybillRecord(scan, Me.ConnectionOf(connector))
+                            Me.InsertScanRecord(scan, Me.ConnectionOf(connector))
                             ' The grid row is removed only after the delete and the scan log have
                             ' both run, so a failure leaves the row visible.
                             Me.RemoveGridRowAt(Me.GetDataGridRows(Me.GetDataGridView1(Me)), CInt(rowIndex))
@@ -338,8 +338,8 @@ Namespace App.Designer
 
             billNo = ""
             billNo = Me.TrimText2(Me.GetTextBoxText(Me.GetTextBox3(Me)))
-            ' Continues only when MeasureInputLength returns exactly 5 for the trimmed input.
-            result = Me.MeasureInputLength(Me, billNo) <> 5
+            ' Continues only when GetCodeKind returns exactly 5 for the trimmed input.
+            result = Me.GetCodeKind(Me, billNo) <> 5
             If result Then
                 Me.PlayFailureCue()
                 lengthDialog = New DraggableForm(ResourceStrings.zuo(30082), ResourceStrings.zuo(3560))
@@ -372,7 +372,7 @@ Namespace App.Designer
                 exists = Me.CheckConsignment(Me, slip)
                 ' If CheckConsignment rejects the slip, nothing is saved and no message is shown.
                 If exists Then
-                    matched = Me.CompareRecordsByValue(slip, Me.GetStoreCode(LocalStorage.Options), Me.ConnectionOf(connector))
+                    matched = Me.UpdateWaybill(slip, Me.GetStoreCode(LocalStorage.Options), Me.ConnectionOf(connector))
                     If matched Then
                         Me.PlaySuccessCue()
                         Me.ApplyConsignment(Me, slip)

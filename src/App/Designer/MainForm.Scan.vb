@@ -12,10 +12,10 @@ Partial Class MainForm
         ' Unchecking it reverses both.
         If IsCheckBoxChecked(GetCheckBox3(Me)) Then
             SetTextBoxReadOnly(GetTextBox2(Me), True)
-            SetTimerEnabled(ReadGeneratedValue(Me), True)
+            SetTimerEnabled(GetRefreshTimer(Me), True)
         Else
             SetTextBoxReadOnly(GetTextBox2(Me), False)
-            SetTimerEnabled(ReadGeneratedValue(Me), False)
+            SetTimerEnabled(GetRefreshTimer(Me), False)
         End If
     End Sub
 
@@ -279,7 +279,7 @@ Partial Class MainForm
             ' TextBox3 handles them normally.
             proceed = GetKeyChar(e) = ChrW(13) And Not (CompareStrings(input, "", False) = 0)
             If proceed Then
-                inputLength = MeasureInputLength(Me, input)
+                inputLength = GetCodeKind(Me, input)
                 ' The result is range-checked to 0..5 before CInt, so larger values cannot
                 ' overflow. Inside that range, 3 matches no Case and does nothing.
                 If inputLength <= 5L Then

@@ -53,7 +53,7 @@ Namespace App.Records
             Global.ao.ScanCues.PlaySuccess()
         End Sub
 
-        Friend Shared Function GetRecordId(ByVal form As BrowserForm, ByVal code As String) As Long
+        Friend Shared Function GetCodeKind(ByVal form As BrowserForm, ByVal code As String) As Long
             Return form.ResolveNumericValue(code)
         End Function
 
@@ -93,23 +93,23 @@ Namespace App.Records
             Return MySqlDataHelper.MapRecordFromQuery(orderNumber, storeCode, connection)
         End Function
 
-        Friend Shared Function IsSameValue(ByVal record As WaybillRecord, ByVal connection As Object) As Boolean
+        Friend Shared Function InsertWaybill(ByVal record As WaybillRecord, ByVal connection As Object) As Boolean
             Return MySqlDataHelper.BuildParameterList(record, connection)
         End Function
 
-        Friend Shared Function MatchesCriteria(ByVal scan As ParcelScanRecord, ByVal connection As Object) As Boolean
+        Friend Shared Function InsertScanRecord(ByVal scan As ParcelScanRecord, ByVal connection As Object) As Boolean
             Return OrderDataAccess.BindSearchParameters(scan, connection)
         End Function
 
-        Friend Shared Function ComputeOrderValue(ByVal numberLength As String, ByVal connection As Object) As ShopInfo
+        Friend Shared Function LoadShopByCodeLength(ByVal numberLength As String, ByVal connection As Object) As ShopInfo
             Return ShopQueries.MapShopRecordFromRow(numberLength, connection)
         End Function
 
-        Friend Shared Function ComputeStoreValue(ByVal storeCode As String, ByVal connection As Object) As ShopInfo
+        Friend Shared Function LoadShopByCode(ByVal storeCode As String, ByVal connection As Object) As ShopInfo
             Return ShopQueries.MapShopRecordAlt(storeCode, connection)
         End Function
 
-        Friend Shared Function ComputeSummaryValue(ByVal storeName As String, ByVal connection As Object) As ShopInfo
+        Friend Shared Function LoadShopByName(ByVal storeName As String, ByVal connection As Object) As ShopInfo
             Return ShopQueries.MapShopRecord(storeName, connection)
         End Function
 

@@ -54,7 +54,7 @@ Namespace App.Records
                     connector = New DatabaseConnector(ConnectionConfig.ConnectionOptions.LoadMode.Network)
                     ApplyLinkSettings(connector.MySqlLink, _dataSource)
                     OpenConnector(connector)
-                    Dim recordType As Long = GetRecordId(Me, code)
+                    Dim recordType As Long = GetCodeKind(Me, code)
                     ' Results other than 0, 1 and 4 do nothing, but the input is still cleared
                     ' below.
                     Select Case recordType
@@ -102,7 +102,7 @@ Namespace App.Records
                 Dim length As Integer = Len(orderNumber)
                 ' The lookup key is the number's length as text, e.g. "12" for a 12-character
                 ' number.
-                shop = DirectCast(ComputeOrderValue(length.ToString(), connection), ShopInfo)
+                shop = DirectCast(LoadShopByCodeLength(length.ToString(), connection), ShopInfo)
                 Me.ComboBox1.Text = GetStoreName(shop)
                 Me.TextBox1.Text = GetStoreCode(shop)
             End If
@@ -114,8 +114,8 @@ Namespace App.Records
                 scan = DirectCast(BuildOrderSummary(Me, order), ParcelScanRecord)
                 ' Only orders that pass this check are added to the grid. Otherwise only the error
                 ' dialog is shown.
-                If IsSameValue(order, connection) Then
-                    MatchesCriteria(scan, connection)
+                If InsertWaybill(order, connection) Then
+                    InsertScanRecord(scan, connection)
                     PlaySuccessCue()
                     AddOrderRecord(Me, order)
                 Else
@@ -196,7 +196,7 @@ Namespace App.Records
 
         Private Sub ExecuteQuery(storeCode As String, connection As MySqlConnection)
             Dim storeName As String = ""
-            storeName = DirectCast(GetStoreName(ComputeStoreValue(storeCode, connection)), String)
+            storeName = DirectCast(GetStoreName(LoadShopByCode(storeCode, connection)), String)
             ' An empty name means no station was found. The name and code boxes are then left
             ' unchanged.
             If storeName <> "" Then
@@ -295,7 +295,7 @@ Namespace App.Records
                 Try
                     ApplyLinkSettings(connector.MySqlLink, _dataSource)
                     OpenConnector(connector)
-                    Me.TextBox1.Text = GetStoreCode(ComputeSummaryValue(Trim(Me.ComboBox1.Text), ConnectionOf(connector)))
+                    Me.TextBox1.Text = GetStoreCode(LoadShopByName(Trim(Me.ComboBox1.Text), ConnectionOf(connector)))
                 Finally
                     CloseConnector(connector)
                 End Try
