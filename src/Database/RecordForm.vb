@@ -217,7 +217,6 @@ Partial Friend Class RecordForm
                         failedMessage = New DraggableForm(ResourceStrings.GetString(11654), ResourceStrings.GetString(3560))
                         failedMessage.ShowDialog()
                     End If
-                    conn.TryClose()
                 End If
             End If
         Catch ex As Exception

@@ -102,9 +102,8 @@ Partial Class OrderListForm
             Item.SubItems.Add(CStr(result.fza))
             Me.ListView1.Items.Add(Item)
         Next
-        con.TryClose()
         Finally
-            CType(con.MySqlLink, MySqlDatabase).Connection.Close()
+            con.TryClose()
         End Try
     End Sub
 
@@ -246,12 +245,11 @@ Partial Class OrderListForm
                         失败提示 = New DraggableForm(ResourceStrings.zuo(11654), ResourceStrings.zuo(3560))
                         失败提示.ShowDialog()
                     End If
-                    con.TryClose()
                     Catch ex As Exception
                         失败提示 = New DraggableForm(ResourceStrings.zuo(11654), ResourceStrings.zuo(3560))
                         失败提示.ShowDialog()
                     Finally
-                        con.GetMySqlConnection().Close()
+                        con.TryClose()
                     End Try
                 End If
             End If

@@ -208,12 +208,11 @@ Namespace OrderManagement2
                             Dim msg As New DraggableForm(ResourceStrings.zuo(11654), ResourceStrings.zuo(3560))
                             msg.ShowDialog()
                         End If
-                        conn.TryClose()
                         Catch ex As Exception
                             Dim msg As New DraggableForm(ResourceStrings.zuo(11654), ResourceStrings.zuo(3560))
                             msg.ShowDialog()
                         Finally
-                            conn.GetMySqlConnection().Close()
+                            conn.TryClose()
                         End Try
                     End If
                 End If

@@ -229,7 +229,6 @@ Namespace OrderRecords
                             failMessage = New App.Dialogs.DraggableForm(ResourceStrings.GetString(11654), ResourceStrings.GetString(3560))
                             failMessage.ShowDialog()
                         End If
-                        connector.TryClose()
                     End If
                 End If
             Catch ex As Exception

@@ -91,9 +91,8 @@ Partial Class OrderQueryForm
                 lvItem.SubItems.Add(CStr(zj1.fza))
                 ListView1.Items.Add(lvItem)
             Next
-            conn.TryClose()
             Finally
-                CType(conn.MySqlLink, MySqlDatabase).Connection.Close()
+                conn.TryClose()
             End Try
         End If
     End Sub
@@ -188,9 +187,8 @@ Partial Class OrderQueryForm
                     Dim conn As New DatabaseConnector(cw.ln.LoadMode.MySql)
                     CType(conn.MySqlLink, MySqlDatabase).ApplySettings(mySettings)
                     conn.TryOpen()
-                    Dim delConn As MySqlConnection = conn.GetMySqlConnection()
                     Try
-                    If SalesData.RunDeleteCommand(Trim(str), delConn) Then
+                    If SalesData.RunDeleteCommand(Trim(str), conn.GetMySqlConnection()) Then
                         ' The grid row is removed only after the database delete reports success,
                         ' so the grid stays in step with the table. The index was read before the
                         ' modal dialog, and the dialog prevents the current row from changing
@@ -202,9 +200,8 @@ Partial Class OrderQueryForm
                         Dim failMsg As New DraggableForm(ResourceStrings.zuo(11654), ResourceStrings.zuo(3560))
                         failMsg.ShowDialog()
                     End If
-                    conn.TryClose()
                     Finally
-                        delConn.Close()
+                        conn.TryClose()
                     End Try
                 End If
             End If

@@ -99,9 +99,8 @@ Partial Class ReportForm
                     ListView1.Items.Add(item)
                 End If
             Next
-            conn.TryClose()
             Finally
-                conn.MySqlLink.Connection.Close()
+                conn.TryClose()
             End Try
         End If
     End Sub

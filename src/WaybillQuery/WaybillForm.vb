@@ -106,9 +106,8 @@ Partial Friend Class WaybillForm
                     lv.SubItems.Add(tddd.ToString)
                     Me.ListView1.Items.Add(lv)
                 Next
-                conn.TryClose()
             Finally
-                CType(conn.MySqlLink, MySqlDatabase).Connection.Close()
+                conn.TryClose()
             End Try
         End If
     End Sub
@@ -233,12 +232,11 @@ Partial Friend Class WaybillForm
                             failMsg = New DraggableForm("", "")
                             failMsg.ShowDialog()
                         End If
-                        conn.TryClose()
                     Catch ex As Exception
                         failMsg = New DraggableForm("", "")
                         failMsg.ShowDialog()
                     Finally
-                        conn.GetMySqlConnection().Close()
+                        conn.TryClose()
                     End Try
                 End If
             End If

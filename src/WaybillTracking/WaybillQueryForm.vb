@@ -209,7 +209,6 @@ Partial Friend Class WaybillQueryForm
                         stb = New App.Dialogs.DraggableForm("表或者记录不存在，请检查！", Resources2.ResourceStrings.zuo(3560))
                         stb.ShowDialog()
                     End If
-                    bshd.TryClose()
                 End If
             End If
         Catch ex As Exception
