@@ -83,9 +83,6 @@ Namespace DataAccess5
                     record.SequenceNumber = CInt(reader.GetValue(0))
                     record.ShengFen = CStr(reader.GetValue(1))
                     record.Code = CStr(reader.GetValue(2))
-                    reader.Close()
-                Else
-                    reader.Close()
                 End If
             Finally
                 reader.Close()
@@ -231,9 +228,6 @@ Namespace DataAccess5
                     For j As Integer = 0 To lastIndex
                         recordType.GetProperty(CStr(CodeRecord.LabelTemplates(j))).SetValue(record, reader.GetValue(j), Nothing)
                     Next
-                    reader.Close()
-                Else
-                    reader.Close()
                 End If
             Finally
                 reader.Close()
@@ -265,9 +259,6 @@ Namespace DataAccess5
                     For j As Integer = 0 To lastIndex
                         recordType.GetProperty(CStr(CodeRecord.LabelTemplates(j))).SetValue(record, reader.GetValue(j), Nothing)
                     Next
-                    reader.Close()
-                Else
-                    reader.Close()
                 End If
             Finally
                 reader.Close()

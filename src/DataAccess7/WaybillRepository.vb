@@ -131,7 +131,6 @@ Friend Class WaybillRepository
             saq.CaoZuoYuanGongHao = CStr(Records.GetValue(16))
             saq.CaoZuoYuanXingMing = CStr(Records.GetValue(17))
             saq.CaoZuoDianNaoIP = CStr(Records.GetValue(18))
-            Records.Close()
 
             Return saq
         Loop
@@ -502,7 +501,6 @@ Friend Class WaybillRepository
                 ' value, so each column's runtime type must fit its property.
                 t.GetProperty(CStr(SalesSlip.StringTableTwo(j))).SetValue(saq, Records.GetValue(j), Nothing)
             Next
-            Records.Close()
             Return saq
         End If
         Finally

@@ -62,10 +62,8 @@ Namespace Delivery2
                 g.CaoZuoYuanGongHao = CStr(oc.GetValue(17))
                 g.CaoZuoYuanXingMing = CStr(oc.GetValue(18))
                 g.CaoZuoDianNaoIP = CStr(oc.GetValue(19))
-                oc.Close()
                 ReadDeliveryRecord = g
             Else
-                oc.Close()
                 ReadDeliveryRecord = g
             End If
             Finally
@@ -305,10 +303,8 @@ Namespace Delivery2
                 For i = 0 To last
                     recordType.GetProperty(SettlementRecord.LookupTableB(i)).SetValue(g, oc.GetValue(i), Nothing)
                 Next
-                oc.Close()
                 LoadRecordByCondition = g
             Else
-                oc.Close()
                 LoadRecordByCondition = g
             End If
             Finally
@@ -337,10 +333,8 @@ Namespace Delivery2
                 For i = 0 To last
                     recordType.GetProperty(SettlementRecord.LookupTableB(i)).SetValue(g, oc.GetValue(i), Nothing)
                 Next
-                oc.Close()
                 FindRecord = g
             Else
-                oc.Close()
                 FindRecord = g
             End If
             Finally

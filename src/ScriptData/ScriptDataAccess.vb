@@ -74,10 +74,8 @@ Namespace ScriptData
                 p.SequenceNo = CInt(dr.GetValue(0))
                 p.JiaoBenMingCheng = CStr(dr.GetValue(1))
                 p.JiaoBenNeiRong = CStr(dr.GetValue(2))
-                dr.Close()
                 Return p
             Else
-                dr.Close()
                 Return p
             End If
             Finally

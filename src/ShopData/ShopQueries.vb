@@ -108,10 +108,8 @@ Namespace ShopData
                 info.FuZeRen = CStr(reader.GetValue(5))
                 info.LianXiDianHua = CStr(reader.GetValue(6))
                 info.QiYong = CStr(reader.GetValue(7))
-                reader.Close()
                 result = info
             Else
-                reader.Close()
                 result = info
             End If
             Finally
@@ -221,10 +219,8 @@ Namespace ShopData
                     ReDim Preserve values(CInt(index))
                     values(CInt(index)) = CStr(reader.GetValue(0))
                 Loop
-                reader.Close()
                 result = True
             Else
-                reader.Close()
                 result = False
             End If
             Finally
@@ -366,10 +362,8 @@ Namespace ShopData
                     ' the same order, and each value must fit the property's type.
                     shopType.GetProperty(ShopInfo.SecondaryLabels(j)).SetValue(info, reader.GetValue(j), Nothing)
                 Next
-                reader.Close()
                 result = info
             Else
-                reader.Close()
                 result = info
             End If
             Finally
@@ -411,10 +405,8 @@ Namespace ShopData
                 For j = 0 To lastIndex
                     shopType.GetProperty(ShopInfo.SecondaryLabels(j)).SetValue(info, reader.GetValue(j), Nothing)
                 Next
-                reader.Close()
                 result = info
             Else
-                reader.Close()
                 result = info
             End If
             Finally
@@ -456,10 +448,8 @@ Namespace ShopData
                 For j = 0 To lastIndex
                     shopType.GetProperty(ShopInfo.SecondaryLabels(j)).SetValue(info, reader.GetValue(j), Nothing)
                 Next
-                reader.Close()
                 result = info
             Else
-                reader.Close()
                 result = info
             End If
             Finally

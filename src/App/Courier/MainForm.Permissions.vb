@@ -335,7 +335,6 @@ Partial Class MainForm
                 ' Column 0 must hold a date value. Any other type makes the read fail, and the
                 ' method returns False.
                 latestDate = GetMySqlDateTime(reader, 0)
-                CloseMySqlReader(reader)
                 result = True
             Else
                 result = False
@@ -343,7 +342,7 @@ Partial Class MainForm
         Catch ex As Exception
             result = False
         Finally
-            If reader IsNot Nothing AndAlso Not reader.IsClosed Then
+            If reader IsNot Nothing Then
                 CloseMySqlReader(reader)
             End If
         End Try

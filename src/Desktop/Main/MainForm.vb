@@ -427,7 +427,6 @@ Namespace Desktop.Main
                     ' On failure or when no row comes back, serverTime is left unchanged and the
                     ' caller keeps its previous value.
                     serverTime = reader.GetDateTime(0)
-                    reader.Close()
                     result = True
                 Else
                     result = False
