@@ -95,7 +95,7 @@ Public Class ManagementTests
 
     ' Runs one user step and answers the dialogs it opens: a confirmation with OK, the name box
     ' with the given name, a message by closing it. Returns the texts they showed.
-    Private Shared Function Run(ByVal userStep As Action, Optional ByVal name As String = "") As String
+    Friend Shared Function Run(ByVal userStep As Action, Optional ByVal name As String = "") As String
         Dim shown As New List(Of String), handled As New HashSet(Of Form)
         Using timer As New Timer() With {.Interval = 30}
             AddHandler timer.Tick, Sub()

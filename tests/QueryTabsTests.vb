@@ -111,12 +111,14 @@ Public Class QueryTabsTests
         Assert.Equal({"A 2 4", "B 1 4", "C 1 8"}, Run(New Reports.ReportForm(), 3, 4))
     End Sub
 
-    ' A delete the database refuses shows the failure message and keeps the row.
+    ' A delete the database refuses shows the failure message and keeps the row (the dialogs are
+    ' answered as ManagementTests answers them).
     <Fact>
     Public Sub OrderRecordDeleteThatTheDatabaseRefusesSaysSoAndKeepsTheRow()
         Prepare()
         Dim t As Dictionary(Of Integer, String) = Texts()
         t(49082) = "delete from no_such_table where id='"
+        t(11610) = "delete "
         t(11654) = "delete failed"
         UseTable(t)
         Using form As New OrderRecords.OrderRecordForm()
@@ -124,24 +126,7 @@ Public Class QueryTabsTests
             Query(form, 2, 3)
             Dim grid As DataGridView = Member(Of Reporting.DataGridHostControl)(form, "BsDataGridView1").DataGridView1
             grid.CurrentCell = grid.Rows(0).Cells(0)
-            Dim shown As New List(Of String), handled As New HashSet(Of Form)
-            Using timer As New Timer() With {.Interval = 30}
-                AddHandler timer.Tick, Sub()
-                                           For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso handled.Add(x)).ToArray()
-                                               If TypeOf f Is App.Dialogs2.ConfirmationDialog Then
-                                                   CType(f, App.Dialogs2.ConfirmationDialog).CommandLink1.PerformClick()
-                                               ElseIf TypeOf f Is App.Dialogs.DraggableForm Then
-                                                   shown.Add(CType(f, App.Dialogs.DraggableForm).Label1.Text)
-                                                   f.Close()
-                                               Else
-                                                   handled.Remove(f)
-                                               End If
-                                           Next
-                                       End Sub
-                timer.Start()
-                Member(Of ToolStripMenuItem)(form, "删除记录ToolStripMenuItem").PerformClick()
-            End Using
-            Assert.Equal({"delete failed"}, shown)
+            Assert.Equal("delete " & CStr(grid.Rows(0).Cells(0).Value) & "|delete failed", ManagementTests.Run(AddressOf Member(Of ToolStripMenuItem)(form, "删除记录ToolStripMenuItem").PerformClick))
             Assert.Equal(3, grid.RowCount)
         End Using
     End Sub
