@@ -34,13 +34,9 @@ Friend Class ConnectionSetupForm
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         If connected Then
             ' Settings are written only after a successful test.
-            Try
-                SaveSettings()
-            Catch ex As Exception
-                Dim errorDialog As New DraggableForm(ex.Message, ResourceStrings.GetString(3560))
-                errorDialog.ShowDialog()
+            If Not SaveSettings() Then
                 Return
-            End Try
+            End If
             Me.Focus()
             Dim successDialog As New DraggableForm(ResourceStrings.GetString(17644), ResourceStrings.GetString(3560))
             successDialog.ShowDialog()
@@ -53,10 +49,10 @@ Friend Class ConnectionSetupForm
     End Sub
 
     ''' <summary>
-    ''' Writes the trimmed values to the same file, section and keys that Load reads. Any write
-    ''' error is passed on to the caller.
+    ''' Writes the trimmed values to the same file, section and keys that Load reads. A write
+    ''' error is shown and False returned, so the caller shows no success.
     ''' </summary>
-    Public Sub SaveSettings()
+    Public Function SaveSettings() As Boolean
         Try
             IniFile.WriteValue(Application.StartupPath & ResourceStrings.GetString(17020), ResourceStrings.GetString(17544), ResourceStrings.GetString(17560), Trim(TextBox1.Text))
             IniFile.WriteValue(Application.StartupPath & ResourceStrings.GetString(17020), ResourceStrings.GetString(17544), ResourceStrings.GetString(17568), Trim(TextBox2.Text))
@@ -64,9 +60,12 @@ Friend Class ConnectionSetupForm
             IniFile.WriteValue(Application.StartupPath & ResourceStrings.GetString(17020), ResourceStrings.GetString(17544), ResourceStrings.GetString(17600), Trim(TextBox5.Text))
             IniFile.WriteValue(Application.StartupPath & ResourceStrings.GetString(17020), ResourceStrings.GetString(17544), ResourceStrings.GetString(17620), LocalStorage.Encrypt(Trim(TextBox4.Text), ResourceStrings.GetString(17632)))
         Catch ex As Exception
-            Throw
+            Dim errorDialog As New DraggableForm(ex.Message, ResourceStrings.GetString(3560))
+            errorDialog.ShowDialog()
+            Return False
         End Try
-    End Sub
+        Return True
+    End Function
 
     Private Sub CommandLink1_Click(sender As Object, e As EventArgs) Handles CommandLink1.Click
         ' Invalid input stops here, before the connection settings are changed.
@@ -99,13 +98,9 @@ Friend Class ConnectionSetupForm
         End If
         ' Saves without testing the connection.
         CType(LocalStorage.PrimaryBuffer, DatabaseConnector).SqlLink.ConfigureConnection(Trim(TextBox1.Text), Trim(TextBox2.Text), Trim(TextBox5.Text), Trim(TextBox3.Text), Trim(TextBox4.Text))
-        Try
-            SaveSettings()
-        Catch ex As Exception
-            Dim errorDialog As New DraggableForm(ex.Message, ResourceStrings.GetString(3560))
-            errorDialog.ShowDialog()
+        If Not SaveSettings() Then
             Return
-        End Try
+        End If
         Dim savedDialog As New DraggableForm(ResourceStrings.GetString(17684), ResourceStrings.GetString(3560))
         savedDialog.ShowDialog()
     End Sub
