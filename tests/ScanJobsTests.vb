@@ -269,10 +269,14 @@ Public Class ScanJobsTests
 
     <Fact>
     Public Sub DeliveryLooksUpNamesAndClassesScannedCodesByLength()
+        Exec("insert into scan_salesman values (null, 'Y009', 'O''Neil', 1, '', '557', '', '1', 'W10001')")
         Using form As App.ConfigForm = Shown(New App.ConfigForm())
             App.ConfigForm.GetComboBox1(form).SelectedItem = "Zhang"
             form.ComboBox2.SelectedItem = "North"
             Assert.Equal("Y007|W10002", App.ConfigForm.GetTextBox1(form).Text & "|" & form.TextBox4.Text)
+            ' A name with an apostrophe is looked up as typed.
+            App.ConfigForm.GetComboBox1(form).SelectedItem = "O'Neil"
+            Assert.Equal("Y009", App.ConfigForm.GetTextBox1(form).Text)
             Assert.Empty(Enter(form.TextBox3, "Y008"))
             Assert.Empty(Enter(form.TextBox3, "W10001"))
             Assert.Equal("Li|Y008|Main|W10001", String.Join("|", App.ConfigForm.GetComboBox1(form).Text, App.ConfigForm.GetTextBox1(form).Text, form.ComboBox2.Text, form.TextBox4.Text))

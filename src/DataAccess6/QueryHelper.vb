@@ -35,7 +35,7 @@ Namespace DataAccess6
         ''' <returns>存在为True, 不存在为False</returns>
         Public Shared Function ExistsRecord(ByVal gonghao As Object) As Boolean
             Dim mysqlConnection As MySqlConnection = LocalStorage.SecondaryBuffer.GetMySqlConnection()
-            Dim cmdText As String = ResourceStrings.zuo(57712) & CStr(gonghao) & ResourceStrings.zuo(7008)
+            Dim cmdText As String = ResourceStrings.zuo(57712) & MySqlHelper.EscapeString(CStr(gonghao)) & ResourceStrings.zuo(7008)
             Dim cmd As New MySqlCommand(cmdText, mysqlConnection)
             Dim dataReader As MySqlDataReader = cmd.ExecuteReader()
             If dataReader.Read() Then
@@ -54,7 +54,7 @@ Namespace DataAccess6
         Public Shared Function ReadDispatchRecord(ByVal gonghao As Object) As DispatchRecord
             Dim ent As New DispatchRecord()
             Dim mysqlConnection As MySqlConnection = LocalStorage.SecondaryBuffer.GetMySqlConnection()
-            Dim cmdText As String = ResourceStrings.zuo(57774) & CStr(gonghao) & ResourceStrings.zuo(7008)
+            Dim cmdText As String = ResourceStrings.zuo(57774) & MySqlHelper.EscapeString(CStr(gonghao)) & ResourceStrings.zuo(7008)
             Dim cmd As New MySqlCommand(cmdText, mysqlConnection)
             Dim dataReader As MySqlDataReader = cmd.ExecuteReader()
             If dataReader.Read() Then
@@ -140,7 +140,7 @@ Namespace DataAccess6
         End Function
 
         Public Shared Function ExecuteUpdate(ByVal gonghao As Object) As Boolean
-            Dim cmdText As String = ResourceStrings.zuo(58348) & CStr(gonghao) & ResourceStrings.zuo(7008)
+            Dim cmdText As String = ResourceStrings.zuo(58348) & MySqlHelper.EscapeString(CStr(gonghao)) & ResourceStrings.zuo(7008)
             Dim mysqlConnection As MySqlConnection = LocalStorage.SecondaryBuffer.GetMySqlConnection()
             Dim cmd As New MySqlCommand(cmdText, mysqlConnection)
             If cmd.ExecuteNonQuery() > 0 Then
@@ -151,7 +151,7 @@ Namespace DataAccess6
         End Function
 
         Public Shared Function ReadStringRows(ByRef values() As String, ByVal condition As Object, ByVal mysqlConnection As Object) As Boolean
-            Dim cmdText As String = ResourceStrings.zuo(58404) & CStr(condition) & ResourceStrings.zuo(7008)
+            Dim cmdText As String = ResourceStrings.zuo(58404) & MySqlHelper.EscapeString(CStr(condition)) & ResourceStrings.zuo(7008)
             Dim cmd As New MySqlCommand(cmdText, CType(mysqlConnection, MySqlConnection))
             Dim dataReader As MySqlDataReader = cmd.ExecuteReader()
             Dim lonC As Long = -1
@@ -170,7 +170,7 @@ Namespace DataAccess6
         End Function
 
         Public Shared Function ReadStringRowsOrdered(ByRef values() As String, ByVal condition As Object, ByVal mysqlConnection As Object) As Boolean
-            Dim cmdText As String = ResourceStrings.zuo(58488) & CStr(condition) & ResourceStrings.zuo(7008)
+            Dim cmdText As String = ResourceStrings.zuo(58488) & MySqlHelper.EscapeString(CStr(condition)) & ResourceStrings.zuo(7008)
             Dim cmd As New MySqlCommand(cmdText, CType(mysqlConnection, MySqlConnection))
             Dim dataReader As MySqlDataReader = cmd.ExecuteReader()
             Dim lonC As Long = -1
@@ -225,7 +225,7 @@ Namespace DataAccess6
         End Function
 
         Public Shared Function HasMatchingRows(ByVal condition As Object, ByVal mysqlConnection As Object) As Boolean
-            Dim cmdText As String = ResourceStrings.zuo(58656) & CStr(condition) & ResourceStrings.zuo(7008)
+            Dim cmdText As String = ResourceStrings.zuo(58656) & MySqlHelper.EscapeString(CStr(condition)) & ResourceStrings.zuo(7008)
             Dim cmd As New MySqlCommand(cmdText, CType(mysqlConnection, MySqlConnection))
             Dim dataReader As MySqlDataReader = cmd.ExecuteReader()
             If dataReader.Read() Then
@@ -238,7 +238,7 @@ Namespace DataAccess6
         End Function
 
         Public Shared Function CheckRecordExists(ByVal firstValue As Object, ByVal secondValue As Object, ByVal mysqlConnection As Object) As Boolean
-            Dim cmdText As String = ResourceStrings.zuo(58656) & CStr(firstValue) & ResourceStrings.zuo(58718) & CStr(secondValue) & ResourceStrings.zuo(7008)
+            Dim cmdText As String = ResourceStrings.zuo(58656) & MySqlHelper.EscapeString(CStr(firstValue)) & ResourceStrings.zuo(58718) & MySqlHelper.EscapeString(CStr(secondValue)) & ResourceStrings.zuo(7008)
             Dim cmd As New MySqlCommand(cmdText, CType(mysqlConnection, MySqlConnection))
             Dim dataReader As MySqlDataReader = cmd.ExecuteReader()
             If dataReader.Read() Then
@@ -262,7 +262,7 @@ Namespace DataAccess6
                     col = col & DispatchRecord.StaticTableA(i)
                 End If
             Next
-            Dim sql As String = ResourceStrings.zuo(9308) & col & ResourceStrings.zuo(58740) & CStr(condition) & ResourceStrings.zuo(7008)
+            Dim sql As String = ResourceStrings.zuo(9308) & col & ResourceStrings.zuo(58740) & MySqlHelper.EscapeString(CStr(condition)) & ResourceStrings.zuo(7008)
             Dim cmd As New MySqlCommand(sql, CType(mysqlConnection, MySqlConnection))
             Dim dataReader As MySqlDataReader = cmd.ExecuteReader()
             If dataReader.Read() Then
@@ -289,7 +289,7 @@ Namespace DataAccess6
                     col = col & DispatchRecord.StaticTableA(i)
                 End If
             Next
-            Dim sql As String = ResourceStrings.zuo(9308) & col & ResourceStrings.zuo(58786) & CStr(condition) & ResourceStrings.zuo(7008)
+            Dim sql As String = ResourceStrings.zuo(9308) & col & ResourceStrings.zuo(58786) & MySqlHelper.EscapeString(CStr(condition)) & ResourceStrings.zuo(7008)
             Dim cmd As New MySqlCommand(sql, CType(mysqlConnection, MySqlConnection))
             Dim dataReader As MySqlDataReader = cmd.ExecuteReader()
             If dataReader.Read() Then
@@ -357,7 +357,7 @@ Namespace DataAccess6
                     s = s & DispatchRecord.StaticTableA(i) & ResourceStrings.zuo(9606) & DispatchRecord.StaticTableA(i)
                 End If
             Next
-            Dim sqlText As String = ResourceStrings.zuo(58868) & s & ResourceStrings.zuo(58908) & CStr(condition) & ResourceStrings.zuo(7008)
+            Dim sqlText As String = ResourceStrings.zuo(58868) & s & ResourceStrings.zuo(58908) & MySqlHelper.EscapeString(CStr(condition)) & ResourceStrings.zuo(7008)
             Dim pas(maxCur - 1) As MySqlParameter
             For i As Integer = 1 To maxCur
                 If DispatchRecord.StaticTableC(i) = ResourceStrings.zuo(6238) Then
@@ -388,7 +388,7 @@ Namespace DataAccess6
         End Function
 
         Public Shared Function ExecuteCommandText(ByVal condition As Object, ByVal mysqlConnection As Object) As Boolean
-            Dim cmdText As String = ResourceStrings.zuo(58934) & CStr(condition) & ResourceStrings.zuo(7008)
+            Dim cmdText As String = ResourceStrings.zuo(58934) & MySqlHelper.EscapeString(CStr(condition)) & ResourceStrings.zuo(7008)
             Dim cmd As New MySqlCommand(cmdText, CType(mysqlConnection, MySqlConnection))
             If cmd.ExecuteNonQuery() > 0 Then
                 Return True
