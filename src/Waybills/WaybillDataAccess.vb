@@ -39,7 +39,7 @@ Namespace Waybills
 
         Public Shared Function WaybillExists(ByVal receiptNumber As Object) As Boolean
             Dim conn As MySqlConnection = LocalStorage.SecondaryBuffer.GetMySqlConnection()
-            Dim sqlstr As String = ResourceStrings.GetString(27378) & DirectCast(receiptNumber, String) & ResourceStrings.GetString(7008)
+            Dim sqlstr As String = ResourceStrings.GetString(27378) & MySqlHelper.EscapeString(DirectCast(receiptNumber, String)) & ResourceStrings.GetString(7008)
             Dim cmd As MySqlCommand = New MySqlCommand(sqlstr, conn)
             Dim reader As MySqlDataReader = cmd.ExecuteReader()
             If reader.Read() Then
@@ -54,7 +54,7 @@ Namespace Waybills
         Public Shared Function ReadWaybill(ByVal receiptNumber As Object) As SalesSlip
             Dim slip As SalesSlip = New SalesSlip()
             Dim conn As MySqlConnection = LocalStorage.SecondaryBuffer.GetMySqlConnection()
-            Dim sqlstr As String = ResourceStrings.GetString(27442) & DirectCast(receiptNumber, String) & ResourceStrings.GetString(7008)
+            Dim sqlstr As String = ResourceStrings.GetString(27442) & MySqlHelper.EscapeString(DirectCast(receiptNumber, String)) & ResourceStrings.GetString(7008)
             Dim cmd As MySqlCommand = New MySqlCommand(sqlstr, conn)
             Dim reader As MySqlDataReader = cmd.ExecuteReader()
             If reader.Read() Then
@@ -191,7 +191,7 @@ Namespace Waybills
         End Function
 
         Public Shared Function DeleteWaybill(ByVal receiptNumber As Object) As Boolean
-            Dim sqlstr As String = ResourceStrings.GetString(28812) & DirectCast(receiptNumber, String) & ResourceStrings.GetString(7008)
+            Dim sqlstr As String = ResourceStrings.GetString(28812) & MySqlHelper.EscapeString(DirectCast(receiptNumber, String)) & ResourceStrings.GetString(7008)
             Dim conn As MySqlConnection = LocalStorage.SecondaryBuffer.GetMySqlConnection()
             Dim cmd As MySqlCommand = New MySqlCommand(sqlstr, conn)
             If cmd.ExecuteNonQuery() > 0 Then
@@ -291,7 +291,7 @@ Namespace Waybills
         End Function
 
         Public Shared Function HasWaybillRecords(ByVal value As Object, ByVal connection As Object) As Boolean
-            Dim sqlstr As String = ResourceStrings.GetString(29222) & DirectCast(value, String) & ResourceStrings.GetString(7008)
+            Dim sqlstr As String = ResourceStrings.GetString(29222) & MySqlHelper.EscapeString(DirectCast(value, String)) & ResourceStrings.GetString(7008)
             Dim cmd As MySqlCommand = New MySqlCommand(sqlstr, DirectCast(connection, MySqlConnection))
             Dim reader As MySqlDataReader = cmd.ExecuteReader()
             If reader.Read() Then
@@ -306,7 +306,7 @@ Namespace Waybills
         Public Shared Function IsWaybillNoUsed(ByVal value As Object, ByVal condition As Object, ByVal connection As Object) As Boolean
             Dim sql(4) As String
             sql(0) = ResourceStrings.GetString(29222)
-            sql(1) = DirectCast(value, String)
+            sql(1) = MySqlHelper.EscapeString(DirectCast(value, String))
             sql(2) = ResourceStrings.GetString(8612)
             sql(3) = DirectCast(condition, String)
             sql(4) = ResourceStrings.GetString(7008)
@@ -339,7 +339,7 @@ Namespace Waybills
             sql(0) = ResourceStrings.GetString(9308)
             sql(1) = columns
             sql(2) = ResourceStrings.GetString(29286)
-            sql(3) = DirectCast(value, String)
+            sql(3) = MySqlHelper.EscapeString(DirectCast(value, String))
             sql(4) = ResourceStrings.GetString(7008)
             Dim sqlstr As String = String.Concat(sql)
             Dim cmd As MySqlCommand = New MySqlCommand(sqlstr, DirectCast(connection, MySqlConnection))
@@ -424,7 +424,7 @@ Namespace Waybills
             sql(0) = ResourceStrings.GetString(29372)
             sql(1) = assignments
             sql(2) = ResourceStrings.GetString(9660)
-            sql(3) = DirectCast(slip, SalesSlip).ReceiptNumber
+            sql(3) = MySqlHelper.EscapeString(DirectCast(slip, SalesSlip).ReceiptNumber)
             sql(4) = ResourceStrings.GetString(8612)
             sql(5) = DirectCast(condition, String)
             sql(6) = ResourceStrings.GetString(7008)
@@ -461,7 +461,7 @@ Namespace Waybills
         End Function
 
         Public Shared Function DeleteWaybillItem(ByVal value As Object, ByVal connection As Object) As Boolean
-            Dim sqlstr As String = ResourceStrings.GetString(29414) & DirectCast(value, String) & ResourceStrings.GetString(7008)
+            Dim sqlstr As String = ResourceStrings.GetString(29414) & MySqlHelper.EscapeString(DirectCast(value, String)) & ResourceStrings.GetString(7008)
             Dim cmd As MySqlCommand = New MySqlCommand(sqlstr, DirectCast(connection, MySqlConnection))
             If cmd.ExecuteNonQuery() > 0 Then
                 Return True
@@ -470,10 +470,10 @@ Namespace Waybills
             End If
         End Function
 
-        Public Shared Function AddWaybillRecord(ByVal value As Object, ByVal condition As Object, ByVal connection As Object) As Boolean
+        Public Shared Function DeleteOutletWaybillItem(ByVal value As Object, ByVal condition As Object, ByVal connection As Object) As Boolean
             Dim sql(4) As String
             sql(0) = ResourceStrings.GetString(29414)
-            sql(1) = DirectCast(value, String)
+            sql(1) = MySqlHelper.EscapeString(DirectCast(value, String))
             sql(2) = ResourceStrings.GetString(8612)
             sql(3) = DirectCast(condition, String)
             sql(4) = ResourceStrings.GetString(7008)
