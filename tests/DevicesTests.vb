@@ -285,6 +285,9 @@ Public Class TerminalServerTests
 
     <Fact>
     Public Sub ArrivalWritesTheWaybillOnceAndItsScan()
+        ' Before the terminal logs in, its drop-off is not answered and writes nothing.
+        Assert.Equal("", Ask("1014|C1|BILL01|上站", 500))
+        Assert.Equal("1002|ok", Ask("1001|T01|pw|W1"))
         Assert.Equal("1015|1016|BILL01", Ask("1014|C1|BILL01|上站"))
         Assert.Equal("1015|1016|BILL01", Ask("1014|C1|BILL01|上站"))
         Assert.Equal("1015|1017|BAD", Ask("1014|C1|BAD|上站"))
@@ -296,6 +299,7 @@ Public Class TerminalServerTests
 
     <Fact>
     Public Sub DispatchThenSignOffWriteTheirRowsAndScans()
+        Assert.Equal("1002|ok", Ask("1001|T01|pw|W1"))
         Assert.Equal("1020|1021|BILL02", Ask("1019|C1|Y7|BILL02"))
         Assert.Equal("1024|1025|BILL02", Ask("1023|C1|BILL02|赵六"))
         Assert.Equal("1024|1027|BILL02", Ask("1023|C1|BILL02|赵六"))
@@ -309,6 +313,7 @@ Public Class TerminalServerTests
 
     <Fact>
     Public Sub ShortOrUnknownMessagesAreRefusedAndTheServerGoesOn()
+        Assert.Equal("1002|ok", Ask("1001|T01|pw|W1"))
         Assert.Equal("1020|1022|", Ask("1019|C1|BILL02"))
         Assert.Equal("1024|1026|", Ask("1023|C1|BILL02"))
         Assert.Equal("1024|1026|BAD", Ask("1023|C1|BAD|赵六"))

@@ -36,6 +36,7 @@ Partial Class SyncForm
         Dim ReceivedLength As Long
         Dim InUse As Boolean
         Dim SlotIndex As Long
+        Dim LoggedIn As Boolean
     End Structure
 
     Private listenSocket As Socket
@@ -193,6 +194,7 @@ Partial Class SyncForm
         Catch ex As Exception
         End Try
         clients(CInt(index)).InUse = True
+        clients(CInt(index)).LoggedIn = False
         clients(CInt(index)).Address = address
         clients(CInt(index)).Port = CInt(port)
         clients(CInt(index)).Connection = socket
@@ -239,6 +241,8 @@ Partial Class SyncForm
             command = CLng(Val(parts(1)))
         Catch ex As Exception
         End Try
+        ' Drop-off, dispatch and sign commands count only on a connection that has logged in.
+        If command > 1007 AndAlso Not clients(CInt(clientIndex)).LoggedIn Then command = 0
         Select Case command
             Case 1001
                 HandleLogin(sender.ToString().Trim(), clientIndex)
@@ -370,10 +374,12 @@ Partial Class SyncForm
                 account = StaffDataAccess.LoadStaffRecord(userName, conn.GetMySqlConnection())
                 If account.GuanLiYuan = ResourceStrings.zuo(61660) Then
                     SendReply((1002L).ToString() & ResourceStrings.zuo(63198), clientIndex)
+                    clients(CInt(clientIndex)).LoggedIn = True
                 ElseIf account.WangDianDaiMa <> CType(LocalStorage.Options, UserAccount).WangDianDaiMa Then
                     SendReply((1003L).ToString() & ResourceStrings.zuo(63170), clientIndex)
                 Else
                     SendReply((1002L).ToString() & ResourceStrings.zuo(63198), clientIndex)
+                    clients(CInt(clientIndex)).LoggedIn = True
                 End If
             Else
                 SendReply((1003L).ToString() & ResourceStrings.zuo(63214), clientIndex)
