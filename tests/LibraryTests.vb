@@ -31,9 +31,11 @@ Public Class LibraryTests
         Try
             Assert.False(App.Registration.FileAssociation.IsRegistered(info))
             Assert.Null(App.Registration.FileAssociation.Load(ext))
-            ' An extension key that another program made, without this program's type, loads as none.
+            ' An extension key that another program made, without this program's type, loads as none
+            ' and is not registered.
             Registry.ClassesRoot.CreateSubKey(ext).Close()
             Assert.Null(App.Registration.FileAssociation.Load(ext))
+            Assert.False(App.Registration.FileAssociation.IsRegistered(info))
             Registry.ClassesRoot.DeleteSubKey(ext)
 
             App.Registration.FileAssociation.Register(info)

@@ -63,7 +63,7 @@ Class FileAssociation
 		Dim result As Boolean
 		Dim missing As Boolean
 
-		' Only the extension key is checked; a missing program key or subkey makes the writes
+		' The extension key and this program's key are checked; a missing subkey makes the writes
 		' below throw NullReferenceException.
 		missing = Not KeyExists(fileType.Extension)
 		If missing Then
@@ -75,6 +75,9 @@ Class FileAssociation
 			' Existing values are overwritten here, so a True result also means the registration
 			' was refreshed.
 			progIdKey = Registry.ClassesRoot.OpenSubKey(progId, True)
+			If progIdKey Is Nothing Then
+				Return False
+			End If
 			progIdKey.SetValue("", fileType.ProgIdName)
 
 			iconKey = progIdKey.OpenSubKey(Resources2.ResourceStrings.zuo(13806), True)
