@@ -414,7 +414,7 @@ Namespace Consignment
             End If
         End Function
 
-        Public Shared Function HasRecords(ByVal billNumber As Object, ByVal conn As Object) As Boolean
+        Public Shared Function DeleteRecordOn(ByVal billNumber As Object, ByVal conn As Object) As Boolean
             Dim sql As String = ResourceStrings.zuo(49082) & MySqlHelper.EscapeString(CStr(billNumber)) & ResourceStrings.zuo(7008)
             Dim cmd As New MySqlCommand(sql, CType(conn, MySqlConnection))
             If cmd.ExecuteNonQuery() > 0 Then

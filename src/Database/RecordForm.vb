@@ -207,7 +207,7 @@ Partial Friend Class RecordForm
                     conn.TryOpen()
                     ' The grid row is removed only when this returns True. On False the grid is
                     ' kept and the failure message is shown.
-                    If WaybillDataAccess.AddWaybillRecord(Trim(orderNumber), LocalStorage.Options.WangDianDaiMa, conn.GetMySqlConnection()) Then
+                    If WaybillDataAccess.DeleteOutletWaybillItem(Trim(orderNumber), LocalStorage.Options.WangDianDaiMa, conn.GetMySqlConnection()) Then
                         ' Only the local row is removed; the grid is not reloaded from the
                         ' database.
                         BsDataGridView1.DataGridView1.Rows.RemoveAt(CInt(rowIndex))

@@ -221,7 +221,7 @@ Partial Friend Class WaybillForm
                     conn.MySqlLink.ApplySettings(connSettings)
                     conn.TryOpen()
                     Try
-                        ok = ConsignmentDataAccess.HasRecords(Trim(key), conn.GetMySqlConnection())
+                        ok = ConsignmentDataAccess.DeleteRecordOn(Trim(key), conn.GetMySqlConnection())
                         If ok Then
                             ' Only the local grid row is removed, by the index read before the
                             ' dialogs. The grid is not re-queried.
