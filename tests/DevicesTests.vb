@@ -165,7 +165,7 @@ Public Class TerminalServerTests
             {30592, Key}, {9302, ","}, {9308, "select "}, {9518, "@"}, {9566, ") values ("}, {3112, ")"}, {7008, "'"},
             {8612, "' and 操作网点代码='"}, {9606, "=@"}, {9660, " where 单号='"}, {6256, "yyyy-MM-dd"},
             {6222, "int0"}, {6230, "varchar"}, {6238, "datetime"}, {6246, "decimal"}, {9588, "int"}, {9598, "blob"},
-            {62984, "|"}, {62906, "listening"}, {63198, "|ok"}, {63214, "|password"}, {63170, "|branch"}, {63150, "|store"}, {61660, "admin"},
+            {62984, "|"}, {62906, "listening"}, {63012, "login "}, {63198, "|ok"}, {63214, "|password"}, {63170, "|branch"}, {63150, "|store"}, {61660, "admin"},
             {856, "到件"}, {914, "派件"}, {972, "签收"}, {52376, "已签收"},
             {60676, "select 1 from dev_staff where 工号='"}, {60740, "' and 密码='"}, {60862, " from dev_staff where 工号='"},
             {5306, "序号"}, {17724, "网点代码"}, {54784, "网点名称"}, {53774, "省份"}, {55784, "地址"}, {55792, "负责人"}, {55802, "联系电话"}, {55814, "启用"}, {54772, "单号位数"},
@@ -248,15 +248,20 @@ Public Class TerminalServerTests
     End Sub
 
     ' Closing asks for confirmation; the test answers it as the user would.
-    Public Sub Dispose() Implements IDisposable.Dispose
-        terminal.Close()
+    Private Sub CloseServer()
+        If server.IsDisposed Then Return
         Using answer As New Timer With {.Interval = 50, .Enabled = True}
             AddHandler answer.Tick, Sub() Application.OpenForms.OfType(Of App.Dialogs2.ConfirmationDialog)().ToList().ForEach(Sub(d) d.DialogResult = DialogResult.OK)
             server.Close()
         End Using
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        terminal.Close()
+        CloseServer()
         server.Dispose()
         db.Dispose()
-        ' The server never closes the sockets it accepted; collecting them frees port 5545 for the next test.
+        ' The server drops, unclosed, the socket of a terminal that hung up; collecting it frees port 5545 for the next test.
         GC.Collect()
         GC.WaitForPendingFinalizers()
     End Sub
@@ -313,6 +318,9 @@ Public Class TerminalServerTests
 
     <Fact>
     Public Sub ShortOrUnknownMessagesAreRefusedAndTheServerGoesOn()
+        ' A login without user, password and outlet is refused as another outlet's, and logged.
+        Assert.Equal("1004|store", Ask("1001"))
+        Assert.Contains("login ", server.MyTextBox1.Text)
         Assert.Equal("1002|ok", Ask("1001|T01|pw|W1"))
         Assert.Equal("1020|1022|", Ask("1019|C1|BILL02"))
         Assert.Equal("1024|1026|", Ask("1023|C1|BILL02"))
@@ -320,5 +328,13 @@ Public Class TerminalServerTests
         Assert.Equal("", Ask("hello", 500))
         Assert.Equal("1006|北站|南站", Ask("1005"))
         Assert.Empty(Rows("select * from dev_delivery"))
+    End Sub
+
+    <Fact>
+    Public Sub ClosingTheServerEndsItsTerminalsConnections()
+        Assert.Equal("1002|ok", Ask("1001|T01|pw|W1"))
+        CloseServer()
+        terminal.ReceiveTimeout = 5000
+        Assert.Equal(0, terminal.GetStream().Read(New Byte(0) {}, 0, 1))
     End Sub
 End Class

@@ -69,6 +69,12 @@ Partial Class SyncForm
                 listenSocket.Close()
                 clientSocket = Nothing
                 listenThread.Abort()
+                For Each client As ClientSlot In clients
+                    If client.InUse Then
+                        client.Connection.Close()
+                        client.WorkerThread.Join()
+                    End If
+                Next
             Catch ex As Exception
             End Try
         Else
@@ -161,7 +167,7 @@ Partial Class SyncForm
                 currentClient = AllocateClient(remoteEndPoint.Address.ToString(), remoteEndPoint.Port, clientSocket)
                 clients(CInt(currentClient)).WorkerThread = New Thread(AddressOf ReceiveLoop)
                 clients(CInt(currentClient)).WorkerThread.IsBackground = True
-                clients(CInt(currentClient)).WorkerThread.Start()
+                clients(CInt(currentClient)).WorkerThread.Start(currentClient)
                 Me.BeginInvoke(New EventHandler(AddressOf OnLogRequest), New Object() {ResourceStrings.zuo(62948), EventArgs.Empty})
             End While
         Catch ex As Exception
@@ -203,11 +209,11 @@ Partial Class SyncForm
         Return result
     End Function
 
-    Private Sub ReceiveLoop()
+    Private Sub ReceiveLoop(slot As Object)
         Dim buffer(1023) As Byte
         Dim received As Integer
         Dim text As String = String.Empty
-        Dim index As Long = currentClient
+        Dim index As Long = CLng(slot)
         While True
             Try
                 received = clients(CInt(index)).Connection.Receive(buffer)
@@ -234,6 +240,8 @@ Partial Class SyncForm
 
     Public Sub OnCommandTick(sender As Object, e As EventArgs)
         Dim parts() As String = sender.ToString().Trim().Split("|"c)
+        ' A short message logs its missing fields as empty.
+        ReDim Preserve parts(Math.Max(UBound(parts), 4))
         Dim clientIndex As Long = 0
         clientIndex = CLng(Val(parts(0)))
         Dim command As Long = 0
@@ -360,9 +368,11 @@ Partial Class SyncForm
         Dim userName As String = ""
         Dim password As String = ""
         Dim storeCode As String = ""
-        storeCode = parts(4)
-        userName = parts(2)
-        password = parts(3)
+        If parts.Length >= 5 Then
+            storeCode = parts(4)
+            userName = parts(2)
+            password = parts(3)
+        End If
         If storeCode <> CType(LocalStorage.Options, UserAccount).WangDianDaiMa Then
             SendReply((1004L).ToString() & ResourceStrings.zuo(63150), clientIndex)
         Else
