@@ -24,7 +24,9 @@ Public Class DataTests
             {59632, "insert into data_staff (工号,姓名,密码,管理员,所属王店,权限,启用,电脑端有效日期,移动端有效日期) values (@a,@b,@c,@d,@e,@f,@g,@h,@i)"},
             {58096, "@a"}, {58106, "@b"}, {59832, "@c"}, {59842, "@d"}, {56510, "@e"}, {59854, "@f"}, {56560, "@g"}, {59864, "@h"}, {59876, "@i"},
             {60676, "select 1 from data_staff where 工号='"}, {60740, "' and 密码='"},
-            {60862, " from data_staff where 工号='"}}
+            {60862, " from data_staff where 工号='"},
+            {49572, "select 1 from data_scan where 单号='"},
+            {49636, "select 1,单号,now(),'',0,0,0,'',签收人,'','','','','','','','','','','','','' from data_scan where 单号='"}}
     End Function
 
     ' The connector's five settings (ids 32134...) hold cipher text made with the program's cipher.
@@ -191,5 +193,21 @@ Public Class DataTests
         Assert.Equal(New Object() {"T01", "王五", "pw", "A9", "W1", "all", "yes", #2024-01-02 03:04:05#, #2024-02-03#},
                      New Object() {loaded.GongHao, loaded.XingMing, loaded.Password, loaded.GuanLiYuan, loaded.WangDianDaiMa, loaded.QuanXian, loaded.QiYong, loaded.DianNaoDuan, loaded.YiDongDuan})
         connector.TryClose()
+    End Sub
+
+    <Fact>
+    Public Sub AParcelReadWithoutItsSignerLeavesTheSharedConnectionUsable()
+        UseDatabaseTable()
+        Dim buffer As DatabaseConnector = AppStorage.LocalStorage.SecondaryBuffer
+        buffer.Configure()
+        Assert.True(buffer.TryOpen())
+        Recreate(buffer.GetMySqlConnection(), "data_scan", "单号 varchar(20), 签收人 varchar(20)")
+        Using command As New MySqlCommand("insert into data_scan values ('A1', null)", buffer.GetMySqlConnection())
+            command.ExecuteNonQuery()
+        End Using
+
+        Assert.Throws(Of InvalidCastException)(Function() DeliveryRecords.OrderDataAccess.ReadDeliveryOrder("A1"))
+        Assert.True(DeliveryRecords.OrderDataAccess.RecordExists("A1"))
+        buffer.TryClose()
     End Sub
 End Class

@@ -96,6 +96,9 @@ Friend Class OrderDataAccess
         Dim str语句 As String = ResourceStrings.zuo(49636) & EscapeValue(查询值) & ResourceStrings.zuo(7008)
         Dim sqlCommand As MySqlCommand = New MySqlCommand(str语句, sqlConnection) '实例化SqlCommand类
         Dim Reader As MySqlDataReader = sqlCommand.ExecuteReader()
+        ' The reader is closed on every path, a failed conversion too: the shared connection
+        ' takes no other command while it is open.
+        Try
         If Reader.Read Then
             ' The ordinals 0 to 21 must follow the column order of the select statement text. Each
             ' conversion assumes its column's type.
@@ -121,11 +124,12 @@ Friend Class OrderDataAccess
             mh_ls.CaoZuoYuanXingMing = CStr(Reader.GetValue(19)) '操作员姓名
             mh_ls.CaoZuoDianNaoIP = CStr(Reader.GetValue(20)) '操作电脑IP
             mh_ls.WenTiMiaoShu = CStr(Reader.GetValue(21)) '问题描述
-            Reader.Close()
             Return mh_ls
         End If
-        Reader.Close()
         Return mh_ls
+        Finally
+            Reader.Close()
+        End Try
     End Function
 #End Region
 
@@ -376,6 +380,7 @@ Friend Class OrderDataAccess
         Dim str语句 As String = ResourceStrings.zuo(9308) & 字段 & ResourceStrings.zuo(51244) & EscapeValue(条件值) & ResourceStrings.zuo(7008)
         Dim sqlCommand As MySqlCommand = New MySqlCommand(str语句, DirectCast(sqlConnection, MySqlConnection)) '实例化SqlCommand类
         Dim Reader As MySqlDataReader = sqlCommand.ExecuteReader()
+        Try
         If Reader.Read Then
             ' Reflection's SetValue does not convert types. Each column's runtime type must
             ' already match its property's type, or SetValue throws ArgumentException. Ordinal n
@@ -383,11 +388,12 @@ Friend Class OrderDataAccess
             For n As Integer = 0 To 末位
                 类型.GetProperty(ParcelScanRecord.SecondaryTexts(n)).SetValue(mh_ls, Reader.GetValue(n), Nothing)
             Next
-            Reader.Close()
             Return mh_ls
         End If
-        Reader.Close()
         Return mh_ls
+        Finally
+            Reader.Close()
+        End Try
     End Function
 #End Region
 
