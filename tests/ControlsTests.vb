@@ -46,6 +46,9 @@ Public Class ControlsTests
         grid.Sort(grid.Columns("Code"), ListSortDirection.Descending)
 
         Assert.Equal({"c", "b", "a"}, grid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToArray())
+        ' A list of strings shows their length; the indexed Chars is no column.
+        grid.SetDataSource(New List(Of String) From {"bb", "a"}, Nothing)
+        Assert.Equal({"Length"}, grid.Columns.Cast(Of DataGridViewColumn)().Select(Function(c) c.Name).ToArray())
     End Sub
 
     <Fact>

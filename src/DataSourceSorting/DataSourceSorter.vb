@@ -102,8 +102,9 @@ Partial Friend Class DataSourceSorter
         ' An empty list leaves MemberNames and Items as empty lists rather than Nothing.
         If databaseObject.Count = 0 Then Return
         ' Member names come only from the first element's type. Every element is read by those
-        ' names, so each one needs matching public properties.
-        Dim publicProperties As Reflection.PropertyInfo() = databaseObject(0).GetType().GetProperties()
+        ' names, so each one needs matching public properties. Indexed properties, such as a
+        ' string's Chars, need an index to be read and are no column.
+        Dim publicProperties As Reflection.PropertyInfo() = databaseObject(0).GetType().GetProperties().Where(Function(p) p.GetIndexParameters().Length = 0).ToArray()
         For Each publicProperty As Reflection.PropertyInfo In publicProperties
             CType(MemberNames, ArrayList).Add(publicProperty.Name)
         Next
