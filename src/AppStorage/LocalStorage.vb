@@ -405,8 +405,7 @@ Module LocalStorage
 
         If Not myRes Then
             EnsureDirectoryExists(ToFile)
-            ' File.Delete does not throw when the target does not exist.
-            File.Delete(CStr(ToFile))
+            ' The copy overwrites the target, so a copy that fails leaves the old file in place.
             File.Copy(CStr(fromfile), CStr(ToFile), True)
         End If
 
